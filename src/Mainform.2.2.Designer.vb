@@ -1,0 +1,4 @@
+Partial Class Mainform
+    Inherits System.Windows.Forms.Form
+
+End Class

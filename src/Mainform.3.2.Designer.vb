@@ -1,0 +1,5 @@
+Partial Class Mainform
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BtnReset As System.Windows.Forms.Button
+End Class
