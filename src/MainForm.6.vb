@@ -8,8 +8,6 @@ Partial Class Mainform
 
     Dim ConeType As Integer
 
-    Private WithEvents RefreshTimer_send_new As Timer
-    Private WithEvents RefreshTimer_update_new As Timer
     ''' <summary>
     ''' If calibration writing is off, waits three seconds on the calling thread and then starts
     ''' sampling; otherwise it only logs that flashing can begin.

@@ -7,7 +7,7 @@ Imports SpreadsheetLight
 Imports System.Globalization
 Imports System.Data.SqlClient
 Imports GeomilMemo
-Partial Public Class Mainform
+Partial Class Mainform
 
 #Region "Global var"
 #Region "Mainform init"
@@ -189,7 +189,7 @@ Partial Public Class Mainform
                 ' state is not off, so a load that is already off is not commanded again.
                 If bms_off_status_last = False Then
                     Dim temp_send_command As Byte()
-                    temp_send_command = Text.Encoding.Default.GetBytes("disabled_load|" + active_BMS)
+                    temp_send_command = Encoding.Default.GetBytes("disabled_load|" + active_BMS)
                     Try
                         sck_bririro.Send(temp_send_command, 0, temp_send_command.Length, SocketFlags.None)
                         ' The 100 ms pause gives the controller time to take the disable command
@@ -204,7 +204,7 @@ Partial Public Class Mainform
             '----------------------------------------------------------------------------
             Try
                 Dim temp As Byte()
-                temp = Text.Encoding.Default.GetBytes("normal_stop")
+                temp = Encoding.Default.GetBytes("normal_stop")
                 sck_bririro.Send(temp, 0, temp.Length, SocketFlags.None)
                 '-----------------------
                 Try
@@ -341,7 +341,7 @@ Partial Public Class Mainform
         keepdumping = False
         function_code = 202
         Dim stopGetmessagebyte As Byte()
-        stopGetmessagebyte = Text.Encoding.Default.GetBytes("stop")
+        stopGetmessagebyte = Encoding.Default.GetBytes("stop")
         sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
 
     End Sub
@@ -351,10 +351,10 @@ Partial Public Class Mainform
             temp_first_byte = UInt32.Parse(firt_byte, Globalization.NumberStyles.AllowHexSpecifier)
             temp_first_byte = temp_first_byte + I
             Dim getmessagebyte As Byte()
-            getmessagebyte = Text.Encoding.Default.GetBytes("get" + "|" + temp_first_byte.ToString("X8"))
+            getmessagebyte = Encoding.Default.GetBytes("get" + "|" + temp_first_byte.ToString("X8"))
             ' A timestamped line is passed through Bririro_receive_command before each request is
             ' sent.
-            Bririro_receive_command(Text.Encoding.Default.GetBytes("Get first record " + DateTime.UtcNow + vbCrLf))
+            Bririro_receive_command(Encoding.Default.GetBytes("Get first record " + DateTime.UtcNow + vbCrLf))
             sck_bririro.Send(getmessagebyte, 0, getmessagebyte.Length, SocketFlags.None)
             Thread.Sleep(400)
         Next
@@ -465,33 +465,33 @@ Partial Public Class Mainform
                 ' take the BMS branch.
                 If cb_all_new(0).Name.ToLower.Contains("cone") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only cone is detected" & vbCrLf)
 
                     Threading.Thread.Sleep(100)
                 ElseIf cb_all_new(0).Name.ToLower.Contains("magneto") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
 
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only Magnetometer II is detected" & vbCrLf)
 
                 ElseIf cb_all_new(0).Name.ToLower.Contains("uxo") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only UXO inclino is detected" & vbCrLf)
 
                 ElseIf cb_all_new(0).Name.ToLower.Contains("adbox") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only ADbox is detected" & vbCrLf)
 
                 ElseIf cb_all_new(0).Name.ToLower.Contains("load") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only Loadcell is detected" & vbCrLf)
 
@@ -503,7 +503,7 @@ Partial Public Class Mainform
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only a sheave is detected" & vbCrLf)
                 ElseIf cb_all_new(0).Name.ToLower.Contains("junction") Then
                     Dim stopGetmessagebyte As Byte()
-                    stopGetmessagebyte = Text.Encoding.Default.GetBytes("ss_new")
+                    stopGetmessagebyte = Encoding.Default.GetBytes("ss_new")
                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Only Junctionbox is detected" & vbCrLf)
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     Threading.Thread.Sleep(100)
@@ -518,7 +518,7 @@ Partial Public Class Mainform
                     function_code = 801
                     Dim start_byte As Byte()
                     ' The load is enabled using print_list(0), the id of the only device.
-                    start_byte = Text.Encoding.Default.GetBytes("enabled_load|" + print_list(0).ToString)
+                    start_byte = Encoding.Default.GetBytes("enabled_load|" + print_list(0).ToString)
                     sck_bririro.Send(start_byte, 0, start_byte.Length, SocketFlags.None)
                     Threading.Thread.Sleep(100)
                     bms_auto_enable = True
@@ -544,7 +544,7 @@ Partial Public Class Mainform
                     Threading.Thread.Sleep(200)
                     function_code = 801
                     Dim start_byte As Byte()
-                    start_byte = Text.Encoding.Default.GetBytes("enabled_load|" + active_BMS)
+                    start_byte = Encoding.Default.GetBytes("enabled_load|" + active_BMS)
                     sck_bririro.Send(start_byte, 0, start_byte.Length, SocketFlags.None)
                     Threading.Thread.Sleep(100)
                     bms_auto_enable = True
@@ -593,7 +593,7 @@ Partial Public Class Mainform
 
 
                 active_cone_type = ld_list(counter).Text
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
 
 
@@ -604,7 +604,7 @@ Partial Public Class Mainform
                 cb_all_new(counter).Checked = True
 
                 active_cone_type = ld_list(counter).Text
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
 
 
@@ -618,7 +618,7 @@ Partial Public Class Mainform
 
                 End Try
                 active_cone_type = ld_list(counter).Text
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
             ElseIf cb_all_new(counter).Name.ToLower.Contains("uxo") Then
                 Dim cone_check_device As Byte()
@@ -631,13 +631,13 @@ Partial Public Class Mainform
 
                 End Try
                 active_cone_type = ld_list(counter).Text
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
             ElseIf cb_all_new(counter).Name.ToLower.Contains("sheave") Then
                 Dim sheave_check_device As Byte()
                 active_sheave = pidList(counter)
 
-                sheave_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|sheave|" + print_list(counter))
+                sheave_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|sheave|" + print_list(counter))
                 sck_bririro.Send(sheave_check_device, 0, sheave_check_device.Length, SocketFlags.None)
                 active_sheave_type = ld_list(counter).Text
             ElseIf cb_all_new(counter).Name.ToLower.Contains("junction") Then
@@ -646,7 +646,7 @@ Partial Public Class Mainform
 
                 cb_all_new(counter).Checked = True
 
-                ec_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|JB|" + print_list(counter))
+                ec_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|JB|" + print_list(counter))
                 sck_bririro.Send(ec_check_device, 0, ec_check_device.Length, SocketFlags.None)
                 active_JB_type = ld_list(counter).Text
 
@@ -663,7 +663,7 @@ Partial Public Class Mainform
 
                 End Try
                 '--------------------------------
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|adbox|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|adbox|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
             ElseIf cb_all_new(counter).Name.ToLower.Contains("gate") Then
                 Dim cone_check_device As Byte()
@@ -671,15 +671,15 @@ Partial Public Class Mainform
                 ' message.
                 index_gateway = counter + 1
                 active_gateway = pidList(counter)
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|gateway|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|gateway|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
             ElseIf cb_all_new(counter).Name.ToLower.Contains("mainputdevice") Then
                 Dim cone_check_device As Byte()
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
             ElseIf cb_all_new(counter).Name.ToLower.Contains("load") Then
                 Dim cone_check_device As Byte()
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
                 ' Only the "load" branch records an id in lc_kn_id. The "psensor" branch sets
                 ' lc_is_found without it.
@@ -687,7 +687,7 @@ Partial Public Class Mainform
                 lc_is_found = True
             ElseIf cb_all_new(counter).Name.ToLower.Contains("psensor") Then
                 Dim cone_check_device As Byte()
-                cone_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
+                cone_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|Dcone|" + print_list(counter))
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
                 lc_is_found = True
             ElseIf cb_all_new(counter).Name.ToLower.Contains("bms2") Then
@@ -695,7 +695,7 @@ Partial Public Class Mainform
 
                 active_BMS2 = pidList(counter)
 
-                temp_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|BMS2|" + print_list(counter))
+                temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|BMS2|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
                 active_bms2_type = ld_list(counter).Text
             ElseIf cb_all_new(counter).Name.ToLower.Contains("bms") Then
@@ -703,21 +703,21 @@ Partial Public Class Mainform
 
                 ' active_BMS takes pidList(0), while the message sends print_list(counter).
                 active_BMS = pidList(0)
-                temp_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|BMS|" + print_list(counter))
+                temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|BMS|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
                 active_bms_type = ld_list(counter).Text
             ElseIf cb_all_new(counter).Name.ToLower.Contains("latch2") Then
                 Dim temp_check_device As Byte()
 
                 active_latch = pidList(counter)
-                temp_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|latch2|" + print_list(counter))
+                temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|latch2|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
                 active_latch_type = ld_list(counter).Text
             ElseIf cb_all_new(counter).Name.ToLower.Contains("latch") Then
                 Dim temp_check_device As Byte()
 
                 active_latch = pidList(counter)
-                temp_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|latch|" + print_list(counter))
+                temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|latch|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
                 active_latch_type = ld_list(counter).Text
             ElseIf cb_all_new(counter).Name.ToLower.Contains("tool") Then
@@ -728,7 +728,7 @@ Partial Public Class Mainform
                 CheckDeviceToDataBaseWithoutCal(counter)
 
                 active_ec = pidList(counter)
-                temp_check_device = Text.Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|orcatool|" + print_list(counter))
+                temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|orcatool|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
 
                 cb_all_new(counter).Checked = True

@@ -70,7 +70,6 @@ Partial Class Mainform
     ''' On every tick this timer turns the sent and received message counters into a percentage for
     ''' the status strip, the label and the raw log.
     ''' </summary>
-    Private WithEvents RefreshTimer_SignalQuality As System.Windows.Forms.Timer
     Private Sub RefreshTimer_SignalQuality_Handler(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer_SignalQuality.Tick
         ' These Short copies are what the formulas below use. If CShort throws on overflow, the
         ' copy stays 0, the reset is skipped and the whole calculation is skipped for that tick.
@@ -186,7 +185,6 @@ Partial Class Mainform
     ''' This timer is a watchdog for the scan request sent in Disc, which restarts the stopwatch and
     ''' starts the timer together.
     ''' </summary>
-    Private WithEvents RefreshTimer_scan As System.Windows.Forms.Timer
     Private Sub RefreshTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer_scan.Tick
         ' Five seconds after the scan request, the socket is disposed and the ID box cleared.
         ' Clearing keeplistening lets the next BtnScan_Click start a new receive thread.

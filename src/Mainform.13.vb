@@ -28,7 +28,7 @@ Imports System.Data.OleDb
 Imports Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
 Imports System.Data.SqlTypes
 Imports DocumentFormat.OpenXml.Office.CustomUI
-Imports GarvenoMemo.GarvenoMemo
+Imports GeomilMemo
 Imports System.Drawing.Design
 Imports System.Drawing.Graphics
 Imports System.Drawing.Region

@@ -690,10 +690,5 @@ Partial Friend Class Mainform
 
     End Sub
 
-    ''' <summary>
-    ''' WithEvents lets Handles clauses bind to this timer's Tick event. A Windows Forms timer
-    ''' raises Tick on the UI thread.
-    ''' </summary>
-    Private WithEvents RefreshTimer_gateway As System.Windows.Forms.Timer
 
 End Class

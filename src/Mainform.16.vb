@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Net.Sockets
 Imports System.Text
 Imports System.Threading
-Imports GarvenoMemo
+Imports GeomilMemo
 Imports System.Management
 Imports SpreadsheetLight
 Imports System.Windows.Forms.DataVisualization.Charting

@@ -24,7 +24,7 @@ Partial Class Mainform
         If (Not System.IO.File.Exists(ftemp)) Then
             System.IO.File.Create(ftemp).Dispose()
         End If
-        My.Computer.FileSystem.CopyFile(fin, ftemp, FileIO.UIOption.OnlyErrorDialogs, FileIO.UICancelOption.DoNothing)
+        My.Computer.FileSystem.CopyFile(fin, ftemp, True)
 
         Dim exapp As New Microsoft.Office.Interop.Excel.Application
         Dim exbook As Microsoft.Office.Interop.Excel.Workbook

@@ -46,12 +46,12 @@ Partial Class Mainform
     Dim ZeroSheaveLoadBtn As New Button With {.Name = "ZeroSheaveLoadBtn", .Text = "Zero load", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Regular)}
 
     Dim ZeroSheaveDistanceBtn As New Button With {.Name = "ZeroSheaveDistanceBtn", .Text = "Zero Distance", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Regular)}
-    Dim BMS2UPSModeBtn As New Button With {.Name = "BMS2UPSModeBtn", .Text = "UPS on", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Bold)}
-    Dim BMS2StandbyBtn As New Button With {.Name = "BMS2StandbyBtn", .Text = "Enter standby", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Bold)}
+    Friend BMS2UPSModeBtn As New Button With {.Name = "BMS2UPSModeBtn", .Text = "UPS on", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Bold)}
+    Friend BMS2StandbyBtn As New Button With {.Name = "BMS2StandbyBtn", .Text = "Enter standby", .Anchor = AnchorStyles.None, .AutoSize = True, .TextAlign = ContentAlignment.MiddleCenter, .Font = New Font("", 9, FontStyle.Bold)}
     ''' <summary>
     ''' Unlike the other buttons, AutoSize is off, so it stays at 60 by 25 pixels whatever its text.
     ''' </summary>
-    Dim bt_reset As New Button With {.Anchor = AnchorStyles.None, .Text = "Reset", .Name = "", .AutoSize = False, .Height = 25, .Width = 60, .Font = New Font("", 10, FontStyle.Regular)}
+    Friend bt_reset As New Button With {.Anchor = AnchorStyles.None, .Text = "Reset", .Name = "", .AutoSize = False, .Height = 25, .Width = 60, .Font = New Font("", 10, FontStyle.Regular)}
     Dim bririro500_received_string As String = ""
 
     Dim cptest_started As Boolean = False
@@ -150,7 +150,7 @@ Partial Class Mainform
     Dim Bar2MPa As Double = 0.1
     Dim T_Ext_value0 As String = ""
     Dim T_Ext_value1 As String = ""
-    Dim error_led As Boolean = False
+    Friend error_led As Boolean = False
     ''' <summary>
     ''' Kept as text, so it must be converted to the number 23 before use in arithmetic.
     ''' </summary>
@@ -171,20 +171,20 @@ Partial Class Mainform
     ''' being set, Decimal division throws DivideByZeroException instead of yielding Infinity as
     ''' Double would.
     ''' </summary>
-    Dim SheaveConversionFactorDistance As Decimal = 0
-    Dim SheaveLoadConversionFactor As Decimal = 0
+    Friend SheaveConversionFactorDistance As Decimal = 0
+    Friend SheaveLoadConversionFactor As Decimal = 0
     ''' <summary>
     ''' VB checks integer overflow by default, so assigning a value outside -32768 to 32767 to this
     ''' Short throws OverflowException.
     ''' </summary>
-    Dim BMS2BatteryPercentage As Short = 0
-    Dim SheaveLoad As Integer = 0
-    Dim SheaveDistance As Decimal = 0
-    Dim SheaveSpeed As Decimal = 0
+    Friend BMS2BatteryPercentage As Short = 0
+    Friend SheaveLoad As Integer = 0
+    Friend SheaveDistance As Decimal = 0
+    Friend SheaveSpeed As Decimal = 0
     Dim SignalQualityIndicator As Double = 0
-    Dim ApprovedSignalQualityIndicator As Double = 0
-    Dim OrcaStrokeDistance As Decimal = 0
-    Dim OrcaStrokeSpeed As Double = 0
+    Friend ApprovedSignalQualityIndicator As Double = 0
+    Friend OrcaStrokeDistance As Decimal = 0
+    Friend OrcaStrokeSpeed As Double = 0
     Dim mAInputDevice As New mAInputDevice
     Dim OrcaSartStop As New List(Of String)
     Dim DBUsed As Boolean = False
@@ -292,8 +292,8 @@ Partial Class Mainform
     Dim active_gateway As String = ""
     Dim cpt_rec_ctr As Boolean = True
     Dim keeplistening As Boolean = True
-    Dim lost_connection As Boolean = False
-    Dim quick_detect As Boolean = False
+    Friend lost_connection As Boolean = False
+    Friend quick_detect As Boolean = False
     Dim nomessage_connection As New Stopwatch
     Dim keepreconnect As Boolean = False
     Dim isClosing As Boolean = False
@@ -309,13 +309,13 @@ Partial Class Mainform
     ''' A Windows Forms timer ticks on the UI thread, and only after Start is called or Enabled is
     ''' set. Interval is in milliseconds, so this one ticks about twice a second.
     ''' </summary>
-    Dim RefreshTimer_SignalQuality As New System.Windows.Forms.Timer() With {.Interval = 500}
+    Private WithEvents RefreshTimer_SignalQuality As New System.Windows.Forms.Timer() With {.Interval = 500}
     Dim scanning_timeout_watch As New Stopwatch
     ''' <summary>
     ''' At a 100 ms interval this ticks at most ten times a second. Ticks arrive through the message
     ''' loop, so they run late while the UI thread is busy.
     ''' </summary>
-    Dim RefreshTimer_scan As New System.Windows.Forms.Timer() With {.Interval = 100}
+    Private WithEvents RefreshTimer_scan As New System.Windows.Forms.Timer() With {.Interval = 100}
     Dim cone_found As Boolean = False
     Dim syningList As New List(Of Boolean)
     Dim syn_timeout As Integer = 0
@@ -331,30 +331,30 @@ Partial Class Mainform
     ''' <summary>
     ''' 94 ms, the same interval as RefreshTimer_update_new.
     ''' </summary>
-    Dim RefreshTimer_send_new As New System.Windows.Forms.Timer() With {.Interval = 94}
-    Dim active_cone_no_show As Boolean = False
-    Dim active_jb_no_show As Boolean = False
-    Dim active_sheave_no_show As Boolean = False
-    Dim active_latch_no_show As Boolean = False
-    Dim active_bms_no_show As Boolean = False
-    Dim active_bms2_no_show As Boolean = False
+    Private WithEvents RefreshTimer_send_new As New System.Windows.Forms.Timer() With {.Interval = 94}
+    Friend active_cone_no_show As Boolean = False
+    Friend active_jb_no_show As Boolean = False
+    Friend active_sheave_no_show As Boolean = False
+    Friend active_latch_no_show As Boolean = False
+    Friend active_bms_no_show As Boolean = False
+    Friend active_bms2_no_show As Boolean = False
     Dim ss_started As Boolean = False
-    Dim active_cone_type As String = ""
-    Dim active_JB_type As String = ""
-    Dim active_sheave_type As String = ""
-    Dim active_latch_type As String = ""
-    Dim active_bms_type As String = ""
-    Dim active_bms2_type As String = ""
-    Dim RefreshTimer_update_new As New System.Windows.Forms.Timer() With {.Interval = 94}
+    Friend active_cone_type As String = ""
+    Friend active_JB_type As String = ""
+    Friend active_sheave_type As String = ""
+    Friend active_latch_type As String = ""
+    Friend active_bms_type As String = ""
+    Friend active_bms2_type As String = ""
+    Private WithEvents RefreshTimer_update_new As New System.Windows.Forms.Timer() With {.Interval = 94}
     Dim gps_update As Boolean = False
     Dim makingdepth As Boolean = False
     Dim last_makingdepth As Boolean = False
-    Dim error_code_lost_cone As Boolean = False
-    Dim error_code_lost_ec As Boolean = False
-    Dim error_code_lost_sheave As Boolean = False
-    Dim error_code_lost_latch As Boolean = False
-    Dim error_code_lost_bms As Boolean = False
-    Dim error_code_lost_bms2 As Boolean = False
+    Friend error_code_lost_cone As Boolean = False
+    Friend error_code_lost_ec As Boolean = False
+    Friend error_code_lost_sheave As Boolean = False
+    Friend error_code_lost_latch As Boolean = False
+    Friend error_code_lost_bms As Boolean = False
+    Friend error_code_lost_bms2 As Boolean = False
     Dim active_ec As String = ""
     Dim active_sheave As String = ""
     Dim active_latch As String = ""
@@ -418,7 +418,7 @@ Partial Class Mainform
     ''' <summary>
     ''' Ticks once a second when enabled.
     ''' </summary>
-    Dim RefreshTimer_gateway As New System.Windows.Forms.Timer() With {.Interval = 1000}
+    Private WithEvents RefreshTimer_gateway As New System.Windows.Forms.Timer() With {.Interval = 1000}
     Dim gateway_is_stopped As Boolean = False
     Dim gateway_is_started As Boolean = False
     Dim tweeter_is_found As Boolean = False
@@ -457,10 +457,10 @@ Partial Class Mainform
     Dim data_16_list As New List(Of Label)
     Dim data_all_list As New List(Of List(Of Label))
     Dim display_all_list As New List(Of List(Of Label))
-    Dim ld_list As New List(Of Label)
+    Friend ld_list As New List(Of Label)
     Dim FunctionTypeList As New List(Of String)
     Dim batter_perc_l As New List(Of Label)
-    Dim cb_all_new As New List(Of CheckBox)
+    Friend cb_all_new As New List(Of CheckBox)
     Dim prog_list As New List(Of ProgressBar)
     Dim tbl_list As New List(Of TableLayoutPanel)
     ''' <summary>

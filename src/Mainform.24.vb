@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.IO
 Imports System.IO.Ports
-Imports GarvenoMemo
+Imports GeomilMemo
 
 Partial Class Mainform
     Inherits System.Windows.Forms.Form

@@ -10,11 +10,6 @@ Partial Friend Class Mainform
     ''' upper-cased.
     ''' </summary>
     Dim Wireline_cone As String
-    ''' <summary>
-    ''' Root registry path under HKEY_CURRENT_USER for shared settings. Per-model pulse settings use
-    ''' this same text followed by a separator and the model name.
-    ''' </summary>
-    Friend Const RegSubKey As String = "SOFTWARE\\Geomil Equipment\\BRIRIRO-Connect"
 
     ''' <summary>
     ''' Line-driven state machine over a lower-cased calibration text. calmode moves 0 to 1 to 2 to

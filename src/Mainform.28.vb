@@ -574,7 +574,7 @@ Partial Class Mainform
     ''' </summary>
     Private Function StringDateToDateTime(ByVal InpoutString As String) As Date
         Dim FixedDate As String
-        For datestring = 1 To InpoutString.Split(":").Count - 1
+        For datestring As Integer = 1 To InpoutString.Split(":").Count - 1
             If datestring = 1 Then
                 FixedDate = FixedDate & InpoutString.Split(":")(datestring)
             Else

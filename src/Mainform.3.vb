@@ -7,18 +7,13 @@ Imports System.Net.Sockets
 Imports System.IO.Ports
 Imports System.Transactions
 Imports System.Data.SqlClient
-Imports BRIRIROMemo
+Imports GeomilMemo
 Imports System.Diagnostics
 Imports System.Management
 
 Partial Class Mainform
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Path relative to HKEY_CURRENT_USER; Mainform_Load opens it writable so the GSNTimeout value
-    ''' can be stored when absent.
-    ''' </summary>
-    Friend Const RegSubKey As String = "SOFTWARE\\Garveno Equipment\\BRIRIRO-Connect"
     ''' <summary>
     ''' Created in Mainform_Load to run Rec_bririro, but not started there.
     ''' </summary>

@@ -4,7 +4,7 @@ Imports System.Threading
 Imports System.Text
 Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Formatters.Binary
-Imports GarvenoMemo
+Imports GeomilMemo
 Partial Class Mainform
     Inherits System.Windows.Forms.Form
 

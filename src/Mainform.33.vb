@@ -29,6 +29,12 @@ Partial Friend Class Mainform
     Dim h_second_int As Integer
     Dim tsp_orca As Double
     Dim tsp_sheave As Double
+    Dim tsp_cone As Double
+    Dim tsp_adbox As Double
+    Dim TimeSource As Double
+    Dim IgnoreBadCal As Boolean = False
+    Dim UXOAxZero, UXOAyZero, UXOAzZero As Double
+    Dim UXOIx, UXOIy, UXOItot As Double
 
     Dim v_ms As Double
 

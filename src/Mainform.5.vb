@@ -8,7 +8,7 @@ Imports System.Text
 Imports Msc = Microsoft.Win32
 Imports System.Runtime.Serialization.Formatters
 Imports System.Runtime.Serialization                                                        'Used for binary serialization
-Imports GarvenoMemo
+Imports GeomilMemo
 
 Partial Class Mainform
     Inherits System.Windows.Forms.Form

@@ -1,0 +1,75 @@
+' Test helpers: start the gateway stand-in and the program once for the whole run, pump the
+' program's message loop, and answer its message boxes as a user would.
+Imports System.IO
+Imports System.Threading
+Imports Microsoft.Win32
+
+<SetUpFixture>
+Public Class Run
+    Public Shared Gateway As GatewayServer
+    ''' <summary>The loopback address the stand-in listens on; GATEWAY_IP lets runs share a machine.</summary>
+    Public Shared ReadOnly Ip As String = If(Environment.GetEnvironmentVariable("GATEWAY_IP"), "127.0.0.1")
+    ''' <summary>The checkout's top folder.</summary>
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", ".."))
+    Public Shared ReadOnly Desktop As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "BRIRIRO-700")
+
+    ''' <summary>The program's main window: the default instance that My.Application starts.</summary>
+    Friend Shared ReadOnly Property Main As Mainform
+        Get
+            Return Global.DorraNex.My.MyProject.Forms.Mainform
+        End Get
+    End Property
+
+    <OneTimeSetUp>
+    Public Sub StartProgram()
+        Registry.CurrentUser.CreateSubKey(Mainform.RegSubKey).SetValue("GMEIP", Ip)
+        Gateway = New GatewayServer(Path.Combine(Root, "stubs", "Gateway", "devices.txt")) With {.Address = Ip}
+        Gateway.Start()
+        ' The subnet check asks whether the gateway's power light is green.
+        Ui.Answer("Cancel")
+        Main.Show()
+        Ui.WaitFor(Function() Main.Visible, 10)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub StopProgram()
+        Gateway.Stop()
+    End Sub
+End Class
+
+Public Module Ui
+    Private ReadOnly answers As New Queue(Of String)
+    ''' <summary>Text of every message box shown, in order, with the button pressed after "|".</summary>
+    Public ReadOnly Shown As New List(Of String)
+    Private WithEvents Clicker As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+
+    ''' <summary>Queues the buttons to press on the next message boxes.</summary>
+    Public Sub Answer(ParamArray buttons() As String)
+        For Each b In buttons
+            answers.Enqueue(b)
+        Next
+    End Sub
+
+    ''' <summary>Pumps the message loop until the condition holds or the time is up.</summary>
+    Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 20) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        Do Until condition()
+            If sw.Elapsed.TotalSeconds > seconds Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>Presses the queued button on an open message box; an unexpected one gets its last button.</summary>
+    Private Sub Clicker_Tick(sender As Object, e As EventArgs) Handles Clicker.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name <> "MessageBoxForm" Then Continue For
+            Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+            Dim buttons = f.Controls.OfType(Of Button).ToList
+            Dim wanted = If(answers.Count > 0, answers.Dequeue, buttons.Last.Text.Replace("&", ""))
+            Shown.Add(text & "|" & wanted)
+            buttons.First(Function(b) b.Text.Replace("&", "") = wanted).PerformClick()
+        Next
+    End Sub
+End Module
