@@ -61,6 +61,14 @@ Public Module Ui
         Return True
     End Function
 
+    ''' <summary>Presses Scan as a user does and waits until the program reports the scan's end.</summary>
+    Public Function Scan(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60) As Boolean
+        Run.Main.TabControl1.SelectedIndex = 0
+        Dim before = Run.Main.TxtBoxStatusLog.TextLength
+        Run.Main.BtnScan.PerformClick()
+        Return WaitFor(Function() Run.Main.TxtBoxStatusLog.Text.Substring(before).Contains(until), seconds)
+    End Function
+
     ''' <summary>Presses the queued button on an open message box; an unexpected one gets its last button.</summary>
     Private Sub Clicker_Tick(sender As Object, e As EventArgs) Handles Clicker.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
