@@ -295,16 +295,15 @@ Partial Friend Class Mainform
         Dim DigiID As Integer
         Dim sFullSQLLine As String = "SELECT ID FROM dbo.Devices WHERE PrintAddress = @PrintAddress"
 
-        Dim MyConnection As New System.Data.SqlClient.SqlConnection(SQLFileConnectionString)
-        MyConnection.Open()
-
-        Dim MyCommand As New SqlCommand(sFullSQLLine, MyConnection)
-        MyCommand.Parameters.AddWithValue("@PrintAddress", DigiRecorderID.Text)
-        Dim MyDataReader As System.Data.SqlClient.SqlDataReader
-        MyDataReader = MyCommand.ExecuteReader()
-
         Try
             If DBUsed = True Then
+                Dim MyConnection As New System.Data.SqlClient.SqlConnection(SQLFileConnectionString)
+                MyConnection.Open()
+
+                Dim MyCommand As New SqlCommand(sFullSQLLine, MyConnection)
+                MyCommand.Parameters.AddWithValue("@PrintAddress", DigiRecorderID.Text)
+                Dim MyDataReader As System.Data.SqlClient.SqlDataReader
+                MyDataReader = MyCommand.ExecuteReader()
                 ' An address with no Devices row leaves DigiID, and below it ConeID, at 0, and "0"
                 ' is then written to the record.
                 Do While MyDataReader.Read()
