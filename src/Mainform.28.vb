@@ -144,9 +144,9 @@ Partial Class Mainform
                                     ' Analogue path: raw × 10000 / 2^23 − 10000, then × 3.
                                     ' Example: 0x00800000 gives 0, and 0x01000000 gives 10000 × 3
                                     ' = 30000.
-                                    channel1 = Format((((Convert.ToInt32(outstr_temp.Substring(16, 8), 16) * 10000 / (2 ^ 23)) - 10000) * 3), "0")
-                                    channel2 = Format((((Convert.ToInt32(outstr_temp.Substring(24, 8), 16) * 10000 / (2 ^ 23)) - 10000) * 3), "0")
-                                    channel3 = Format((((Convert.ToInt32(outstr_temp.Substring(32, 8), 16) * 10000 / (2 ^ 23)) - 10000) * 3), "0")
+                                    channel1 = Format((((Convert.ToInt32(outstr_temp.Substring(16, 8), 16) * 10000.0 / (2 ^ 23)) - 10000) * 3), "0")
+                                    channel2 = Format((((Convert.ToInt32(outstr_temp.Substring(24, 8), 16) * 10000.0 / (2 ^ 23)) - 10000) * 3), "0")
+                                    channel3 = Format((((Convert.ToInt32(outstr_temp.Substring(32, 8), 16) * 10000.0 / (2 ^ 23)) - 10000) * 3), "0")
 
                                 End If
                                 ' Channels 4 and 5 are 16-bit signed fields at offsets 48 and 44,
