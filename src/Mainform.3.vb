@@ -272,6 +272,9 @@ Partial Class Mainform
                 ChcBoxCPTestAlarm.Checked = False
             End If
 
+            ' Under Mono, closing another handle of this key (the handlers of the boxes set above do) closes this one too.
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
+
             ' A missing value takes a separate path that creates a key named GSNTimeout directly
             ' under HKEY_CURRENT_USER and writes the GSNTimeout field into the application key; an
             ' existing value is shown as stored.
@@ -374,6 +377,7 @@ Partial Class Mainform
                 ChcBoxOrca.Checked = False
             End If
 
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If regkey.GetValue("MemoMode") = "True" Then
                 ChcBoxMemo.Checked = True
             Else
