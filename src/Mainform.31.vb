@@ -146,6 +146,8 @@ Partial Class Mainform
             Dim CompleteTestTelemetryStop As UInt32 = sender.tag.ConeLatestTestStop
             function_code = 1016
             MemoDevices.Current = MemoDevices.ActiveJunctionBox
+            ' Records of an earlier "Get memo data" download would otherwise be saved with this test.
+            MemoRecordStorage.Clear()
             MemoRecordStorage.AddNumberOfRecordsToDownload((CompleteTestStepStop - CompleteTestStepStart) + CompleteTestTelemetryStop - CompleteTestTelemetryStart)
             MemoRecordStorage.NumberOfRecordsDownloaded = 0
             MemoRecordStorage.StartDateTime = sender.tag.StartDateTime
