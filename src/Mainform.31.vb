@@ -117,8 +117,8 @@ Partial Class Mainform
             tbl_list(index).SuspendLayout()
 
             MemoDataTable.RowStyles.Add(New RowStyle(SizeType.Absolute, 35))
-            MemoDataTable.Controls.Add(New Label With {.Text = Sensor, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 0, index + 1)
-            MemoDataTable.Controls.Add(New Label With {.Text = SerialNumberList.Last, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 1, index + 1)
+            MemoDataTable.Controls.Add(New Label With {.Text = Sensor, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 0, DataSizeList.Count)
+            MemoDataTable.Controls.Add(New Label With {.Text = SerialNumberList.Last, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 1, DataSizeList.Count)
             MemoDataTable.Controls.Add(DataSizeList.Last, 2, DataSizeList.Count) 'column and row
             MemoDataTable.Controls.Add(GetDataList.Last, 3, GetDataList.Count) 'column and row
             MemoDataTable.Controls.Add(EraseFlashList.Last, 4, EraseFlashList.Count) 'column and row
