@@ -9,8 +9,9 @@ Imports GeomilMemo
 <TestFixture>
 Public Class MemoTests
     Private Const Cone = "A1B60101", Box = "A1B60201", Sheave = "A1B60301"
-    ' The program keeps MemoDataFile.dat in its working folder; the save dialogs get paths in it.
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "memo-" & Guid.NewGuid.ToString("N"))
+    ' The program keeps MemoDataFile.dat in its working folder, here one beside its data folders; the save dialogs
+    ' get paths in it too.
+    Private ReadOnly Folder As String = Path.Combine(Run.Desktop, "Memo data")
     Private workingFolder As String
     Private sheaveAt As Integer
     ' The test the CPTest markers recorded: the start and stop labels of its row on the Memo data tab.
@@ -48,7 +49,6 @@ Public Class MemoTests
         Run.Gateway.Devices.Remove(s)
         Run.Gateway.Devices.Insert(sheaveAt, s)
         Environment.CurrentDirectory = workingFolder
-        Directory.Delete(Folder, True)
     End Sub
 
     ''' <summary>Closes the window (Yes to the question) and starts the program again.</summary>
