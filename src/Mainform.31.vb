@@ -117,8 +117,8 @@ Partial Class Mainform
             tbl_list(index).SuspendLayout()
 
             MemoDataTable.RowStyles.Add(New RowStyle(SizeType.Absolute, 35))
-            MemoDataTable.Controls.Add(New Label With {.Text = Sensor, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 0, index + 1)
-            MemoDataTable.Controls.Add(New Label With {.Text = SerialNumberList.Last, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 1, index + 1)
+            MemoDataTable.Controls.Add(New Label With {.Text = Sensor, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 0, DataSizeList.Count)
+            MemoDataTable.Controls.Add(New Label With {.Text = SerialNumberList.Last, .AutoSize = True, .FlatStyle = FlatStyle.Flat}, 1, DataSizeList.Count)
             MemoDataTable.Controls.Add(DataSizeList.Last, 2, DataSizeList.Count) 'column and row
             MemoDataTable.Controls.Add(GetDataList.Last, 3, GetDataList.Count) 'column and row
             MemoDataTable.Controls.Add(EraseFlashList.Last, 4, EraseFlashList.Count) 'column and row
@@ -146,6 +146,8 @@ Partial Class Mainform
             Dim CompleteTestTelemetryStop As UInt32 = sender.tag.ConeLatestTestStop
             function_code = 1016
             MemoDevices.Current = MemoDevices.ActiveJunctionBox
+            ' Records of an earlier "Get memo data" download would otherwise be saved with this test.
+            MemoRecordStorage.Clear()
             MemoRecordStorage.AddNumberOfRecordsToDownload((CompleteTestStepStop - CompleteTestStepStart) + CompleteTestTelemetryStop - CompleteTestTelemetryStart)
             MemoRecordStorage.NumberOfRecordsDownloaded = 0
             MemoRecordStorage.StartDateTime = sender.tag.StartDateTime
