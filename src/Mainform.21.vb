@@ -24,8 +24,9 @@ Partial Friend Class Mainform
 
     ''' <summary>
     ''' Asks for confirmation, then takes the pid string of every device whose checkbox name
-    ''' contains "sheave". Characters 24–31 are parsed as hex and 625119 is subtracted. Example:
-    ''' "000A0000" gives 655360 - 625119 = 30241. If several sheave devices match, the last one
+    ''' contains "sheave". Characters 24–31 are parsed as hex and 6251190 (4 mA through the 93.15 Ω
+    ''' input: 0.004 × 93.15 × 2^24) is subtracted, so the load reads 0 at that moment. Example:
+    ''' "00A00000" gives 10485760 - 6251190 = 4234570. If several sheave devices match, the last one
     ''' wins.
     ''' </summary>
     Friend Sub ZeroSheaveLoad()
@@ -37,7 +38,7 @@ Partial Friend Class Mainform
                 ' written to the console only, and devices after it are not processed.
                 For i = 0 To NumberOfDevicesFound - 1
                     If cb_all_new.Item(i).Name.ToLower.Contains("sheave") Then
-                        SheaveLoadZeroValue = Convert.ToInt32(pidList_String.Item(i).Substring(24, 8), 16) - 625119
+                        SheaveLoadZeroValue = Convert.ToInt32(pidList_String.Item(i).Substring(24, 8), 16) - 6251190
                         WriteLog("Sheave load zero: " & SheaveLoadZeroValue.ToString & Space(10) & DateTime.Now.ToString("H:mm") & Environment.NewLine)
                     End If
                 Next
