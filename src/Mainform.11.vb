@@ -642,7 +642,7 @@ Partial Class Mainform
     Private Sub RefreshTimer_send_new_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer_send_new.Tick
         ' The request has nine pipe-separated fields and ends with a newline. Each Boolean is
         ' written as "True" or "False".
-        Dim byData As Byte() = System.Text.Encoding.Default.GetBytes("cpt_get_new|" + proxi_on_off.ToString + "|" + makingdepth.ToString + "|" + error_led.ToString + "|" + wg_on.ToString + "|" + latch_1.ToString + "|" + latch_2.ToString + "|" + unlatched_buzzer.ToString + "|" + check_node.ToString + "|" + total_found_node.ToString + vbNewLine)
+        Dim byData As Byte() = System.Text.Encoding.Default.GetBytes("cpt_get_new|" + proxi_on_off.ToString + "|" + makingdepth.ToString + "|" + error_led.ToString + "|" + wg_on.ToString + "|" + latch_1.ToString + "|" + latch_2.ToString + "|" + buzzer_silent.ToString + "|" + check_node.ToString + "|" + total_found_node.ToString + vbNewLine)
 
         Try
             sck_bririro.Send(byData, 0, byData.Length, SocketFlags.None)
