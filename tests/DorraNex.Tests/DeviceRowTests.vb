@@ -210,11 +210,11 @@ Public Class DeviceRowTests
     Public Sub OrcaStrokeResetStartsTheStrokeAtZero()
         Rows.Measure()
         Dim tool = Run.Gateway.Find(OrcaId)
-        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("ORC.6001", 2)) > 300, 10))
-        Dim before = Val(Rows.Value("ORC.6001", 2))
+        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) > 300, 10))
+        Dim before = Val(Rows.Value("36-75-6001", 2))
         StringAssert.Contains("Orca stroke reset completed", Rows.Press(Run.Main.bt_reset, "Ready for CPTest", "Yes"))
         Assert.Greater(tool.DepthZero, 0)
-        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("ORC.6001", 2)) < before, 10), "pulses counted from the reset")
+        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) < before, 10), "pulses counted from the reset")
     End Sub
 
     <Test, Order(7)>
