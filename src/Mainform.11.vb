@@ -440,6 +440,7 @@ Partial Class Mainform
         bms_dic = New Dictionary(Of Integer, Integer)
         bms2_dic = New Dictionary(Of Integer, Integer)
         extra_zero = 0
+        lc_is_found = False
 
 
         WirelineQcGain.Clear()

@@ -637,7 +637,7 @@ Partial Class Mainform
         End If
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged_1(sender As Object, e As EventArgs)
+    Private Sub CheckBox2_CheckedChanged_1(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         ' Turning the simulation on or off clears all_rec_raw and sets sim_ps to "off". Starting
         ' it also resets sim_pulses to 0.
         sim_ps = "off"

@@ -161,7 +161,7 @@ Partial Class Mainform
                                         ' data_all_list keeps the raw counts, which the
                                         ' channel loop below reads.
                                         If EngineeringRequired Then
-                                            display_all_list(i)(0).Text = ((Val(data_all_list(i)(0).Text) - Val(qc_zero.Text)) * gain_ch(0)) * gain_ch(0).ToString("f2")
+                                            display_all_list(i)(0).Text = (((Val(data_all_list(i)(0).Text) - Val(qc_zero.Text)) * gain_ch(0)) * area_ch(0)).ToString("f2")
                                             Try
                                                 ' Pore channel: (raw − u_zero) × gain_ch(2) × 10 ×
                                                 ' Bar2MPa, with three decimals. With raw 1100,

@@ -111,7 +111,7 @@ Partial Class Mainform
 
     ''' <summary>
     ''' Asks for a login unless the stopwatch shows a recent one. A rejected login clears
-    ''' enable_write_cal and returns before cal_pp_pw_control is reset. An accepted login turns on
+    ''' enable_write_cal and cal_pp_pw_control and returns. An accepted login turns on
     ''' one mode and disables only that mode's Enable button, so the other mode can still be
     ''' enabled. When the dialog is skipped, neither mode flag changes and only cal_pp_pw_control is
     ''' cleared.
@@ -121,6 +121,7 @@ Partial Class Mainform
 
             If LoginForm.ShowDialog <> DialogResult.OK Then
                 enable_write_cal = False
+                cal_pp_pw_control = False
                 Exit Sub
             End If
             If cal_pp_pw_control Then

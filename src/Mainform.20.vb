@@ -2533,6 +2533,7 @@ Partial Class Mainform
 
             AddHandler b_check_cal.Click, AddressOf Validate_form_show
             AddHandler b_check_cal_toggle_.Click, AddressOf Calibratie_pp
+            AddHandler b_check_cal_toggle_.Click, AddressOf Psensor_cal
 
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 110))
             tbl_list(active_pl - 1).Controls.Add(l_sensor_type, 0, 0)

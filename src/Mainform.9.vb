@@ -457,6 +457,10 @@ Partial Class Mainform
                 Populate_table("loadcell", "Load cell", string_array(6).Split("=")(1) & " v" & firmware_pidList(Devicenumber2), DeviceNumber)
                 FunctionTypeList.Add("loadcell")
                 lc_kn = string_array(6).Split("=")(1)
+            ElseIf string_array(4).ToLower.Contains("sv-pressure") Then
+                temp_ee_cbList(Devicenumber2) = input
+                Populate_table("pressure", "Pressure sensor", string_array(6).Split("=")(1) & " v" & firmware_pidList(Devicenumber2), DeviceNumber)
+                FunctionTypeList.Add("pressure")
             ElseIf string_array(4).Contains("Junction") Or string_array(6).Contains("Junction") Then
 
                 Populate_table("junction", "Junction box GSN", string_array(6).Split("=")(1) & " v" & firmware_pidList(Devicenumber2), DeviceNumber)

@@ -56,7 +56,7 @@ Public Module Ui
         Do Until condition()
             If sw.Elapsed.TotalSeconds > seconds Then Return False
             Application.DoEvents()
-            Thread.Sleep(20)
+            Thread.Sleep(1)
         Loop
         Return True
     End Function
