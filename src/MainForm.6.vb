@@ -223,10 +223,11 @@ Partial Class Mainform
                 ' Writes every queued line in order and then removes that same count from the
                 ' front of the list, once a second, until keepdumping is False.
                 If all_rec_raw.Count <> 0 Then
-                    For i = 0 To all_rec_raw.Count - 1
+                    Dim written As Integer = all_rec_raw.Count
+                    For i = 0 To written - 1
                         WriteLog(all_rec_raw.Item(i))
                     Next i
-                    all_rec_raw.RemoveRange(0, all_rec_raw.Count)
+                    all_rec_raw.RemoveRange(0, written)
                 End If
             Catch ex As Exception
                 ' Any exception ends the dump loop for good; it does not start again on its own.

@@ -460,6 +460,9 @@ Partial Class Mainform
             Check_print_type(print_list)
         Else
             If print_list.Count = 1 Then
+                ' The reply to the "ss_new" sent below is not a calibration reply: it is discarded
+                ' (write cal-file mode, where Startup does nothing) or read after Startup.
+                function_code = 203
                 ' Device types are matched by substring of the checkbox name. That is why "bms2"
                 ' is tested before "bms": a "bms2" name also contains "bms" and would otherwise
                 ' take the BMS branch.

@@ -170,6 +170,10 @@ Partial Friend Class Mainform
         d = DateTime.Now
         Dim filelocation As String
         filelocation = Me.TxtBxRawDataLocation.Text
+        ' The timestamp follows "_cal" directly, with no separator. The folder comes from
+        ' TxtBxRawDataLocation.
+        LogFilePrefix_par = filelocation & "\Validation\BRIRIRO-700_cal" & d.ToString("yyyy_MM_dd HH_mm_ss")
+        Me.all_rec_raw.Clear()
 
         ' A freshly created Thread is always Unstarted, so only keepdumping decides whether it
         ' starts. If dumping is already on, the new object replaces the reference unstarted and
@@ -182,10 +186,6 @@ Partial Friend Class Mainform
             Me.keepdumping = True
         End If
 
-        ' The timestamp follows "_cal" directly, with no separator. The folder comes from
-        ' TxtBxRawDataLocation.
-        LogFilePrefix_par = filelocation & "\Validation\BRIRIRO-700_cal" & d.ToString("yyyy_MM_dd HH_mm_ss")
-        Me.all_rec_raw.Clear()
         all_rec_raw.Add("E|Calibrated cone id\" & active_cone_type & Environment.NewLine)
         all_rec_raw.Add("E|P loadcell geobus id\" + sender.Name.Split("|")(1) + Environment.NewLine)
         Dim i As Integer
@@ -286,6 +286,7 @@ Partial Friend Class Mainform
                                 Cal_number.MssgLbl.Text = "Change serienumber"
                                 Cal_number.CheckInput = False
                                 Cal_number.PasswordTextBox.Text = lines(i).Split("=")(1)
+                                overwritten_sn = ""
                                 Cal_number.ShowDialog()
                                 If overwritten_sn <> "" Then
                                     full_string = full_string & "_" & "SerialNumber=" & overwritten_sn
@@ -540,6 +541,7 @@ Partial Friend Class Mainform
         d = DateTime.Now
         Dim filelocation As String
         filelocation = Me.TxtBxRawDataLocation.Text
+        LogFilePrefix_par = filelocation & "\Validation\BRIRIRO-700_log" & d.ToString("yyyy_MM_dd HH_mm_ss")
 
         Me.dump_file_thread = New Thread(AddressOf Me.Dump_file)
         If Me.dump_file_thread.ThreadState = ThreadState.Unstarted And Me.keepdumping = False Then
@@ -549,7 +551,6 @@ Partial Friend Class Mainform
             Me.keepdumping = True
         End If
 
-        LogFilePrefix_par = filelocation & "\Validation\BRIRIRO-700_log" & d.ToString("yyyy_MM_dd HH_mm_ss")
         ' The dump thread has already been started by this point. A load-cell failure only logs
         ' "not supported" and returns, without showing the form.
         Try

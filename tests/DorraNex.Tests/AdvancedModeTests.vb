@@ -5,7 +5,7 @@ Imports System.Reflection
 
 ''' <summary>Begins behind the USB-key check, answers the program's own dialogs as a user would, finds table cells.</summary>
 Friend Module Advanced
-    ''' <summary>What to type into the next LoginForm, Cal_number and file dialog (Nothing: leave it).</summary>
+    ''' <summary>What to type into the next LoginForm, Cal_number ("": Cancel) and file dialog (Nothing: leave it).</summary>
     Friend Password, SerialNumber, FileName As String
     Private WithEvents Typist As New Timer With {.Interval = 100, .Enabled = True}
 
@@ -28,9 +28,9 @@ Friend Module Advanced
     ''' <summary>Presses a button on the Advanced tab; with expect, waits until the status log grows by that line.</summary>
     Function Press(b As Button, Optional expect As String = Nothing) As Boolean
         Run.Main.TabControl1.SelectedTab = Run.Main.TabAdvanced
-        Dim before = Run.Main.TxtBoxStatusLog.TextLength
+        Dim before = Ui.StatusLines.Count
         b.PerformClick()
-        Return expect Is Nothing OrElse Ui.WaitFor(Function() Run.Main.TxtBoxStatusLog.Text.Substring(before).Contains(expect), 5)
+        Return expect Is Nothing OrElse Ui.WaitFor(Function() Ui.StatusLines.Skip(before).Any(Function(l) l.Contains(expect)), 5)
     End Function
 
     ''' <summary>Stops communication with the Stop button, as the Enable buttons ask first.</summary>
@@ -39,8 +39,9 @@ Friend Module Advanced
         If Run.Main.BtnStop.Enabled Then Run.Main.BtnStop.PerformClick()
     End Sub
 
-    ''' <summary>Scans a bus of the given devices (none: the devices file's bus) and waits for the status line.</summary>
+    ''' <summary>Stops, scans a bus of the given devices (none: the devices file's bus), waits for the status line.</summary>
     Function ScanBus(until As String, ParamArray devices() As BusDevice) As Boolean
+        StopCommunication()
         Run.Gateway.Devices.Clear()
         Run.Gateway.Devices.AddRange(If(devices.Length > 0, devices, New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices.ToArray))
         Return Ui.Scan(until)
@@ -66,9 +67,14 @@ Friend Module Advanced
                 l.OK.PerformClick()
             ElseIf TypeOf f Is Cal_number AndAlso f.Visible AndAlso SerialNumber IsNot Nothing Then
                 Dim c = DirectCast(f, Cal_number)
-                c.PasswordTextBox.Text = SerialNumber
+                Dim typed = SerialNumber
                 SerialNumber = Nothing
-                c.OK.PerformClick()
+                If typed = "" Then
+                    c.Cancel.PerformClick()
+                Else
+                    c.PasswordTextBox.Text = typed
+                    c.OK.PerformClick()
+                End If
             End If
         Next
         ' Mono's file dialog: type the name into its file name box and press its Open button.
@@ -117,12 +123,14 @@ Public Class AdvancedModeTests
 
     <Test, Order(2)>
     Public Sub EnableAsksToStopCommunicationFirst()
+        Dim asked = Function() Ui.Shown.FindAll(Function(m) m.StartsWith("Stop communication first")).Count
+        Dim before = asked()
         Advanced.Password = RightPassword
         Advanced.Press(Run.Main.BtnEnableEEPROM)
         Advanced.Press(Run.Main.Enable_cal)
         Assert.AreEqual(RightPassword, Advanced.Password, "no password dialog while measuring")
         Advanced.Password = Nothing
-        Assert.AreEqual(2, Ui.Shown.FindAll(Function(m) m.StartsWith("Stop communication first")).Count)
+        Assert.AreEqual(before + 2, asked())
     End Sub
 
     <Test, Order(3)>
@@ -163,7 +171,7 @@ Public Class AdvancedModeTests
         Advanced.Press(Run.Main.BtnEnableEEPROM)
         Assert.IsNull(Advanced.Password, "the password dialog was shown")
         Assert.IsTrue(Run.Main.BtnEnableEEPROM.Enabled)
-        Assert.IsFalse(Run.Main.TxtBoxStatusLog.Text.Contains("Write cal-file mode is enabled"))
+        Assert.IsFalse(Ui.StatusLines.Last.Contains("Write cal-file mode is enabled"))
         Advanced.Password = RightPassword
         Assert.IsTrue(Advanced.Press(Run.Main.BtnEnableEEPROM, "Write cal-file mode is enabled"))
         Assert.IsFalse(Run.Main.BtnEnableEEPROM.Enabled)

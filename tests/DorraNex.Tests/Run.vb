@@ -27,6 +27,7 @@ Public Class Run
         Gateway.Start()
         ' The subnet check asks whether the gateway's power light is green.
         Ui.Answer("Cancel")
+        Ui.Watch(Main.TxtBoxStatusLog)
         Main.Show()
         Ui.WaitFor(Function() Main.Visible, 10)
     End Sub
@@ -64,10 +65,23 @@ Public Module Ui
     ''' <summary>Presses Scan as a user does and waits until the program reports the scan's end.</summary>
     Public Function Scan(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60) As Boolean
         Run.Main.TabControl1.SelectedIndex = 0
-        Dim before = Run.Main.TxtBoxStatusLog.TextLength
+        Dim before = StatusLines.Count
         Run.Main.BtnScan.PerformClick()
-        Return WaitFor(Function() Run.Main.TxtBoxStatusLog.Text.Substring(before).Contains(until), seconds)
+        Return WaitFor(Function() StatusLines.Skip(before).Any(Function(l) l.Contains(until)), seconds)
     End Function
+
+    ''' <summary>Every line added to the program's status log since the start (the log box keeps only its last 100).</summary>
+    Public ReadOnly StatusLines As New List(Of String)
+
+    ''' <summary>Keeps each line the status log gets; when the log trims itself, TextChanged comes twice for one line.</summary>
+    Public Sub Watch(log As TextBoxBase)
+        Dim seen = log.Text
+        AddHandler log.TextChanged, Sub()
+                                        If log.Text = seen Then Return
+                                        seen = log.Text
+                                        StatusLines.Add(log.Lines.LastOrDefault(Function(l) l.Trim <> ""))
+                                    End Sub
+    End Sub
 
     ''' <summary>Presses the queued button on an open message box; an unexpected one gets its last button.</summary>
     Private Sub Clicker_Tick(sender As Object, e As EventArgs) Handles Clicker.Tick
