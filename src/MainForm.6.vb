@@ -230,9 +230,8 @@ Partial Class Mainform
                     all_rec_raw.RemoveRange(0, written)
                 End If
             Catch ex As Exception
-                ' Any exception ends the dump loop for good; it does not start again on its own.
+                ' The list cleared by another thread meanwhile only ends this pass.
                 Console.WriteLine(ex.Message & ", in Dump_file()")
-                Exit Do
             End Try
             System.Threading.Thread.Sleep(1000)
         Loop While keepdumping

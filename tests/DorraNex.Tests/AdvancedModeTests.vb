@@ -18,8 +18,11 @@ Friend Module Advanced
         Run.Main.TabControl1.SelectedTab = Run.Main.TabAdvanced
     End Sub
 
-    ''' <summary>Leaves the program as a machine without the key has it.</summary>
+    ''' <summary>Stops, puts back the devices file's bus and leaves the program as a machine without the key has it.</summary>
     Sub Close()
+        StopCommunication()
+        Run.Gateway.Devices.Clear()
+        Run.Gateway.Devices.AddRange(New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices)
         Mainform.AdvancedMode = False
         Run.Main.TabControl1.TabPages.Remove(Run.Main.TabAdvanced)
         Run.Main.TabControl1.SelectedIndex = 0
@@ -33,17 +36,33 @@ Friend Module Advanced
         Return expect Is Nothing OrElse Ui.WaitFor(Function() Ui.StatusLines.Skip(before).Any(Function(l) l.Contains(expect)), 5)
     End Function
 
-    ''' <summary>Stops communication with the Stop button, as the Enable buttons ask first.</summary>
+    ''' <summary>Stops communication with the Stop button, as the Enable buttons ask first, and lets the program read
+    ''' what the gateway sent before the stop (a scan pressed at once would take those lines for its replies).</summary>
     Sub StopCommunication()
         Run.Main.TabControl1.SelectedIndex = 0
         If Run.Main.BtnStop.Enabled Then Run.Main.BtnStop.PerformClick()
+        Dim quiet = Stopwatch.StartNew()
+        Ui.WaitFor(Function()
+                       If Unread() > 0 Then quiet.Restart()
+                       Return quiet.ElapsedMilliseconds > 300
+                   End Function, 5)
     End Sub
 
-    ''' <summary>Stops, scans a bus of the given devices (none: the devices file's bus), waits for the status line.</summary>
+    Private Function Unread() As Integer
+        Try
+            Return Run.Main.sck_bririro.Available
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>Stops, scans (a bus of only the given devices, if any) and waits for the status line.</summary>
     Function ScanBus(until As String, ParamArray devices() As BusDevice) As Boolean
         StopCommunication()
-        Run.Gateway.Devices.Clear()
-        Run.Gateway.Devices.AddRange(If(devices.Length > 0, devices, New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices.ToArray))
+        If devices.Length > 0 Then
+            Run.Gateway.Devices.Clear()
+            Run.Gateway.Devices.AddRange(devices)
+        End If
         Return Ui.Scan(until)
     End Function
 
@@ -109,10 +128,7 @@ Public Class AdvancedModeTests
 
     <OneTimeTearDown>
     Public Sub LeaveAdvancedMode()
-        Advanced.StopCommunication()
         Run.Main.EngineeringCheck.Checked = False
-        Run.Gateway.Devices.Clear()
-        Run.Gateway.Devices.AddRange(New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices)
         Advanced.Close()
     End Sub
 

@@ -18,9 +18,6 @@ Public Class ValidationTests
             f.Close()
         Next
         If Not Run.Main.Enable_cal.Enabled Then Advanced.Press(Run.Main.Disable_Cal)
-        Advanced.StopCommunication()
-        Run.Gateway.Devices.Clear()
-        Run.Gateway.Devices.AddRange(New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices)
         Advanced.Close()
     End Sub
 
@@ -60,7 +57,6 @@ Public Class ValidationTests
         Advanced.StopCommunication()
         Advanced.Password = AdvancedModeTests.RightPassword
         Assert.IsTrue(Advanced.Press(Run.Main.Enable_cal, "Calibration for 200 bar/kN pressure sensor is enabled"))
-        Advanced.StopCommunication()
         Assert.IsTrue(Advanced.ScanBus("Ready for cone validation", Advanced.Device("psensor", Pressure, "pressure_sensor.cal")))
         Assert.IsTrue(Ui.WaitFor(Function() Advanced.Cell("PS.5101", 2).Text <> "-", 5), "live pressure")
         Dim calibrate = CType(Advanced.Cell("PS.5101", 5), Button)
@@ -110,6 +106,6 @@ Public Class ValidationTests
         Assert.IsTrue(Advanced.ScanBus("Ready for", Advanced.Device("junctionbox", "A1B60201", "junction_box.cal")))
         Dim added = Ui.StatusLines.Skip(before).ToList
         Assert.IsTrue(added.Any(Function(l) l.Contains("Raw data is stored in")), "a raw log")
-        Assert.IsTrue(added.Any(Function(l) l.Contains("Ready for CPTest")) And Not added.Any(Function(l) l.Contains("Ready for cone validation")))
+        Assert.IsTrue(added.Any(Function(l) l.Contains("Ready for CPTest")) And Not added.Any(Function(l) l.Contains("Ready for cone validation")), String.Join(" / ", added))
     End Sub
 End Class

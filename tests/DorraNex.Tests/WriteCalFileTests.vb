@@ -19,9 +19,6 @@ Public Class WriteCalFileTests
     <OneTimeTearDown>
     Public Sub DisableWriteCalMode()
         Advanced.Press(Run.Main.BtnDisableEEPROM)
-        Advanced.StopCommunication()
-        Run.Gateway.Devices.Clear()
-        Run.Gateway.Devices.AddRange(New GatewayServer(Path.Combine(Run.Root, "stubs", "Gateway", "devices.txt")).Devices)
         Advanced.Close()
     End Sub
 
