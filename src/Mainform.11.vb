@@ -775,7 +775,7 @@ Partial Class Mainform
             Else
                 Dim MyReg2 As RegistryKey
                 MyReg2 = Registry.CurrentUser.OpenSubKey(RegSubKey, False)
-                Bririro500.PortName = CStr(MyReg2.GetValue("default_com"))
+                Bririro500.PortName = CStr(MyReg2.GetValue("default_com", Bririro500.PortName))
             End If
             Bririro500.BaudRate = Convert.ToInt32(COMPortBaudrate.Text)
             ' The write timeout is set only here, for a port that was closed. The open-port branch
