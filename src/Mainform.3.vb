@@ -274,13 +274,14 @@ Partial Class Mainform
 
             ' A missing value takes a separate path that creates a key named GSNTimeout directly
             ' under HKEY_CURRENT_USER and writes the GSNTimeout field into the application key; an
-            ' existing value is shown as stored.
+            ' existing value is shown as stored and used as the timeout.
             If regkey.GetValue("GSNTimeout") Is Nothing Then
                 My.Computer.Registry.CurrentUser.CreateSubKey("GSNTimeout")
                 regkey.SetValue("GSNTimeout", GSNTimeout)
                 MskTxtBxTimeout.Text = 2000
             Else
                 MskTxtBxTimeout.Text = regkey.GetValue("GSNTimeout")
+                GSNTimeout = regkey.GetValue("GSNTimeout")
             End If
 
 
