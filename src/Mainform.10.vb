@@ -701,8 +701,7 @@ Partial Class Mainform
             ElseIf cb_all_new(counter).Name.ToLower.Contains("bms") Then
                 Dim temp_check_device As Byte()
 
-                ' active_BMS takes pidList(0), while the message sends print_list(counter).
-                active_BMS = pidList(0)
+                active_BMS = pidList(counter)
                 temp_check_device = Encoding.Default.GetBytes("validate_" + (counter + 1).ToString + "|BMS|" + print_list(counter))
                 sck_bririro.Send(temp_check_device, 0, temp_check_device.Length, SocketFlags.None)
                 active_bms_type = ld_list(counter).Text
