@@ -356,6 +356,7 @@ Partial Class Mainform
 
         If lostsomecone Or lostsomejb Or lostsomesheave Or lostsomelatch Or lostsomebms Or lostsomebms2 Or lostsomegme700 Then
             ToolStripStatusWarningImage.Visible = True
+            ToolStripStatusWarningImage.ToolTipText = error_text
             error_led = True
             lostsomecone = lostsomejb = lostsomesheave = lostsomelatch = lostsomebms = lostsomebms2 = lostsomegme700 = Nothing
         Else
