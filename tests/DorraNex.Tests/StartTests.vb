@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 
 <TestFixture, Order(1)>
 Public Class StartTests
-    Private stored As Dictionary(Of String, Object)
+    Private saved As Dictionary(Of String, Object)
     Private restarted As Mainform
 
     <Test, Order(1)>
@@ -34,7 +34,7 @@ Public Class StartTests
         Directory.CreateDirectory(rawFolder)
         Directory.CreateDirectory(calFolder)
         Dim log As LogWatch = Nothing
-        restarted = Steps.Restart(log, {"default_raw", rawFolder, "default_cal", calFolder, "autoscan", "True"})
+        restarted = Stored(log, "default_raw", rawFolder, "default_cal", calFolder, "autoscan", "True")
 
         Assert.AreEqual(Run.Ip, restarted.TxtBxBRIRIRO700IP.Text)
         Assert.AreEqual(rawFolder, restarted.TxtBxRawDataLocation.Text)
@@ -49,7 +49,7 @@ Public Class StartTests
     <Test, Order(3)>
     Public Sub StoredTimeoutAndOrcaGuiAreUsedAtStart()
         Dim log As LogWatch = Nothing
-        restarted = Steps.Restart(log, {"GSNTimeout", "3500", "orcagui", "True"})
+        restarted = Stored(log, "GSNTimeout", "3500", "orcagui", "True")
         Assert.AreEqual("3500", restarted.MskTxtBxTimeout.Text)
         CollectionAssert.IsSubsetOf({"GEF", "Orca"}, Tabs(restarted))
 
@@ -72,15 +72,23 @@ Public Class StartTests
 
     <SetUp>
     Public Sub SaveRegistry()
-        stored = Steps.SaveRegistry()
+        saved = Steps.SaveRegistry()
     End Sub
 
     <TearDown>
     Public Sub CloseRestarted()
         If restarted IsNot Nothing Then Steps.CloseRestarted(restarted)
         restarted = Nothing
-        Steps.RestoreRegistry(stored)
+        Steps.RestoreRegistry(saved)
     End Sub
+
+    ''' <summary>Restarts with these values stored besides the gateway's address. Under Mono, closing a writable handle on a
+    ''' key makes every other open handle on it read Nothing, so Load reads the stored values only up to the first control
+    ''' whose handler stores a value; a baud rate outside the list (shown as plain text, which the code allows) keeps the
+    ''' baud-rate box, read early, from being that control.</summary>
+    Private Function Stored(ByRef log As LogWatch, ParamArray values As String()) As Mainform
+        Return Steps.Restart(log, {"GMEIP", Run.Ip, "default_com_baudrate", "4800"}.Concat(values).ToArray)
+    End Function
 
     Friend Shared Function Tabs(f As Mainform) As String()
         Return f.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.Trim).ToArray
@@ -120,19 +128,14 @@ Friend Module Steps
     End Sub
 
     ''' <summary>Starts the program's main window once more in this process, as a restart does: its Load reads the registry
-    ''' and settings (the subnet question gets Cancel, as at the first start). The name/value pairs are stored first.
-    ''' Under Mono, closing a writable handle on a key makes every other open handle on it read Nothing, so Load reads the
-    ''' values only up to the first control whose handler stores a value; a stored baud rate outside the list (shown as
-    ''' plain text, which the code allows) keeps the baud-rate box from being that control.</summary>
-    Friend Function Restart(ByRef log As LogWatch, Optional values As String() = Nothing) As Mainform
+    ''' and settings (the subnet question gets Cancel, as at the first start). The name/value pairs are stored first.</summary>
+    Friend Function Restart(ByRef log As LogWatch, values As String()) As Mainform
         Using key = Registry.CurrentUser.CreateSubKey(Mainform.RegSubKey)
-            key.SetValue("GMEIP", Run.Ip)
-            key.SetValue("default_com_baudrate", "4800")
-            For i = 0 To If(values, {}).Length - 1 Step 2
+            For i = 0 To values.Length - 1 Step 2
                 key.SetValue(values(i), values(i + 1))
             Next
         End Using
-        ' A forgotten key closed by the finalizer during Load would end Load's reading as well.
+        ' A forgotten key closed by the finalizer during Load would end Load's reading (see StartTests.Stored).
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Dim f As New Mainform()
@@ -176,9 +179,13 @@ Friend Module Steps
         If Not m.BtnScan.Enabled AndAlso m.BtnStop.Enabled Then m.BtnStop.PerformClick()
     End Sub
 
-    ''' <summary>The device table row whose ID cell starts with the text.</summary>
+    ''' <summary>The device table rows whose ID cell starts with the text.</summary>
+    Friend Function Rows(f As Form, id As String) As List(Of TableLayoutPanel)
+        Return All(f).OfType(Of TableLayoutPanel).Where(Function(t) t.Controls.OfType(Of Label).Any(Function(l) l.Text.StartsWith(id))).ToList
+    End Function
+
     Friend Function Row(f As Form, id As String) As TableLayoutPanel
-        Return All(f).OfType(Of TableLayoutPanel).LastOrDefault(Function(t) t.Controls.OfType(Of Label).Any(Function(l) l.Text.StartsWith(id)))
+        Return Rows(f, id).LastOrDefault
     End Function
 
     ''' <summary>The text under a heading of a device table row.</summary>
