@@ -13,7 +13,8 @@ Public Class SettingsTests
         Dim m = Run.Main
         Dim saved = Steps.SaveRegistry()
         Dim restarted As Mainform = Nothing
-        Dim boxes = {m.auto_check, m.cb_inv, m.ChcKBxWarningStatus, m.ChckBxCommunicationQuality, m.ChcBoxOrca, m.ChcBoxCPTestAlarm, m.ChcBoxMemo}
+        ' (The memo-support box is hidden and disabled in the window: only a stored MemoMode turns memo mode on.)
+        Dim boxes = {m.auto_check, m.cb_inv, m.ChcKBxWarningStatus, m.ChckBxCommunicationQuality, m.ChcBoxOrca, m.ChcBoxCPTestAlarm}
         Dim rawBefore = m.TxtBxRawDataLocation.Text, calBefore = m.TxtBxRawCalibrationLocation.Text
         Directory.CreateDirectory(rawFolder)
         Directory.CreateDirectory(calFolder)
@@ -38,8 +39,7 @@ Public Class SettingsTests
 
             Dim expected As New Dictionary(Of String, String) From {{"GMEIP", "127.0.0.250"}, {"default_com", port},
                 {"default_com_baudrate", "38400"}, {"refreshrate", "5"}, {"default_raw", rawFolder}, {"default_cal", calFolder},
-                {"GSNTimeout", "2500"}, {"autoscan", "True"}, {"invertion", "True"}, {"orcagui", "True"}, {"CPTestAlarm", "True"},
-                {"MemoMode", "True"}}
+                {"GSNTimeout", "2500"}, {"autoscan", "True"}, {"invertion", "True"}, {"orcagui", "True"}, {"CPTestAlarm", "True"}}
             Using key = Registry.CurrentUser.OpenSubKey(Mainform.RegSubKey)
                 For Each v In expected.Where(Function(x) x.Value IsNot Nothing)
                     Assert.AreEqual(v.Value, key.GetValue(v.Key)?.ToString, v.Key)
