@@ -53,17 +53,14 @@ Public Module Ui
     ''' <summary>Pumps the message loop until the condition holds or the time is up.</summary>
     Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 20) As Boolean
         Dim sw = Stopwatch.StartNew()
-        ' A hidden modal window runs a real message loop meanwhile: the program's receive thread hands over each byte by
-        ' Invoke, which polling with sleeps would slow below the gateway's data rate.
-        Using waiter As New Form With {.ShowInTaskbar = False, .FormBorderStyle = FormBorderStyle.None, .Opacity = 0,
-                                      .StartPosition = FormStartPosition.Manual, .Location = New Drawing.Point(-50, -50), .Size = New Drawing.Size(1, 1)}
-            Dim check As New System.Windows.Forms.Timer With {.Interval = 20}
-            AddHandler check.Tick, Sub() If condition() OrElse sw.Elapsed.TotalSeconds > seconds Then waiter.Close()
-            AddHandler waiter.Shown, Sub() check.Start()
-            If Not condition() Then waiter.ShowDialog()
-            check.Dispose()
-        End Using
-        Return condition()
+        Do Until condition()
+            If sw.Elapsed.TotalSeconds > seconds Then Return False
+            Application.DoEvents()
+            ' No real pause: the program's receive thread hands each byte over by Invoke, and pausing here would slow
+            ' that below the gateway's data rate (devices then seem lost).
+            Thread.Sleep(0)
+        Loop
+        Return True
     End Function
 
     ''' <summary>Presses Scan as a user does and waits until the program reports the scan's end.</summary>
