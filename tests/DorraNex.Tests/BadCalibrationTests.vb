@@ -1,0 +1,57 @@
+' Job 7: a device whose calibration lacks its end marker brings the Abort/Retry/Ignore question during the scan: Abort loads
+' a calibration file the user picks, Retry scans again, Ignore keeps the device with the calibration it has.
+Imports System.IO
+
+<TestFixture, Order(6)>
+Public Class BadCalibrationTests
+    Private Const Question As String = "Calibration file error, press abort to select a digit cal-file, retry to scan again or ignore to keep using the calibration file."
+    Private bad As BusDevice
+    Private picked As String
+
+    <OneTimeSetUp>
+    Public Sub AddConeWithoutEndMarker()
+        Dim lines = File.ReadAllLines(Path.Combine(Run.Root, "stubs", "Gateway", "cal", "digital_cone_no_endcal.cal"))
+        bad = New BusDevice With {.Type = "dcone", .Id = "A1B60199", .CalText = String.Join("_", lines)}
+        Run.Gateway.Devices.Add(bad)
+        ' The digit file the user keeps for this cone: its calibration lines after the "0|n/a|n/a" marker.
+        picked = Path.Combine(Run.Desktop, "Calibration files", "Picked", ScanTests.Serial(bad) & "_digit.csv")
+        Directory.CreateDirectory(Path.GetDirectoryName(picked))
+        File.WriteAllLines(picked, lines.Skip(1))
+    End Sub
+
+    <Test, Order(1)>
+    Public Sub AbortLoadsTheCalibrationFileTheUserPicks()
+        Dim shown = Ui.Shown.Count
+        Ui.Answer("Abort")
+        Steps.AnswerFileDialog(picked)
+        Assert.IsTrue(Steps.ScanAgain())
+        CollectionAssert.AreEqual({Question & "|Abort"}, Ui.Shown.Skip(shown))
+        LiveValuesOf(bad)
+        Dim cal = Path.Combine(Run.Desktop, "Calibration files", ScanTests.Serial(bad) & ".cal")
+        StringAssert.Contains("SerialNumber=" & ScanTests.Serial(bad), File.ReadAllText(cal))
+    End Sub
+
+    <Test, Order(2)>
+    Public Sub RetryScansAgainAndIgnoreKeepsTheDevice()
+        Dim shown = Ui.Shown.Count
+        Dim mark = Steps.MainLog.Lines.Count
+        Ui.Answer("Retry", "Ignore")
+        Assert.IsTrue(Steps.ScanAgain())
+        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Ui.Shown.Skip(shown))
+        Assert.AreEqual(2, Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")))
+        LiveValuesOf(bad)
+    End Sub
+
+    Private Shared Sub LiveValuesOf(d As BusDevice)
+        Dim row = Steps.Row(Run.Main, ScanTests.IdText(d))
+        Assert.IsNotNull(row, "no row for " & d.Id)
+        Dim qc = Steps.Cell(row, "qc [Raw]")
+        Assert.IsTrue(Ui.WaitFor(Function() Steps.Cell(row, "qc [Raw]") <> qc, 5), "qc stays " & qc)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RemoveCone()
+        Steps.StopMeasuring()
+        Run.Gateway.Devices.Remove(bad)
+    End Sub
+End Class
