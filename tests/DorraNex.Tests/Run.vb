@@ -77,7 +77,9 @@ Public Module Ui
             If f.GetType.Name <> "MessageBoxForm" Then Continue For
             Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
             Dim buttons = f.Controls.OfType(Of Button).ToList
-            Dim wanted = If(answers.Count > 0, answers.Dequeue, buttons.Last.Text.Replace("&", ""))
+            ' A queued button this box lacks waits for the next box (an unexpected box gets its last button).
+            Dim queued = answers.Count > 0 AndAlso buttons.Any(Function(b) b.Text.Replace("&", "") = answers.Peek)
+            Dim wanted = If(queued, answers.Dequeue, buttons.Last.Text.Replace("&", ""))
             Shown.Add(text & "|" & wanted)
             buttons.First(Function(b) b.Text.Replace("&", "") = wanted).PerformClick()
         Next

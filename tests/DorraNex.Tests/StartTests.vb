@@ -162,14 +162,22 @@ Friend Module Steps
     End Sub
 
     ''' <summary>Presses Scan on the main window and waits for the text in its status log; while it measures, Scan is
-    ''' disabled, so Stop is pressed first, as a user must.</summary>
+    ''' disabled, so Stop is pressed first, as a user must. When the scan took a stray line end for an empty discovery
+    ''' reply ("No GSN sensor is detected": a reply still underway at Stop comes in after the scan request), Scan is
+    ''' pressed once more, as a user would.</summary>
     Friend Function ScanAgain(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60) As Boolean
         Dim m = Run.Main
-        m.TabControl1.SelectedIndex = 0
-        If Not m.BtnScan.Enabled Then m.BtnStop.PerformClick()
-        Dim mark = MainLog.Lines.Count
-        m.BtnScan.PerformClick()
-        Return MainLog.WaitFor(until, seconds, mark)
+        For attempt = 1 To 2
+            m.TabControl1.SelectedIndex = 0
+            If Not m.BtnScan.Enabled Then m.BtnStop.PerformClick()
+            Dim mark = MainLog.Lines.Count
+            m.BtnScan.PerformClick()
+            Ui.WaitFor(Function() MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until) OrElse l.Contains("No GSN sensor is detected")), seconds)
+            If MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until)) Then Return True
+            If Not MainLog.Lines.Skip(mark).Any(Function(l) l.Contains("No GSN sensor is detected")) Then Return False
+            Ui.WaitFor(Function() m.BtnScan.Enabled, 5)
+        Next
+        Return False
     End Function
 
     ''' <summary>Presses Stop on the main window when it measures.</summary>
@@ -210,8 +218,10 @@ Friend Module Steps
             If f.GetType.Name <> "DialogForm" OrElse Not f.Visible Then Continue For
             Dim name = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
             If name IsNot Nothing Then name.Text = pick
+            Dim accept = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "OK")
+            If accept Is Nothing Then Continue For
             Picker.Stop()
-            f.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "OK").PerformClick()
+            accept.PerformClick()
         Next
     End Sub
 End Module
