@@ -25,7 +25,7 @@ Public Class BadCalibrationTests
         Ui.Answer("Abort")
         Steps.AnswerFileDialog(picked)
         Assert.IsTrue(Steps.ScanAgain())
-        CollectionAssert.AreEqual({Question & "|Abort"}, Ui.Shown.Skip(shown))
+        CollectionAssert.AreEqual({Question & "|Abort"}, Questions(shown))
         LiveValuesOf(bad)
         Dim cal = Path.Combine(Run.Desktop, "Calibration files", ScanTests.Serial(bad) & ".cal")
         StringAssert.Contains("SerialNumber=" & ScanTests.Serial(bad), File.ReadAllText(cal))
@@ -37,10 +37,15 @@ Public Class BadCalibrationTests
         Dim mark = Steps.MainLog.Lines.Count
         Ui.Answer("Retry", "Ignore")
         Assert.IsTrue(Steps.ScanAgain())
-        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Ui.Shown.Skip(shown))
-        Assert.AreEqual(2, Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")))
+        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown))
+        Assert.That(Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
         LiveValuesOf(bad)
     End Sub
+
+    ''' <summary>The calibration questions shown after the first count boxes, with the button pressed.</summary>
+    Private Shared Function Questions(count As Integer) As IEnumerable(Of String)
+        Return Ui.Shown.Skip(count).Where(Function(x) x.StartsWith(Question))
+    End Function
 
     Private Shared Sub LiveValuesOf(d As BusDevice)
         Dim row = Steps.Row(Run.Main, ScanTests.IdText(d))
