@@ -24,7 +24,7 @@ Public Class BadCalibrationTests
         Dim shown = Ui.Shown.Count
         Ui.Answer("Abort")
         Steps.AnswerFileDialog(picked)
-        Assert.IsTrue(Steps.ScanAgain())
+        Steps.ScanAgain()
         CollectionAssert.AreEqual({Question & "|Abort"}, Questions(shown))
         LiveValuesOf(bad)
         Dim cal = Path.Combine(Run.Desktop, "Calibration files", ScanTests.Serial(bad) & ".cal")
@@ -36,7 +36,7 @@ Public Class BadCalibrationTests
         Dim shown = Ui.Shown.Count
         Dim mark = Steps.MainLog.Lines.Count
         Ui.Answer("Retry", "Ignore")
-        Assert.IsTrue(Steps.ScanAgain())
+        Steps.ScanAgain()
         CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown))
         Assert.That(Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
         LiveValuesOf(bad)

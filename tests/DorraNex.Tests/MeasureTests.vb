@@ -12,7 +12,7 @@ Public Class MeasureTests
     Public Sub ScanThenStop()
         Run.Main.TabControl1.SelectedTab = Run.Main.TabPage3
         Run.Main.ChckBxCommunicationQuality.Checked = True
-        Assert.IsTrue(Steps.ScanAgain())
+        Steps.ScanAgain()
         Steps.StopMeasuring()
         Dim c = Run.Gateway.Devices.First(Function(d) d.Type.EndsWith("cone"))
         coneId = c.Id

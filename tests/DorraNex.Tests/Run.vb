@@ -33,7 +33,15 @@ Public Class Run
 
     <OneTimeTearDown>
     Public Sub StopProgram()
+        ' Closed as a user closes it, so that its receive thread ends before the gateway goes away.
+        Dim m = Main
+        Ui.Answer("Yes")
+        m.Close()
+        Ui.WaitFor(Function() m.IsDisposed, 10)
         Gateway.Stop()
+        ' The fonts of the device table are finalised now: left to the runtime's exit, libgdiplus may crash freeing them.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 End Class
 

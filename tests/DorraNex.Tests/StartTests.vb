@@ -165,20 +165,21 @@ Friend Module Steps
     ''' disabled, so Stop is pressed first, as a user must. When the scan took a stray line end for an empty discovery
     ''' reply ("No GSN sensor is detected": a reply still underway at Stop comes in after the scan request), Scan is
     ''' pressed once more, as a user would.</summary>
-    Friend Function ScanAgain(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60) As Boolean
+    Friend Sub ScanAgain(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60)
         Dim m = Run.Main
+        Dim first = MainLog.Lines.Count
         For attempt = 1 To 2
             m.TabControl1.SelectedIndex = 0
             If Not m.BtnScan.Enabled Then m.BtnStop.PerformClick()
             Dim mark = MainLog.Lines.Count
             m.BtnScan.PerformClick()
             Ui.WaitFor(Function() MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until) OrElse l.Contains("No GSN sensor is detected")), seconds)
-            If MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until)) Then Return True
-            If Not MainLog.Lines.Skip(mark).Any(Function(l) l.Contains("No GSN sensor is detected")) Then Return False
+            If MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until)) Then Return
+            If Not MainLog.Lines.Skip(mark).Any(Function(l) l.Contains("No GSN sensor is detected")) Then Exit For
             Ui.WaitFor(Function() m.BtnScan.Enabled, 5)
         Next
-        Return False
-    End Function
+        Assert.Fail("No '" & until & "' after Scan:" & vbLf & String.Join(vbLf, MainLog.Lines.Skip(first)))
+    End Sub
 
     ''' <summary>Presses Stop on the main window when it measures.</summary>
     Friend Sub StopMeasuring()
