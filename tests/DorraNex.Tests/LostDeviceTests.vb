@@ -25,7 +25,7 @@ Public Class LostDeviceTests
         Dim mark = Steps.MainLog.Lines.Count
         Run.Gateway.SetSilent(active.Id, True)
         Try
-            Assert.IsTrue(Ui.WaitFor(Function() Warning() IsNot Nothing AndAlso Warning().Label1.Text <> "", 10), "no warning window")
+            Assert.IsTrue(Ui.WaitFor(Function() Warning() IsNot Nothing AndAlso Warning().Label1.Text <> "", 10), "no warning window: " & Since(mark))
             Assert.AreEqual("Active GSN sensor with ID " & ScanTests.IdText(active) & "1.10 is lost!!", Warning().Label1.Text)
             Steps.MainLog.Expect(ScanTests.IdText(active) & "1.10 is lost", 1, mark)
         Finally
@@ -35,6 +35,10 @@ Public Class LostDeviceTests
         Assert.IsTrue(Ui.WaitFor(Function() Warning() Is Nothing, 10), "the warning window stays: " & Shown())
         Steps.MainLog.Expect("Ready for CPTest", 30, mark)
     End Sub
+
+    Private Shared Function Since(mark As Integer) As String
+        Return String.Join(vbLf, Steps.MainLog.Lines.Skip(mark))
+    End Function
 
     Private Shared Function Shown() As String
         Dim w = Warning()
@@ -66,7 +70,7 @@ Public Class LostDeviceTests
         m.TabControl1.SelectedIndex = 0
         Try
             Run.Gateway.SetSilent(active.Id, True)
-            Assert.IsTrue(Ui.WaitFor(Function() m.ToolStripStatusWarningImage.Visible, 10), "no status-bar warning")
+            Assert.IsTrue(Ui.WaitFor(Function() m.ToolStripStatusWarningImage.Visible, 10), "no status-bar warning: " & Since(mark))
             Assert.AreEqual(ScanTests.IdText(active) & "1.10 lost", m.ToolStripStatusWarningImage.ToolTipText)
             Assert.IsNull(Warning())
             Run.Gateway.SetSilent(active.Id, False)

@@ -47,7 +47,7 @@ Public Class ScanTests
         If Run.Main.BtnScan.Enabled Then Steps.ScanAgain()
         Run.Main.TabControl1.SelectedIndex = 0
         Assert.IsFalse(Run.Main.BtnScan.Enabled, "Scan offered while measuring")
-        Run.Main.BtnStop.PerformClick()
+        Steps.StopMeasuring()
         Assert.IsTrue(Run.Main.BtnScan.Enabled)
         Steps.ScanAgain()
         For Each d In Run.Gateway.Devices

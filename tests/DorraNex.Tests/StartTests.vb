@@ -162,30 +162,24 @@ Friend Module Steps
     End Sub
 
     ''' <summary>Presses Scan on the main window and waits for the text in its status log; while it measures, Scan is
-    ''' disabled, so Stop is pressed first, as a user must. When the scan took a stray line end for an empty discovery
-    ''' reply ("No GSN sensor is detected": a reply still underway at Stop comes in after the scan request), Scan is
-    ''' pressed once more, as a user would.</summary>
+    ''' disabled, so Stop is pressed first, as a user must, and Scan a moment later. (Pressed at once, replies still
+    ''' underway at Stop arrive after the scan request, and a stray line end reads as an empty discovery reply: "No GSN
+    ''' sensor is detected".)</summary>
     Friend Sub ScanAgain(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60)
         Dim m = Run.Main
-        Dim first = MainLog.Lines.Count
-        For attempt = 1 To 2
-            m.TabControl1.SelectedIndex = 0
-            If Not m.BtnScan.Enabled Then m.BtnStop.PerformClick()
-            Dim mark = MainLog.Lines.Count
-            m.BtnScan.PerformClick()
-            Ui.WaitFor(Function() MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until) OrElse l.Contains("No GSN sensor is detected")), seconds)
-            If MainLog.Lines.Skip(mark).Any(Function(l) l.Contains(until)) Then Return
-            If Not MainLog.Lines.Skip(mark).Any(Function(l) l.Contains("No GSN sensor is detected")) Then Exit For
-            Ui.WaitFor(Function() m.BtnScan.Enabled, 5)
-        Next
-        Assert.Fail("No '" & until & "' after Scan:" & vbLf & String.Join(vbLf, MainLog.Lines.Skip(first)))
+        StopMeasuring()
+        Dim mark = MainLog.Lines.Count
+        m.BtnScan.PerformClick()
+        MainLog.Expect(until, seconds, mark)
     End Sub
 
-    ''' <summary>Presses Stop on the main window when it measures.</summary>
+    ''' <summary>Presses Stop on the main window when it measures, then waits the moment a user takes before the next step.</summary>
     Friend Sub StopMeasuring()
         Dim m = Run.Main
         m.TabControl1.SelectedIndex = 0
-        If Not m.BtnScan.Enabled AndAlso m.BtnStop.Enabled Then m.BtnStop.PerformClick()
+        If m.BtnScan.Enabled OrElse Not m.BtnStop.Enabled Then Return
+        m.BtnStop.PerformClick()
+        Ui.WaitFor(Function() False, 1)
     End Sub
 
     ''' <summary>The device table rows whose ID cell starts with the text.</summary>
