@@ -34,7 +34,15 @@ Public Class Run
 
     <OneTimeTearDown>
     Public Sub StopProgram()
+        ' Closed as a user closes it, so that its receive thread ends before the gateway goes away.
+        Dim m = Main
+        Ui.Answer("Yes")
+        m.Close()
+        Ui.WaitFor(Function() m.IsDisposed, 10)
         Gateway.Stop()
+        ' The fonts of the device table are finalised now: left to the runtime's exit, libgdiplus may crash freeing them.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 End Class
 
@@ -57,7 +65,9 @@ Public Module Ui
         Do Until condition()
             If sw.Elapsed.TotalSeconds > seconds Then Return False
             Application.DoEvents()
-            Thread.Sleep(1)
+            ' No real pause: the program's receive thread hands each byte over by Invoke, and pausing here would slow
+            ' that below the gateway's data rate (devices then seem lost).
+            Thread.Sleep(0)
         Loop
         Return True
     End Function
@@ -89,7 +99,9 @@ Public Module Ui
             If f.GetType.Name <> "MessageBoxForm" Then Continue For
             Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
             Dim buttons = f.Controls.OfType(Of Button).ToList
-            Dim wanted = If(answers.Count > 0, answers.Dequeue, buttons.Last.Text.Replace("&", ""))
+            ' A queued button this box lacks waits for the next box (an unexpected box gets its last button).
+            Dim queued = answers.Count > 0 AndAlso buttons.Any(Function(b) b.Text.Replace("&", "") = answers.Peek)
+            Dim wanted = If(queued, answers.Dequeue, buttons.Last.Text.Replace("&", ""))
             Shown.Add(text & "|" & wanted)
             buttons.First(Function(b) b.Text.Replace("&", "") = wanted).PerformClick()
         Next
