@@ -31,9 +31,9 @@ Friend Module Advanced
     ''' <summary>Presses a button on the Advanced tab; with expect, waits until the status log grows by that line.</summary>
     Function Press(b As Button, Optional expect As String = Nothing) As Boolean
         Run.Main.TabControl1.SelectedTab = Run.Main.TabAdvanced
-        Dim before = Ui.StatusLines.Count
+        Dim before = Run.Log.Lines.Count
         b.PerformClick()
-        Return expect Is Nothing OrElse Ui.WaitFor(Function() Ui.StatusLines.Skip(before).Any(Function(l) l.Contains(expect)), 5)
+        Return expect Is Nothing OrElse Ui.WaitFor(Function() Run.Log.Lines.Skip(before).Any(Function(l) l.Contains(expect)), 5)
     End Function
 
     ''' <summary>Stops communication with the Stop button, as the Enable buttons ask first, and lets the program read
@@ -187,7 +187,7 @@ Public Class AdvancedModeTests
         Advanced.Press(Run.Main.BtnEnableEEPROM)
         Assert.IsNull(Advanced.Password, "the password dialog was shown")
         Assert.IsTrue(Run.Main.BtnEnableEEPROM.Enabled)
-        Assert.IsFalse(Ui.StatusLines.Last.Contains("Write cal-file mode is enabled"))
+        Assert.IsFalse(Run.Log.Lines.Last.Contains("Write cal-file mode is enabled"))
         Advanced.Password = RightPassword
         Assert.IsTrue(Advanced.Press(Run.Main.BtnEnableEEPROM, "Write cal-file mode is enabled"))
         Assert.IsFalse(Run.Main.BtnEnableEEPROM.Enabled)

@@ -37,7 +37,7 @@ Public Class BadCalibrationTests
         Dim mark = Steps.MainLog.Lines.Count
         Ui.Answer("Retry", "Ignore")
         Steps.ScanAgain()
-        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown))
+        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown), String.Join(vbLf, Steps.MainLog.Lines.Skip(mark)))
         Assert.That(Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
         LiveValuesOf(bad)
     End Sub

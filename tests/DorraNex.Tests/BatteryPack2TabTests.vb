@@ -11,12 +11,12 @@ Public Class BatteryPack2TabTests
     Public Sub ScanWithoutAndWithABatteryPack2()
         tabs = Run.Main.TabControl1.TabPages.Cast(Of TabPage).ToList
         Rows.StopCommunication()
-        Assert.IsTrue(Rows.Scan(), "scan of the devices file's bus (with a BMS)")
+        Assert.IsTrue(Ui.Scan(), "scan of the devices file's bus (with a BMS)")
         shownWithout = Run.Main.TabControl1.TabPages.Contains(Run.Main.TabBMS2)
-        pack = Rows.Device("bms2", Bms2Id, "bms2.cal")
+        pack = Advanced.Device("bms2", Bms2Id, "bms2.cal")
         Run.Gateway.Devices.Add(pack)
         Rows.StopCommunication()
-        Assert.IsTrue(Rows.Scan(), "scan with a BMS2")
+        Assert.IsTrue(Ui.Scan(), "scan with a BMS2")
         shownWith = Run.Main.TabControl1.TabPages.IndexOf(Run.Main.TabBMS2) = Run.Main.TabControl1.TabCount - 2
         Run.Main.TabControl1.SelectedTab = Run.Main.TabBMS2
     End Sub
@@ -43,7 +43,7 @@ Public Class BatteryPack2TabTests
     <Test, Order(2)>
     Public Sub GetAllDataFillsTheTabOnceCommunicationIsStopped()
         Rows.Measure()
-        Assert.IsTrue(Rows.WaitFor(Function() Rows.Value("BP2.8101", 3) <> "-", 10), "measuring")
+        Assert.IsTrue(Ui.WaitFor(Function() Rows.Value("BP2.8101", 3) <> "-", 10), "measuring")
         Run.Main.TabControl1.SelectedTab = Run.Main.TabBMS2
         Dim before = Run.Gateway.Commands.Count
         Ui.Answer("OK")
@@ -52,7 +52,7 @@ Public Class BatteryPack2TabTests
         StopFromTheTab()
         Run.Main.BtnGetAllBMSData.PerformClick()
         With Run.Main
-            Assert.IsTrue(Rows.WaitFor(Function() .TxtHardwareID.Text <> "" And .ChckBxGeobusSupply.Checked, 10), "the last replies")
+            Assert.IsTrue(Ui.WaitFor(Function() .TxtHardwareID.Text <> "" And .ChckBxGeobusSupply.Checked, 10), "the last replies")
             Assert.AreEqual(1, Rows.Sent(before).Where(Function(c) c = "get_rc|" & Bms2Id).Count, "asked once, after stopping")
             Dim charge = CInt(Val(.TxtGetAbsoluteSOC.Text))
             Assert.AreEqual(charge & "%", .TxtGetAbsoluteSOC.Text)
@@ -76,13 +76,13 @@ Public Class BatteryPack2TabTests
             .BtnSetCellResistance.PerformClick()
             .TxtDesginCapacity.Text = "5000"
             .BtnSetDesignCapacity.PerformClick()
-            Assert.IsTrue(Rows.WaitFor(Function() pack.CellResistance = 450 And pack.DesignCapacity = 5000, 10))
+            Assert.IsTrue(Ui.WaitFor(Function() pack.CellResistance = 450 And pack.DesignCapacity = 5000, 10))
             .TxtCellResistance.Text = ""
             .TxtDesginCapacity.Text = ""
             .BtnGetCellResistance.PerformClick()
-            Assert.IsTrue(Rows.WaitFor(Function() .TxtCellResistance.Text = "450", 10))
+            Assert.IsTrue(Ui.WaitFor(Function() .TxtCellResistance.Text = "450", 10))
             .BtnGetDesignCapacity.PerformClick()
-            Assert.IsTrue(Rows.WaitFor(Function() .TxtDesginCapacity.Text = "5000", 10))
+            Assert.IsTrue(Ui.WaitFor(Function() .TxtDesginCapacity.Text = "5000", 10))
         End With
     End Sub
 
@@ -100,14 +100,14 @@ Public Class BatteryPack2TabTests
             Assert.IsFalse(.ChckBx2A.Checked)
             Dim battery = Not .ChckBxBatterySupply.Checked, geobus = Not .ChckBxGeobusSupply.Checked
             .ChckBxBatterySupply.Checked = battery
-            Assert.IsTrue(Rows.WaitFor(Function() pack.BatterySupply = battery, 10), "battery supply")
+            Assert.IsTrue(Ui.WaitFor(Function() pack.BatterySupply = battery, 10), "battery supply")
             .ChckBxGeobusSupply.Checked = geobus
-            Assert.IsTrue(Rows.WaitFor(Function() pack.GeobusSupply = geobus, 10), "Geobus supply")
+            Assert.IsTrue(Ui.WaitFor(Function() pack.GeobusSupply = geobus, 10), "Geobus supply")
             Dim before = Run.Gateway.Commands.Count
             .BtnClearEFuse.PerformClick()
-            Assert.IsTrue(Rows.WaitFor(Function() Rows.Sent(before).Contains("clear_eFuse|" & Bms2Id), 10))
+            Assert.IsTrue(Ui.WaitFor(Function() Rows.Sent(before).Contains("clear_eFuse|" & Bms2Id), 10))
             .BtnEnterStandby.PerformClick()
-            Assert.IsTrue(Rows.WaitFor(Function() .BtnEnterStandby.Text = "Standby activated", 10))
+            Assert.IsTrue(Ui.WaitFor(Function() .BtnEnterStandby.Text = "Standby activated", 10))
         End With
     End Sub
 End Class

@@ -22,7 +22,7 @@ Public Class CloseTests
     End Sub
 
     ''' <summary>Runs the action and returns what the gateway stand-in printed meanwhile (each command as "&lt;- command").</summary>
-    Private Shared Function GatewayLog(action As Action) As String
+    Friend Shared Function GatewayLog(action As Action) As String
         Dim before = Console.Out
         Dim log As New StringWriter
         Console.SetOut(TextWriter.Synchronized(log))

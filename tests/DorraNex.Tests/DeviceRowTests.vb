@@ -8,25 +8,6 @@ Imports Microsoft.Win32
 Friend Module Rows
     Friend Const BmsId = "A1B60501", Bms2Id = "A1B60701", LatchId = "A1B60401", OrcaId = "A1B60601", WirelessId = "A1B60A01"
 
-    ''' <summary>
-    ''' Pumps the message loop until the condition holds or the time is up, without pausing: the program reads its
-    ''' socket a byte per Invoke, so with eight devices streaming a pause per pass (as in Ui.WaitFor) stalls it.
-    ''' </summary>
-    Function WaitFor(condition As Func(Of Boolean), seconds As Double) As Boolean
-        Dim sw = Stopwatch.StartNew()
-        Do Until condition()
-            If sw.Elapsed.TotalSeconds > seconds Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(0)
-        Loop
-        Return True
-    End Function
-
-    ''' <summary>A device with a calibration file of stubs/Gateway/cal.</summary>
-    Function Device(type As String, id As String, calFile As String) As BusDevice
-        Return New BusDevice With {.Type = type, .Id = id, .CalText = String.Join("_", File.ReadAllLines(Path.Combine(Run.Root, "stubs", "Gateway", "cal", calFile)))}
-    End Function
-
     ''' <summary>The table of the row whose ID label contains id.</summary>
     Function Row(id As String) As TableLayoutPanel
         Return CType(Run.Main.ld_list.Last(Function(l) l.Text.Contains(id)).Parent, TableLayoutPanel)
@@ -49,28 +30,10 @@ Friend Module Rows
     ''' </summary>
     Function Press(c As Control, expect As String, ParamArray answers() As String) As String
         Ui.Answer(answers)
-        Dim before = Run.Main.TxtBoxStatusLog.Lines
+        Dim before = Run.Log.Lines.Count
         If TypeOf c Is CheckBox Then CType(c, CheckBox).Checked = Not CType(c, CheckBox).Checked Else CType(c, Button).PerformClick()
-        If expect IsNot Nothing Then Rows.WaitFor(Function() Since(before).Contains(expect), 10)
-        Return Since(before)
-    End Function
-
-    ''' <summary>The lines the status log gained since it showed before (it keeps its last 100 lines only).</summary>
-    Function Since(before As String()) As String
-        Dim now = Run.Main.TxtBoxStatusLog.Lines, whole = before.Length - 1
-        For dropped = 0 To whole
-            Dim kept = whole - dropped
-            If now.Length >= kept AndAlso now.Take(kept).SequenceEqual(before.Skip(dropped).Take(kept)) Then Return String.Join(vbLf, now.Skip(kept))
-        Next
-        Return String.Join(vbLf, now)
-    End Function
-
-    ''' <summary>Presses Scan as a user does and waits until the status log shows until.</summary>
-    Function Scan(Optional until As String = "Ready for CPTest") As Boolean
-        Run.Main.TabControl1.SelectedIndex = 0
-        Dim before = Run.Main.TxtBoxStatusLog.Lines
-        Run.Main.BtnScan.PerformClick()
-        Return Rows.WaitFor(Function() Since(before).Contains(until), 60)
+        If expect IsNot Nothing Then Run.Log.WaitFor(expect, 10, before)
+        Return String.Join(vbLf, Run.Log.Lines.Skip(before))
     End Function
 
     ''' <summary>Presses Start on the first tab unless measuring runs.</summary>
@@ -94,7 +57,7 @@ Friend Module Rows
     Sub Drain()
         Dim quiet = CType(GetType(Mainform).GetField("nomessage_connection", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Run.Main), Stopwatch)
         Dim pumped = Stopwatch.StartNew()
-        Rows.WaitFor(Function() quiet.ElapsedMilliseconds > 300 And pumped.ElapsedMilliseconds > 300, 10)
+        Ui.WaitFor(Function() quiet.ElapsedMilliseconds > 300 And pumped.ElapsedMilliseconds > 300, 10)
     End Sub
 
     ''' <summary>The commands the gateway received after its first since ones.</summary>
@@ -126,11 +89,11 @@ Public Class DeviceRowTests
     <OneTimeSetUp>
     Public Sub ScanABusWithEveryKindOfRow()
         tabs = Run.Main.TabControl1.TabPages.Cast(Of TabPage).ToList
-        added = {Rows.Device("latch", LatchId, "latch.cal"), Rows.Device("orcatool", OrcaId, "orca_tool.cal"),
-                 Rows.Device("bms2", Bms2Id, "bms2.cal"), Rows.Device("gateway", WirelessId, "wireless_gateway.cal")}
+        added = {Advanced.Device("latch", LatchId, "latch.cal"), Advanced.Device("orcatool", OrcaId, "orca_tool.cal"),
+                 Advanced.Device("bms2", Bms2Id, "bms2.cal"), Advanced.Device("gateway", WirelessId, "wireless_gateway.cal")}
         Run.Gateway.Devices.AddRange(added)
         Rows.StopCommunication()
-        Assert.IsTrue(Rows.Scan(), "scan")
+        Assert.IsTrue(Ui.Scan(), "scan")
     End Sub
 
     <OneTimeTearDown>
@@ -144,11 +107,11 @@ Public Class DeviceRowTests
         Rows.Measure()
         Dim battery = Rows.Row(BmsId).Controls.OfType(Of Panel).Single
         Dim bar = battery.Controls.OfType(Of ProgressBar).Single
-        Assert.IsTrue(Rows.WaitFor(Function() bar.Value > 0, 10))
+        Assert.IsTrue(Ui.WaitFor(Function() bar.Value > 0, 10))
         Assert.AreEqual(bar.Value & "%", battery.Controls.OfType(Of Label).Single.Text)
-        Assert.IsTrue(Rows.WaitFor(Function() Rows.Value("BP2.8101", 3) = "Discharge", 10))
+        Assert.IsTrue(Ui.WaitFor(Function() Rows.Value("BP2.8101", 3) = "Discharge", 10))
         Dim pulses = Rows.Value("JB.3001", 3)
-        Assert.IsTrue(Rows.WaitFor(Function() Rows.Value("JB.3001", 3) <> pulses, 10), "junction box pulses go on")
+        Assert.IsTrue(Ui.WaitFor(Function() Rows.Value("JB.3001", 3) <> pulses, 10), "junction box pulses go on")
     End Sub
 
     <Test, Order(2)>
@@ -185,13 +148,13 @@ Public Class DeviceRowTests
         For i = 1 To 2
             Dim was = ups.Text
             Rows.Press(ups, Nothing, "Yes")
-            Assert.IsTrue(Rows.WaitFor(Function() ups.Text <> was And (ups.Text = "On" Or ups.Text = "Off"), 10), was)
+            Assert.IsTrue(Ui.WaitFor(Function() ups.Text <> was And (ups.Text = "On" Or ups.Text = "Off"), 10), was)
             Assert.AreEqual(ups.Text = "On", pack.BatterySupply)
         Next
         Dim before = Run.Gateway.Commands.Count
         Rows.Press(standby, Nothing, "No")
         Rows.Press(standby, Nothing, "Yes")
-        Assert.IsTrue(Rows.WaitFor(Function() standby.Text = "In standby", 10))
+        Assert.IsTrue(Ui.WaitFor(Function() standby.Text = "In standby", 10))
         Assert.AreEqual(1, Rows.Sent(before).Where(Function(c) c.StartsWith("enter_standby")).Count, "No sends nothing")
         Assert.IsFalse(standby.Enabled Or ups.Enabled)
     End Sub
@@ -201,20 +164,22 @@ Public Class DeviceRowTests
         Rows.Measure()
         Dim silent = Rows.Find("LT.5001", "Silent")
         StringAssert.Contains("Unlatched buzzer is deativated !!!", Rows.Press(silent, "deativated"))
-        Assert.IsTrue(Rows.WaitFor(Function() Run.Gateway.BuzzerSilent, 10), "the polls carry the mute")
+        Assert.IsTrue(Ui.WaitFor(Function() Run.Gateway.BuzzerSilent, 10), "the polls carry the mute")
         StringAssert.Contains("Unlatched buzzer is ativated", Rows.Press(silent, "ativated"))
-        Assert.IsTrue(Rows.WaitFor(Function() Not Run.Gateway.BuzzerSilent, 10))
+        Assert.IsTrue(Ui.WaitFor(Function() Not Run.Gateway.BuzzerSilent, 10))
     End Sub
 
     <Test, Order(6)>
     Public Sub OrcaStrokeResetStartsTheStrokeAtZero()
         Rows.Measure()
         Dim tool = Run.Gateway.Find(OrcaId)
-        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) > 300, 10))
+        Assert.IsTrue(Ui.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) > 300, 10))
         Dim before = Val(Rows.Value("36-75-6001", 2))
+        ' Stopped first: replies still on their way when the reset stops measuring would run into the tool's answer.
+        Rows.StopCommunication()
         StringAssert.Contains("Orca stroke reset completed", Rows.Press(Run.Main.bt_reset, "Ready for CPTest", "Yes"))
         Assert.Greater(tool.DepthZero, 0)
-        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) < before, 10), "pulses counted from the reset")
+        Assert.IsTrue(Ui.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) < before, 10), "pulses counted from the reset")
     End Sub
 
     <Test, Order(7)>
@@ -235,13 +200,13 @@ Public Class DeviceRowTests
         settings.Close()
         ' Distance [m] = pulses × π × (sheave + cable diameter) / pulses per rotation.
         Dim metre = Math.PI * 0.51 / 8
-        Assert.IsTrue(Rows.WaitFor(Function() Math.Abs(Val(Rows.Value("SHV.4001", 3)) - Val(Rows.Value("SHV.4001", 2)) * metre) <= 1, 10), "distance")
+        Assert.IsTrue(Ui.WaitFor(Function() Math.Abs(Val(Rows.Value("SHV.4001", 3)) - Val(Rows.Value("SHV.4001", 2)) * metre) <= 1, 10), "distance")
         Rows.Press(Rows.Find("SHV.4001", "Zero Distance"), Nothing, "Yes")
-        Assert.IsTrue(Rows.WaitFor(Function() Val(Rows.Value("SHV.4001", 2)) < 60, 10), "pulses counted from zeroing")
+        Assert.IsTrue(Ui.WaitFor(Function() Val(Rows.Value("SHV.4001", 2)) < 60, 10), "pulses counted from zeroing")
         ' Zeroing makes the load read 0 N at that moment; the stand-in's load drifts by less than 500 N a second here.
         Rows.Press(Rows.Find("SHV.4001", "Zero load"), Nothing, "Yes")
         Dim pulses = Rows.Value("SHV.4001", 2)
-        Assert.IsTrue(Rows.WaitFor(Function() Rows.Value("SHV.4001", 2) <> pulses, 10), "the next reading")
+        Assert.IsTrue(Ui.WaitFor(Function() Rows.Value("SHV.4001", 2) <> pulses, 10), "the next reading")
         Assert.Less(Math.Abs(Val(Rows.Value("SHV.4001", 5))), 500, "load")
     End Sub
 
@@ -249,14 +214,14 @@ Public Class DeviceRowTests
     Public Sub WirelessGatewayCountsItsNodesAndShowsTheLatestBattery()
         Rows.Measure()
         Dim before = Run.Gateway.Commands.Count
-        Dim log = Run.Main.TxtBoxStatusLog.Lines
+        Dim log = Run.Log.Lines.Count
         Rows.Press(Rows.Find(WirelessId, "Start"), Nothing)
         ' The latest node's details pop its charge up (green above 40 %) for two seconds.
-        Assert.IsTrue(Rows.WaitFor(Function() Application.OpenForms.OfType(Of BatteryPopUp).Any(Function(p) p.LabelBatPercentage.Text = "75%" And CObj(p.LabelBatPercentage).ForeColor.Name = "Green"), 15), "popup")
-        StringAssert.Contains("Battery level= 75%", Rows.Since(log))
+        Assert.IsTrue(Ui.WaitFor(Function() Application.OpenForms.OfType(Of BatteryPopUp).Any(Function(p) p.LabelBatPercentage.Text = "75%" And CObj(p.LabelBatPercentage).ForeColor.Name = "Green"), 15), "popup")
+        StringAssert.Contains("Battery level= 75%", String.Join(vbLf, Run.Log.Lines.Skip(log)))
         Assert.AreEqual("2", Rows.Value(WirelessId, 2), "node count")
         CollectionAssert.IsSubsetOf({"stop_section|" & WirelessId, "start_section|" & WirelessId, "update_node|" & WirelessId, "gnd|" & WirelessId & "|01"}, Rows.Sent(before))
-        Assert.IsTrue(Rows.WaitFor(Function() Not Application.OpenForms.OfType(Of BatteryPopUp).Any, 10), "the popup closes itself")
+        Assert.IsTrue(Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of BatteryPopUp).Any, 10), "the popup closes itself")
         StringAssert.Contains("Battery level= 75%", Rows.Press(Rows.Find(WirelessId, "Get"), "Battery level= 75%"), "latest device")
         Rows.StopCommunication()
         StringAssert.Contains("Wireless section is stopped", Rows.Press(Rows.Find(WirelessId, "Stop"), "Wireless section is stopped"))
@@ -271,12 +236,12 @@ Public Class DeviceRowTests
         Dim battery = Run.Gateway.Find(BmsId)
         Run.Gateway.Devices.Remove(battery)
         Try
-            Assert.IsTrue(Rows.Scan("Ready for calibraton file flashing"), "scan")
+            Assert.IsTrue(Ui.Scan("Ready for calibraton file flashing"), "scan")
             Dim box = Run.Gateway.Find("A1B60201")
             Rows.Press(Rows.Find("JB.3001", "OFF"), Nothing)
-            Assert.IsTrue(Rows.WaitFor(Function() Not box.IoOn, 10))
+            Assert.IsTrue(Ui.WaitFor(Function() Not box.IoOn, 10))
             Rows.Press(Rows.Find("JB.3001", "ON"), Nothing)
-            Assert.IsTrue(Rows.WaitFor(Function() box.IoOn, 10))
+            Assert.IsTrue(Ui.WaitFor(Function() box.IoOn, 10))
         Finally
             writeCal.SetValue(Run.Main, False)
             Run.Gateway.Devices.Insert(3, battery)

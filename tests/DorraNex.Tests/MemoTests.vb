@@ -53,13 +53,8 @@ Public Class MemoTests
 
     ''' <summary>Closes the window (Yes to the question) and starts the program again.</summary>
     Private Shared Sub StartAgain()
-        Dim main = Run.Main
-        Ui.Answer("Yes")
-        main.Close()
-        Assert.IsTrue(Ui.WaitFor(Function() main.IsDisposed, 10))
-        Ui.Answer("Cancel")
-        Run.Main.Show()
-        Assert.IsTrue(Ui.WaitFor(Function() Run.Main.Visible, 10))
+        CloseTests.CloseWindow()
+        CloseTests.StartAgain()
     End Sub
 
     ''' <summary>Stops measuring (the memo buttons work only then) and shows the Memo data tab.</summary>
@@ -97,19 +92,6 @@ Public Class MemoTests
         SyncLock d.Records
             Return d.Records.ToList
         End SyncLock
-    End Function
-
-    ''' <summary>Runs the action and returns what the gateway stand-in printed meanwhile (each command as "&lt;- command").</summary>
-    Private Shared Function GatewayLog(action As Action) As String
-        Dim before = Console.Out
-        Dim log As New StringWriter
-        Console.SetOut(TextWriter.Synchronized(log))
-        Try
-            action()
-        Finally
-            Console.SetOut(before)
-        End Try
-        Return log.ToString
     End Function
 
     Private Shared Function Saved(file As String) As MemoRecordStorageStruct
@@ -187,7 +169,7 @@ Public Class MemoTests
         Halt()
         Dim getData = MemoButton("tempBtnGetData", Cone), size = MemoButton("tempBtnGetDataSize", Cone)
         rangeAnswer = Function(lower, upper) Nothing
-        Dim said = GatewayLog(Sub()
+        Dim said = CloseTests.GatewayLog(Sub()
                                   Ui.Answer("No")
                                   getData.PerformClick()
                                   size.PerformClick()
@@ -204,19 +186,18 @@ Public Class MemoTests
         ' Measuring, as during a CPTest.
         Run.Main.TabControl1.SelectedIndex = 0
         If Run.Main.BtnStart.Enabled Then Run.Main.BtnStart.PerformClick()
-        Dim log = Run.Main.TxtBoxStatusLog
-        Dim at = log.TextLength
+        Dim at = Run.Log.Lines.Count
         Dim boxBefore = Records(Box).Count, coneBefore = Records(Cone).Count
         FromCPTest("X1C", "X0C", "T010G")
-        Assert.IsTrue(Ui.WaitFor(Function() log.Text.Substring(at).Contains("Resuming GSN"), 30), "both start addresses read")
-        StringAssert.Contains("CPTest started", log.Text.Substring(at))
+        Assert.IsTrue(Run.Log.WaitFor("Resuming GSN", 30, at), "both start addresses read")
+        StringAssert.Contains("CPTest started", String.Join(vbLf, Run.Log.Lines.Skip(at)))
         Dim boxStart = Records(Box).Count, coneStart = Records(Cone).Count
         Ui.WaitFor(Function() Records(Cone).Count > coneStart + 3, 5)
         Dim boxStopBefore = Records(Box).Count, coneStopBefore = Records(Cone).Count
-        at = log.TextLength
+        at = Run.Log.Lines.Count
         FromCPTest("X1C")
-        Assert.IsTrue(Ui.WaitFor(Function() log.Text.Substring(at).Contains("Resuming GSN"), 30), "both stop addresses read")
-        StringAssert.Contains("CPTest stopped", log.Text.Substring(at))
+        Assert.IsTrue(Run.Log.WaitFor("Resuming GSN", 30, at), "both stop addresses read")
+        StringAssert.Contains("CPTest stopped", String.Join(vbLf, Run.Log.Lines.Skip(at)))
         Assert.IsTrue(File.Exists(Path.Combine(Folder, "MemoDataFile.dat")))
         ' Load MemoData lists the test; its download saves the junction box's and the cone's records of the test.
         Halt()

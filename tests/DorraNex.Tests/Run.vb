@@ -3,6 +3,9 @@
 Imports System.IO
 Imports System.Threading
 Imports Microsoft.Win32
+Imports NUnit.Framework.Interfaces
+
+<Assembly: ForgetAnswers>
 
 <SetUpFixture>
 Public Class Run
@@ -13,10 +16,19 @@ Public Class Run
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", ".."))
     Public Shared ReadOnly Desktop As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "BRIRIRO-700")
 
-    ''' <summary>The program's main window: the default instance that My.Application starts.</summary>
+    Private Shared watched As Mainform
+    ''' <summary>Every line the main window's status log gets, from the first window on (the box keeps only its last 100).</summary>
+    Friend Shared ReadOnly Log As New LogWatch()
+
+    ''' <summary>The program's main window: the default instance that My.Application starts (a new one after a close).</summary>
     Friend Shared ReadOnly Property Main As Mainform
         Get
-            Return Global.DorraNex.My.MyProject.Forms.Mainform
+            Dim m = Global.DorraNex.My.MyProject.Forms.Mainform
+            If m IsNot watched Then
+                watched = m
+                Log.Watch(m.TxtBoxStatusLog)
+            End If
+            Return m
         End Get
     End Property
 
@@ -27,7 +39,6 @@ Public Class Run
         Gateway.Start()
         ' The subnet check asks whether the gateway's power light is green.
         Ui.Answer("Cancel")
-        Ui.Watch(Main.TxtBoxStatusLog)
         Main.Show()
         Ui.WaitFor(Function() Main.Visible, 10)
     End Sub
@@ -46,6 +57,26 @@ Public Class Run
     End Sub
 End Class
 
+''' <summary>Drops the answers a test queued and no box took, so that they cannot press the next test's buttons.</summary>
+<AttributeUsage(AttributeTargets.Assembly)>
+Public Class ForgetAnswersAttribute
+    Inherits Attribute
+    Implements ITestAction
+
+    Public ReadOnly Property Targets As ActionTargets Implements ITestAction.Targets
+        Get
+            Return ActionTargets.Test
+        End Get
+    End Property
+
+    Public Sub BeforeTest(test As ITest) Implements ITestAction.BeforeTest
+    End Sub
+
+    Public Sub AfterTest(test As ITest) Implements ITestAction.AfterTest
+        Ui.Forget()
+    End Sub
+End Class
+
 Public Module Ui
     Private ReadOnly answers As New Queue(Of String)
     ''' <summary>Text of every message box shown, in order, with the button pressed after "|".</summary>
@@ -57,6 +88,10 @@ Public Module Ui
         For Each b In buttons
             answers.Enqueue(b)
         Next
+    End Sub
+
+    Public Sub Forget()
+        answers.Clear()
     End Sub
 
     ''' <summary>Pumps the message loop until the condition holds or the time is up.</summary>
@@ -75,23 +110,10 @@ Public Module Ui
     ''' <summary>Presses Scan as a user does and waits until the program reports the scan's end.</summary>
     Public Function Scan(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60) As Boolean
         Run.Main.TabControl1.SelectedIndex = 0
-        Dim before = StatusLines.Count
+        Dim before = Run.Log.Lines.Count
         Run.Main.BtnScan.PerformClick()
-        Return WaitFor(Function() StatusLines.Skip(before).Any(Function(l) l.Contains(until)), seconds)
+        Return Run.Log.WaitFor(until, seconds, before)
     End Function
-
-    ''' <summary>Every line added to the program's status log since the start (the log box keeps only its last 100).</summary>
-    Public ReadOnly StatusLines As New List(Of String)
-
-    ''' <summary>Keeps each line the status log gets; when the log trims itself, TextChanged comes twice for one line.</summary>
-    Public Sub Watch(log As TextBoxBase)
-        Dim seen = log.Text
-        AddHandler log.TextChanged, Sub()
-                                        If log.Text = seen Then Return
-                                        seen = log.Text
-                                        StatusLines.Add(log.Lines.LastOrDefault(Function(l) l.Trim <> ""))
-                                    End Sub
-    End Sub
 
     ''' <summary>Presses the queued button on an open message box; an unexpected one gets its last button.</summary>
     Private Sub Clicker_Tick(sender As Object, e As EventArgs) Handles Clicker.Tick

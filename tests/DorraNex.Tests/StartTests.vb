@@ -101,15 +101,13 @@ Friend Module Steps
     ''' <summary>Registry values the start and settings tests change; saved before and put back after.</summary>
     Private ReadOnly Names As String() = {"GMEIP", "default_raw", "default_cal", "default_com", "default_com_baudrate", "refreshrate",
         "autoscan", "invertion", "GSNTimeout", "orcagui", "MemoMode", "CPTestAlarm"}
-    Private mainWatch As LogWatch
     Private pick As String
     Private WithEvents Picker As New Timer With {.Interval = 100}
 
     ''' <summary>The main window's status log, watched from the first use on.</summary>
     Friend ReadOnly Property MainLog As LogWatch
         Get
-            If mainWatch Is Nothing Then mainWatch = New LogWatch(Run.Main.TxtBoxStatusLog)
-            Return mainWatch
+            Return If(Run.Main Is Nothing, Nothing, Run.Log)
         End Get
     End Property
 
@@ -224,16 +222,31 @@ End Module
 ''' <summary>The lines a window appends to its status log, kept even when the log drops its oldest lines.</summary>
 Friend Class LogWatch
     Public ReadOnly Lines As New List(Of String)
-    Private ReadOnly box As TextBoxBase
 
-    Public Sub New(box As TextBoxBase)
-        Me.box = box
+    Public Sub New(Optional box As TextBoxBase = Nothing)
+        If box IsNot Nothing Then Watch(box)
+    End Sub
+
+    ''' <summary>Keeps the lines of one more box (a window opened again).</summary>
+    Public Sub Watch(box As TextBoxBase)
         AddHandler box.TextChanged, AddressOf Changed
     End Sub
 
+    Private seenBox As Object, seenLast As String = "", seenLength As Integer, seenEnded As Boolean
+
+    ''' <summary>Keeps the box's last line each time it changes (a line written in parts is kept at each part). Once the
+    ''' box holds 100 lines the program drops the first (TextChanged comes again, the text shorter); under Mono the next
+    ''' lines then run on at the end of the last, ended one, and only what was added to it is kept.</summary>
     Private Sub Changed(sender As Object, e As EventArgs)
-        Dim last = box.Lines.LastOrDefault(Function(l) l.Trim <> "")
-        If last IsNot Nothing AndAlso (Lines.Count = 0 OrElse Lines.Last <> last) Then Lines.Add(last)
+        Dim box = DirectCast(sender, TextBoxBase)
+        If box IsNot seenBox Then seenBox = box : seenLast = "" : seenLength = 0
+        Dim last = If(box.Lines.LastOrDefault(Function(l) l.Trim <> ""), "")
+        Dim grew = box.TextLength > seenLength
+        seenLength = box.TextLength
+        If last = "" OrElse (last = seenLast And Not grew) Then Return
+        Lines.Add(If(seenEnded AndAlso seenLast <> "" AndAlso last <> seenLast AndAlso last.StartsWith(seenLast), last.Substring(seenLast.Length), last))
+        seenLast = last
+        seenEnded = box.Text.EndsWith(vbLf)
     End Sub
 
     ''' <summary>Pumps the message loop until a line after the first mark lines holds the text.</summary>

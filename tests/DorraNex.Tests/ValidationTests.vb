@@ -102,9 +102,9 @@ Public Class ValidationTests
 
     <Test, Order(4)>
     Public Sub ARescanWithoutTheLoadCellRecordsTheRawLogAgain()
-        Dim before = Ui.StatusLines.Count
+        Dim before = Run.Log.Lines.Count
         Assert.IsTrue(Advanced.ScanBus("Ready for", Advanced.Device("junctionbox", "A1B60201", "junction_box.cal")))
-        Dim added = Ui.StatusLines.Skip(before).ToList
+        Dim added = Run.Log.Lines.Skip(before).ToList
         Assert.IsTrue(added.Any(Function(l) l.Contains("Raw data is stored in")), "a raw log")
         Assert.IsTrue(added.Any(Function(l) l.Contains("Ready for CPTest")) And Not added.Any(Function(l) l.Contains("Ready for cone validation")), String.Join(" / ", added))
     End Sub

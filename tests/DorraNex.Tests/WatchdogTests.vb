@@ -4,9 +4,9 @@
 <TestFixture>
 Public Class WatchdogTests
     Private Shared Function StatusAfter(button As Button) As String
-        Dim before = Run.Main.TxtBoxStatusLog.TextLength
+        Dim before = Run.Log.Lines.Count
         button.PerformClick()
-        Return Run.Main.TxtBoxStatusLog.Text.Substring(before)
+        Return String.Join(vbLf, Run.Log.Lines.Skip(before))
     End Function
 
     <SetUp>

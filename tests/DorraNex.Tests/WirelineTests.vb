@@ -20,9 +20,9 @@ Public Class WirelineTests
         End Get
     End Property
 
-    ''' <summary>Waits until the status log shows the text after position mark.</summary>
+    ''' <summary>Waits until a status line after the first mark lines shows the text.</summary>
     Private Shared Function Logged(text As String, mark As Integer, Optional seconds As Double = 20) As Boolean
-        Return Ui.WaitFor(Function() Status.IndexOf(text, mark) >= 0, seconds)
+        Return Run.Log.WaitFor(text, seconds, mark)
     End Function
 
     Private Shared Function Setting(name As String, Optional subKey As String = "") As Object
@@ -65,6 +65,8 @@ Public Class WirelineTests
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is OrcaControls OrElse TypeOf x Is ZeroingForm OrElse TypeOf x Is Wireline OrElse TypeOf x Is WirelinePreTestInfoForm).ToList
             f.Close()
         Next
+        ' A dashboard left set would open again with each later start of the window.
+        Run.Main.ChcBoxOrca.Checked = False
         Run.Main.Stopbutton()
         Run.Gateway.Devices.Clear()
         Run.Gateway.Devices.AddRange(saved)
@@ -132,13 +134,13 @@ Public Class WirelineTests
         Assert.AreEqual(100, d.Disp_Orca_Signal.AlarmValue)
         Assert.IsTrue(Ui.WaitFor(Function() d.AlarmList.Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(3).Text.StartsWith("Orca signal")), 5))
 
-        Dim mark = Status.Length
+        Dim mark = Run.Log.Lines.Count
         d.BtnStop.PerformClick()
         Assert.IsTrue(Logged("Communication stopped", mark, 5), Status)
         ' Start goes through the main window's Start button, which a user can press on its first tab.
         Run.Main.TabControl1.SelectedIndex = 0
         Ui.WaitFor(Function() d.BtnStart.Enabled, 5)
-        mark = Status.Length
+        mark = Run.Log.Lines.Count
         d.BtnStart.PerformClick()
         Assert.IsTrue(Logged("Ready for CPTest", mark, 10), Status)
         d.Close()
@@ -161,7 +163,7 @@ Public Class WirelineTests
     <Test, Order(5)>
     Public Sub WirelineModeStartsWithTestInformationAndStops()
         Dim form = OpenPreTestForm()
-        Dim mark = Status.Length
+        Dim mark = Run.Log.Lines.Count
         form.TxtBxVesselName.Text = "Stand-in vessel"
         form.TxtBxBoreHoleNumber.Text = "BH7"
         form.TxtBxBoreHoleSequenceNumber.Text = "3"
@@ -194,7 +196,7 @@ Public Class WirelineTests
     Public Sub RecordedDataIsDownloadedToADataFileAndReplayedToCPTest()
         Dim before = Run.Main.TxtBxFlashRecordBefore.Text, after = Run.Main.TxtBxFlashRecordAfter.Text
         Dim w = OpenWirelineWindow()
-        Dim mark = Status.Length
+        Dim mark = Run.Log.Lines.Count
         w.BtnDownloadRecordedData.PerformClick()
         Assert.IsTrue(Logged("Raw wireline data saved", mark), Status)
         Dim data = File.ReadAllLines(Newest(Path.Combine("Raw data", "WireLine"), "*.data"))
@@ -205,7 +207,7 @@ Public Class WirelineTests
         StringAssert.EndsWith("|" & Orca, records.Last)
 
         ' "Send data to CPTest" keeps the records in a raw log and writes them to the output port; CPTest is not here.
-        mark = Status.Length
+        mark = Run.Log.Lines.Count
         w.BtnSendWirelineDataToCPTest.PerformClick()
         Assert.IsTrue(Logged("All flash memory data is sent", mark), Status)
         CollectionAssert.AreEqual(records, File.ReadAllLines(Newest(Path.Combine("Raw data", "WireLine"), "Raw_*.log")))
@@ -220,7 +222,7 @@ Public Class WirelineTests
         Run.Main.TxtBxManualEndRecord.Text = "00000005"
         ' Without the database the session list is empty; the user types a session number.
         Run.Main.CmbBxStartAddress.Text = "1"
-        Dim mark = Status.Length
+        Dim mark = Run.Log.Lines.Count
         Run.Main.BtnManualWirelineDownload.PerformClick()
         Assert.IsTrue(Logged("Raw wireline data saved", mark), Status)
         Dim data = File.ReadAllLines(Newest(Path.Combine("Raw data", "WireLine"), "*.data"))
@@ -236,7 +238,7 @@ Public Class WirelineTests
         Run.Main.DigiRecorderID.Text = CStr(Setting("orca_id"))
         Run.Main.TabControl1.SelectedTab = Run.Main.TabOrca
         Assert.Greater(Run.Gateway.Find(Orca).Records.Count, 0)
-        Dim mark = Status.Length
+        Dim mark = Run.Log.Lines.Count
         Run.Main.BtnEmptyOrcaFlash.PerformClick()
         Assert.IsTrue(Ui.WaitFor(Function() Run.Main.BtnEmptyOrcaFlash.Text = "Flash erased", 10), Status)
         Assert.IsTrue(Logged("Flash of " & Orca & " has been emptied", mark, 0))

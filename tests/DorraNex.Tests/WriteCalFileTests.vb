@@ -32,12 +32,12 @@ Public Class WriteCalFileTests
     ''' <summary>Presses the row's "Get file", picks the file, confirms, answers the serial number dialog.</summary>
     Private Function GetFile(file As String, serialNumber As String) As Boolean
         Run.Main.TabControl1.SelectedIndex = 0
-        Dim before = Ui.StatusLines.Count
+        Dim before = Run.Log.Lines.Count
         Advanced.FileName = file
         Advanced.SerialNumber = serialNumber
         Ui.Answer("Yes")
         CType(Advanced.Cell("LC.", 3), Button).PerformClick()
-        Return Ui.WaitFor(Function() Ui.StatusLines.Skip(before).Any(Function(l) l.Contains("Cal file update successful!!!")), 10)
+        Return Ui.WaitFor(Function() Run.Log.Lines.Skip(before).Any(Function(l) l.Contains("Cal file update successful!!!")), 10)
     End Function
 
     Private Function LoadCellFile() As String()
@@ -48,7 +48,7 @@ Public Class WriteCalFileTests
     Public Sub GetFileWritesTheFileWithANewSerialNumber()
         Assert.AreEqual("Get file", Advanced.Cell("LC.5001", 3).Text)
         Assert.IsTrue(GetFile(CalFile("LC.5001.cal", LoadCellFile()), "LC.5002"), "the device's answer")
-        Assert.IsTrue(Ui.StatusLines.Any(Function(l) l.Contains("New serial number is: LC.5002")))
+        Assert.IsTrue(Run.Log.Lines.Any(Function(l) l.Contains("New serial number is: LC.5002")))
         StringAssert.Contains("Are you sure to write cal file with type of sv-loadcell to print " & LoadCell, Ui.Shown.Last)
         Advanced.StopCommunication()
         Assert.IsTrue(Ui.Scan("Only Loadcell is detected"), "next scan")
