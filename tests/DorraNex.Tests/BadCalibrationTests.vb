@@ -26,7 +26,7 @@ Public Class BadCalibrationTests
         Steps.AnswerFileDialog(picked)
         Steps.ScanAgain()
         CollectionAssert.AreEqual({Question & "|Abort"}, Questions(shown))
-        LiveValuesOf(bad)
+        Steps.LiveValuesOf(bad)
         Dim cal = Path.Combine(Run.Desktop, "Calibration files", ScanTests.Serial(bad) & ".cal")
         StringAssert.Contains("SerialNumber=" & ScanTests.Serial(bad), File.ReadAllText(cal))
     End Sub
@@ -39,20 +39,13 @@ Public Class BadCalibrationTests
         Steps.ScanAgain()
         CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown), String.Join(vbLf, Steps.MainLog.Lines.Skip(mark)))
         Assert.That(Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
-        LiveValuesOf(bad)
+        Steps.LiveValuesOf(bad)
     End Sub
 
     ''' <summary>The calibration questions shown after the first count boxes, with the button pressed.</summary>
     Private Shared Function Questions(count As Integer) As IEnumerable(Of String)
         Return Ui.Shown.Skip(count).Where(Function(x) x.StartsWith(Question))
     End Function
-
-    Private Shared Sub LiveValuesOf(d As BusDevice)
-        Dim row = Steps.Row(Run.Main, ScanTests.IdText(d))
-        Assert.IsNotNull(row, "no row for " & d.Id)
-        Dim qc = Steps.Cell(row, "qc [Raw]")
-        Assert.IsTrue(Ui.WaitFor(Function() Steps.Cell(row, "qc [Raw]") <> qc, 5), "qc stays " & qc)
-    End Sub
 
     <OneTimeTearDown>
     Public Sub RemoveCone()

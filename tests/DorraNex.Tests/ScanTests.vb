@@ -53,9 +53,7 @@ Public Class ScanTests
         For Each d In Run.Gateway.Devices
             Assert.AreEqual(1, Steps.Rows(Run.Main, IdText(d)).Count, d.Type)
         Next
-        Dim row = Steps.Row(Run.Main, IdText(Run.Gateway.Devices.First(Function(d) d.Type.EndsWith("cone"))))
-        Dim qc = Steps.Cell(row, "qc [Raw]")
-        Assert.IsTrue(Ui.WaitFor(Function() Steps.Cell(row, "qc [Raw]") <> qc, 5), "qc stays " & qc)
+        Steps.LiveValuesOf(Run.Gateway.Devices.First(Function(d) d.Type.EndsWith("cone")))
     End Sub
 
     <OneTimeTearDown>

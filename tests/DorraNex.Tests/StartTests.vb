@@ -189,6 +189,14 @@ Friend Module Steps
         Return Rows(f, id).LastOrDefault
     End Function
 
+    ''' <summary>Asserts that the cone's row shows changing live values.</summary>
+    Friend Sub LiveValuesOf(d As BusDevice)
+        Dim row = Steps.Row(Run.Main, ScanTests.IdText(d))
+        Assert.IsNotNull(row, "no row for " & d.Id)
+        Dim qc = Cell(row, "qc [Raw]")
+        Assert.IsTrue(Ui.WaitFor(Function() Cell(row, "qc [Raw]") <> qc, 5), "qc stays " & qc)
+    End Sub
+
     ''' <summary>The text under a heading of a device table row.</summary>
     Friend Function Cell(row As TableLayoutPanel, heading As String) As String
         Dim h = row.Controls.OfType(Of Label).First(Function(l) l.Text = heading)
