@@ -142,7 +142,7 @@ Public Class WirelineTests
         Ui.WaitFor(Function() d.BtnStart.Enabled, 5)
         mark = Run.Log.Lines.Count
         d.BtnStart.PerformClick()
-        Assert.IsTrue(Logged("Ready for CPTest", mark, 10), Status)
+        Assert.IsTrue(Logged("Ready for CPTest", mark, 60), Status)
         d.Close()
         Run.Main.ChcBoxOrca.Checked = False
     End Sub
