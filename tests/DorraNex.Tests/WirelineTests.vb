@@ -134,6 +134,8 @@ Public Class WirelineTests
         Assert.AreEqual(100, d.Disp_Orca_Signal.AlarmValue)
         Assert.IsTrue(Ui.WaitFor(Function() d.AlarmList.Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(3).Text.StartsWith("Orca signal")), 5))
 
+        ' The dashboard's buttons follow the main window's at its refresh tick.
+        Assert.IsTrue(Ui.WaitFor(Function() d.BtnStop.Enabled, 5), "the dashboard's Stop stays disabled")
         Dim mark = Run.Log.Lines.Count
         d.BtnStop.PerformClick()
         Assert.IsTrue(Logged("Communication stopped", mark, 5), Status)
