@@ -38,7 +38,7 @@ Public Class MeasureTests
         Dim log = New DirectoryInfo(m.TxtBxRawDataLocation.Text.Replace("\", "/")).GetFiles("BRIRIRO-700_log*.csv").
             Where(Function(f) f.CreationTime >= startedAt).OrderBy(Function(f) f.LastWriteTime).LastOrDefault
         Assert.IsNotNull(log, "no raw log")
-        Assert.IsTrue(Ui.WaitFor(Function() File.ReadAllText(log.FullName).Contains("|" & coneId), 5), "no cone packets in " & log.Name)
+        Assert.IsTrue(Ui.WaitFor(Function() Steps.ReadShared(log.FullName).Contains("|" & coneId), 5), "no cone packets in " & log.Name)
 
         m.BtnStop.PerformClick()
         Steps.MainLog.Expect("Communication stopped", 5, mark)

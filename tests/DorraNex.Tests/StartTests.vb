@@ -197,6 +197,14 @@ Friend Module Steps
         Assert.IsTrue(Ui.WaitFor(Function() Cell(row, "qc [Raw]") <> qc, 5), "qc stays " & qc)
     End Sub
 
+    ''' <summary>A log's text, read beside the program's writer: in one process Mono keeps the share modes, and a plain
+    ''' read would stop the program appending meanwhile.</summary>
+    Friend Function ReadShared(file As String) As String
+        Using r As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return r.ReadToEnd
+        End Using
+    End Function
+
     ''' <summary>The text under a heading of a device table row.</summary>
     Friend Function Cell(row As TableLayoutPanel, heading As String) As String
         Dim h = row.Controls.OfType(Of Label).First(Function(l) l.Text = heading)

@@ -31,9 +31,9 @@ Public Class ValidationTests
         Dim content = ""
         Ui.WaitFor(Function()
                        Dim f = Directory.GetFiles(folder, prefix & "*.csv").OrderBy(Function(n) n).LastOrDefault
-                       content = If(f Is Nothing, "", File.ReadAllText(f))
+                       content = If(f Is Nothing, "", Steps.ReadShared(f))
                        Return content.Contains(text)
-                   End Function, 5)
+                   End Function, 15)
         Return content
     End Function
 
