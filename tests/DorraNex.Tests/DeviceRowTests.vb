@@ -144,7 +144,9 @@ Public Class DeviceRowTests
     <Test, Order(4)>
     Public Sub Bms2UpsModeTogglesAndStandbyDisablesTheRow()
         Dim pack = Run.Gateway.Find(Bms2Id), ups = Run.Main.BMS2UPSModeBtn, standby = Run.Main.BMS2StandbyBtn
-        ' Each press asks for the other mode; the button then shows what the pack reports ("On": it supplies from its battery).
+        ' Stopped first, as for the Orca reset. Each press asks for the other mode; the button then shows what the pack
+        ' reports ("On": it supplies from its battery).
+        Rows.StopCommunication()
         For i = 1 To 2
             Dim was = ups.Text
             Rows.Press(ups, Nothing, "Yes")
@@ -175,7 +177,7 @@ Public Class DeviceRowTests
         Dim tool = Run.Gateway.Find(OrcaId)
         Assert.IsTrue(Ui.WaitFor(Function() Val(Rows.Value("36-75-6001", 2)) > 300, 10))
         Dim before = Val(Rows.Value("36-75-6001", 2))
-        ' Stopped first: replies still on their way when the reset stops measuring would run into the tool's answer.
+        ' Stopped first: replies still on their way when a row's button stops measuring would run into the device's answer.
         Rows.StopCommunication()
         StringAssert.Contains("Orca stroke reset completed", Rows.Press(Run.Main.bt_reset, "Ready for CPTest", "Yes"))
         Assert.Greater(tool.DepthZero, 0)
