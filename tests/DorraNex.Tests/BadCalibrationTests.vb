@@ -34,11 +34,11 @@ Public Class BadCalibrationTests
     <Test, Order(2)>
     Public Sub RetryScansAgainAndIgnoreKeepsTheDevice()
         Dim shown = Ui.Shown.Count
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Ui.Answer("Retry", "Ignore")
         Steps.ScanAgain()
-        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown), String.Join(vbLf, Steps.MainLog.Lines.Skip(mark)))
-        Assert.That(Steps.MainLog.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
+        CollectionAssert.AreEqual({Question & "|Retry", Question & "|Ignore"}, Questions(shown), String.Join(vbLf, Run.Log.Lines.Skip(mark)))
+        Assert.That(Run.Log.Lines.Skip(mark).Count(Function(l) l.Contains("Scanning GeoBUS")), [Is].AtLeast(2))
         Steps.LiveValuesOf(bad)
     End Sub
 

@@ -22,22 +22,22 @@ Public Class LostDeviceTests
 
     <Test, Order(1)>
     Public Sub LostDeviceIsNamedUntilItAnswersAgain()
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Run.Gateway.SetSilent(active.Id, True)
         Try
             Assert.IsTrue(Ui.WaitFor(Function() Warning() IsNot Nothing AndAlso Warning().Label1.Text <> "", 10), "no warning window: " & Since(mark))
             Assert.AreEqual("Active GSN sensor with ID " & ScanTests.IdText(active) & "1.10 is lost!!", Warning().Label1.Text)
-            Steps.MainLog.Expect(ScanTests.IdText(active) & "1.10 is lost", 1, mark)
+            Run.Log.Expect(ScanTests.IdText(active) & "1.10 is lost", 1, mark)
         Finally
             Run.Gateway.SetSilent(active.Id, False)
         End Try
-        Steps.MainLog.Expect("is re-discovered", 10, mark)
+        Run.Log.Expect("is re-discovered", 10, mark)
         Assert.IsTrue(Ui.WaitFor(Function() Warning() Is Nothing, 10), "the warning window stays: " & Shown())
-        Steps.MainLog.Expect("Ready for CPTest", 30, mark)
+        Run.Log.Expect("Ready for CPTest", 30, mark)
     End Sub
 
     Private Shared Function Since(mark As Integer) As String
-        Return String.Join(vbLf, Steps.MainLog.Lines.Skip(mark))
+        Return String.Join(vbLf, Run.Log.Lines.Skip(mark))
     End Function
 
     Private Shared Function Shown() As String
@@ -49,22 +49,22 @@ Public Class LostDeviceTests
     ''' <summary>A lost device that is the active one of no role is logged, and no warning blames another device.</summary>
     <Test, Order(2)>
     Public Sub LostInactiveDeviceIsOnlyLogged()
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Run.Gateway.SetSilent(first.Id, True)
         Try
-            Steps.MainLog.Expect(ScanTests.IdText(first) & "1.10 is lost", 10, mark)
+            Run.Log.Expect(ScanTests.IdText(first) & "1.10 is lost", 10, mark)
             Ui.WaitFor(Function() Warning() IsNot Nothing, 1)
             Assert.IsNull(Warning(), "warning window: " & Warning()?.Label5.Text)
         Finally
             Run.Gateway.SetSilent(first.Id, False)
         End Try
-        Steps.MainLog.Expect("is re-discovered", 10, mark)
+        Run.Log.Expect("is re-discovered", 10, mark)
     End Sub
 
     <Test, Order(3)>
     Public Sub StatusBarWarningNamesTheLostDevice()
         Dim m = Run.Main
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         m.TabControl1.SelectedTab = m.TabPage3
         m.ChcKBxWarningStatus.Checked = True
         m.TabControl1.SelectedIndex = 0
@@ -79,12 +79,12 @@ Public Class LostDeviceTests
             Run.Gateway.SetSilent(active.Id, False)
             m.ChcKBxWarningStatus.Checked = False
         End Try
-        Steps.MainLog.Expect("Ready for CPTest", 30, mark)
+        Run.Log.Expect("Ready for CPTest", 30, mark)
     End Sub
 
     <Test, Order(4)>
     Public Sub LostConnectionOffersReconnectWhichConnectsAgain()
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Run.Gateway.Stop()
         Try
             Assert.IsTrue(Ui.WaitFor(Function() Warning() IsNot Nothing AndAlso Warning().BtnReconnect.Visible, 10), "no Reconnect")
@@ -93,8 +93,8 @@ Public Class LostDeviceTests
             Run.Gateway.Start()
         End Try
         Warning().BtnReconnect.PerformClick()
-        Steps.MainLog.Expect("Reconnection success!", 15, mark)
-        Steps.MainLog.Expect("Ready for CPTest", 60, mark)
+        Run.Log.Expect("Reconnection success!", 15, mark)
+        Run.Log.Expect("Ready for CPTest", 60, mark)
         Assert.IsTrue(Ui.WaitFor(Function() Warning() Is Nothing, 5), "the warning window stays")
     End Sub
 

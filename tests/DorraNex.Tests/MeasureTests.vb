@@ -23,10 +23,10 @@ Public Class MeasureTests
     <Test, Order(1)>
     Public Sub StartShowsLiveValuesAndStopEndsThem()
         Dim m = Run.Main
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Dim startedAt = DateTime.Now.AddSeconds(-1)
         m.BtnStart.PerformClick()
-        Steps.MainLog.Expect("Ready for CPTest", 20, mark)
+        Run.Log.Expect("Ready for CPTest", 20, mark)
         Dim qc = Steps.Cell(cone, "qc [Raw]"), pulses = Steps.Cell(jb, "Pulses")
         Assert.IsTrue(Ui.WaitFor(Function() Steps.Cell(cone, "qc [Raw]") <> qc AndAlso Steps.Cell(jb, "Pulses") <> pulses, 5), "no live values")
         ' The gateway's GPS fix (52°12.35' N, 4°52.12' E) in decimal degrees, the link quality in the status bar.
@@ -41,7 +41,7 @@ Public Class MeasureTests
         Assert.IsTrue(Ui.WaitFor(Function() Steps.ReadShared(log.FullName).Contains("|" & coneId), 5), "no cone packets in " & log.Name)
 
         m.BtnStop.PerformClick()
-        Steps.MainLog.Expect("Communication stopped", 5, mark)
+        Run.Log.Expect("Communication stopped", 5, mark)
         qc = Steps.Cell(cone, "qc [Raw]")
         Ui.WaitFor(Function() False, 1)
         Assert.AreEqual(qc, Steps.Cell(cone, "qc [Raw]"))
@@ -61,10 +61,10 @@ Public Class MeasureTests
         Try
             m.COMPortSelect.SelectedItem = "/dev/ttyGone0"
             m.TabControl1.SelectedIndex = 0
-            Dim mark = Steps.MainLog.Lines.Count
+            Dim mark = Run.Log.Lines.Count
             m.BtnStart.PerformClick()
-            Steps.MainLog.Expect("CPTest data is unavailable, because the selected COM-port is blocked", 10, mark)
-            Steps.MainLog.Expect("Ready for CPTest", 10, mark)
+            Run.Log.Expect("CPTest data is unavailable, because the selected COM-port is blocked", 10, mark)
+            Run.Log.Expect("Ready for CPTest", 10, mark)
             Dim depth = m.lb_depth.Text, qc = Steps.Cell(cone, "qc [Raw]")
             Assert.IsTrue(Ui.WaitFor(Function() Steps.Cell(cone, "qc [Raw]") <> qc, 5), "no live values")
             Assert.AreEqual(depth, m.lb_depth.Text, "a record went out to CPTest")

@@ -17,8 +17,15 @@ Public Class Run
     Public Shared ReadOnly Desktop As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "BRIRIRO-700")
 
     Private Shared watched As Mainform
-    ''' <summary>Every line the main window's status log gets, from the first window on (the box keeps only its last 100).</summary>
-    Friend Shared ReadOnly Log As New LogWatch()
+    Private Shared ReadOnly watch As New LogWatch()
+
+    ''' <summary>Every line the main window's status log gets, from the first window on (the box keeps only its last 100);
+    ''' a window opened again is watched from here on.</summary>
+    Friend Shared ReadOnly Property Log As LogWatch
+        Get
+            Return If(Main Is Nothing, Nothing, watch)
+        End Get
+    End Property
 
     ''' <summary>The program's main window: the default instance that My.Application starts (a new one after a close).</summary>
     Friend Shared ReadOnly Property Main As Mainform
@@ -26,7 +33,7 @@ Public Class Run
             Dim m = Global.DorraNex.My.MyProject.Forms.Mainform
             If m IsNot watched Then
                 watched = m
-                Log.Watch(m.TxtBoxStatusLog)
+                watch.Watch(m.TxtBoxStatusLog)
             End If
             Return m
         End Get

@@ -16,11 +16,11 @@ Public Class ScanTests
 
     <Test, Order(1)>
     Public Sub ScanListsEachDeviceAndSavesItsCalibration()
-        Dim mark = Steps.MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         Steps.ScanAgain()
         Dim devices = Run.Gateway.Devices.Where(Function(d) Not d.Silent).ToList
         For Each expected In {"BRIRIRO-700 connected", devices.Count & " devices found", "Start synchronization", "Sampling started OK"}
-            Steps.MainLog.Expect(expected, 1, mark)
+            Run.Log.Expect(expected, 1, mark)
         Next
         Assert.AreEqual("BRIRIRO-700 v1.9.2", Run.Main.TxtBxGMEID.Text)
         For Each d In devices
@@ -29,7 +29,7 @@ Public Class ScanTests
         ' Each cone's calibration is stored as <serial>.cal and, digit for digit, as <serial>_digit.csv.
         Dim folder = Path.Combine(Run.Desktop, "Calibration files")
         For Each cone In devices.Where(Function(d) d.Type.EndsWith("cone"))
-            Steps.MainLog.Expect("Cal file is automatically stored at: " & Run.Main.TxtBxRawCalibrationLocation.Text & "\" & Serial(cone) & ".cal", 1, mark)
+            Run.Log.Expect("Cal file is automatically stored at: " & Run.Main.TxtBxRawCalibrationLocation.Text & "\" & Serial(cone) & ".cal", 1, mark)
             StringAssert.Contains("SerialNumber=" & Serial(cone), File.ReadAllText(Path.Combine(folder, Serial(cone) & ".cal")))
             Dim fields = cone.CalText.Split("_"c)
             Dim digit = File.ReadAllLines(Path.Combine(folder, Serial(cone) & "_digit.csv"))

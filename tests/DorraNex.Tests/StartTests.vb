@@ -104,13 +104,6 @@ Friend Module Steps
     Private pick As String
     Private WithEvents Picker As New Timer With {.Interval = 100}
 
-    ''' <summary>The main window's status log, watched from the first use on.</summary>
-    Friend ReadOnly Property MainLog As LogWatch
-        Get
-            Return If(Run.Main Is Nothing, Nothing, Run.Log)
-        End Get
-    End Property
-
     Friend Function SaveRegistry() As Dictionary(Of String, Object)
         Using key = Registry.CurrentUser.CreateSubKey(Mainform.RegSubKey)
             Return Names.ToDictionary(Function(n) n, Function(n) key.GetValue(n))
@@ -166,9 +159,9 @@ Friend Module Steps
     Friend Sub ScanAgain(Optional until As String = "Ready for CPTest", Optional seconds As Double = 60)
         Dim m = Run.Main
         StopMeasuring()
-        Dim mark = MainLog.Lines.Count
+        Dim mark = Run.Log.Lines.Count
         m.BtnScan.PerformClick()
-        MainLog.Expect(until, seconds, mark)
+        Run.Log.Expect(until, seconds, mark)
     End Sub
 
     ''' <summary>Presses Stop on the main window when it measures, then waits the moment a user takes before the next step.</summary>
