@@ -45,14 +45,17 @@ Partial Class Mainform
             exsheet.Name = "Raw"
             With exsheet
                 ' Splits every cell of column A at tab or "|" characters, writing the pieces
-                ' across the row from A1 onward, so the header values land in column B rows 1 to 9
-                ' and the samples spread over columns A to F.
+                ' across the row from A1 onward. The log's lines start with the field "E" and its
+                ' samples with the time; both are removed below, so the header values land in
+                ' column B rows 1 to 9 and the samples spread over columns A to F.
                 .Columns(1).TextToColumns(.Cells(1, 1), Microsoft.Office.Interop.Excel.XlTextParsingType.xlDelimited, _
                              Microsoft.Office.Interop.Excel.XlTextQualifier.xlTextQualifierDoubleQuote, _
                                           False, True, False, False, False, True, "|", column_pos, False)
                 ' Finds the last used row by jumping up from the sheet's bottom row in column A;
                 ' every formula and chart range below runs from row 11 to this row.
                 last = .Range("A" & .Rows.Count).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
+                .Range("A1:A" & last.ToString).Delete(Shift:=Microsoft.Office.Interop.Excel.XlDeleteShiftDirection.xlShiftToLeft)
+                .Range("A11:A" & last.ToString).Delete(Shift:=Microsoft.Office.Interop.Excel.XlDeleteShiftDirection.xlShiftToLeft)
                 ' Writes the header values in B1:B9 to the console; B2 to B9 are the offsets and
                 ' factors that the formulas below read.
                 For i = 1 To 9

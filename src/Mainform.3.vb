@@ -236,6 +236,9 @@ Partial Class Mainform
                 COMPortBaudrate.SelectedIndex = 0
             End If
 
+            ' Under Mono, closing another handle of this key closes this one too; the change handlers of
+            ' the boxes set here close theirs, so the key is opened again after each.
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If regkey.GetValue("default_com") <> "" Then
                 Try
                     ' Each non-matching item clears the selection and a match sets the text and
@@ -259,6 +262,7 @@ Partial Class Mainform
                 COMPortSelect.SelectedIndex = -1
             End If
 
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If regkey.GetValue("autoscan") <> "" Then
                 ' Only the exact string "True" checks the box; any other stored text unchecks it.
                 auto_check.Checked = IIf(regkey.GetValue("autoscan") = "True", True, False)
@@ -266,6 +270,7 @@ Partial Class Mainform
                 auto_check.Checked = False
             End If
 
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If regkey.GetValue("CPTestAlarm") <> "" Then
                 ChcBoxCPTestAlarm.Checked = IIf(regkey.GetValue("CPTestAlarm") = "True", True, False)
             Else
@@ -317,6 +322,7 @@ Partial Class Mainform
             End If
 
             'OrcaTab
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If regkey.GetValue("orca_id") <> "" Then
                 ' restart_ec is only assigned when an id is stored; otherwise it keeps its
                 ' previous value.
@@ -351,6 +357,7 @@ Partial Class Mainform
                 FreqOutSelect.Text = "2 Hz"
             End If
 
+            regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             ' The default of 1 is used when the value is absent, and the stored object is
             ' converted to Decimal by late binding.
             SheaveConversionFactorDistance = regkey.GetValue("SheaveConversionFactorDistance", 1)

@@ -180,9 +180,8 @@ Class OrcaControls
 
         'update the signal strength
         Disp_Orca_Battery.CurrentValue = ParentObj.BMS2BatteryPercentage
-        ' The signal gauge shows 100 minus the quality indicator. For example, an indicator of 30
-        ' shows as 70 %.
-        Disp_Orca_Signal.CurrentValue = 100 - ParentObj.ApprovedSignalQualityIndicator
+        ' The signal gauge shows the link quality (percentage of replies received) that the main window shows.
+        Disp_Orca_Signal.CurrentValue = ParentObj.ApprovedSignalQualityIndicator
         'update stroke distance and speed
         Disp_Orca_Distance.CurrentValue = ParentObj.OrcaStrokeDistance
         Disp_Orca_Speed.CurrentValue = ParentObj.OrcaStrokeSpeed

@@ -1,8 +1,11 @@
 ' Job 11: "Process" turns a validation log into &lt;name&gt;_calc.xlsx through Post_cal and the Excel stand-in; "Kill excel"
 ' ends the Excel processes.
+Imports System.Globalization
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports System.Xml.Linq
 
 <TestFixture>
 Public Class PostProcessTests
@@ -23,11 +26,27 @@ Public Class PostProcessTests
         Return file
     End Function
 
-    ''' <summary>Every XML part of an .xlsx as one text.</summary>
-    Private Shared Function WorkbookText(file As String) As String
-        Using zip = ZipFile.OpenRead(file)
-            Return String.Concat(zip.Entries.Select(Function(e) New StreamReader(e.Open()).ReadToEnd()))
+    ''' <summary>The cells of one sheet of a saved .xlsx by reference: numbers and texts as they stand, formulas as "=…".</summary>
+    Friend Shared Function Sheet(book As String, name As String) As Dictionary(Of String, String)
+        Dim main As XNamespace = "http://schemas.openxmlformats.org/spreadsheetml/2006/main"
+        Using zip = ZipFile.OpenRead(book)
+            Dim load = Function(part As String) XDocument.Load(zip.GetEntry(part).Open())
+            Dim id = load("xl/workbook.xml").Descendants(main + "sheet").First(Function(s) s.@name = name).Attributes.First(Function(a) a.Name.LocalName = "id").Value
+            Dim target = load("xl/_rels/workbook.xml.rels").Root.Elements.First(Function(r) r.@Id = id).@Target.TrimStart("/"c)
+            Return load(If(target.StartsWith("xl/"), target, "xl/" & target)).Descendants(main + "c").ToDictionary(
+                Function(c) c.@r, Function(c) If(c.Element(main + "f") Is Nothing, c.Value, "=" & c.Element(main + "f").Value))
         End Using
+    End Function
+
+    ''' <summary>What a cell comes to: a formula is worked out from the cells it reads, as Excel does on opening the file.</summary>
+    Friend Shared Function Calculated(cells As Dictionary(Of String, String), ref As String) As Double
+        Dim f = cells(ref.ToUpper)
+        If Not f.StartsWith("=") Then Return Double.Parse(f, CultureInfo.InvariantCulture)
+        Dim expr = Regex.Replace(f.Substring(1), "\$?([A-Z]+)\$?(\d+)", Function(m) "(" & Calculated(cells, m.Groups(1).Value & m.Groups(2).Value).ToString("0.0###################", CultureInfo.InvariantCulture) & ")", RegexOptions.IgnoreCase)
+        expr = Regex.Replace(expr, "(\([^()]*\))\^2", "($1*$1)")
+        Dim root = expr.StartsWith("SQRT(")
+        Dim v = Convert.ToDouble(New DataTable().Compute(If(root, expr.Substring(4), expr), ""))
+        Return If(root, Math.Sqrt(v), v)
     End Function
 
     <OneTimeSetUp>
@@ -58,13 +77,17 @@ Public Class PostProcessTests
         answer.Dispose()
         Assert.AreEqual("Data is ready, do you want to open it?|No", Ui.Shown.Last)
         Dim book = Path.Combine(Folder, "BRIRIRO-700_log process_calc.xlsx")
-        Dim text = WorkbookText(book)
-        StringAssert.Contains("name=""Raw""", text)
-        StringAssert.Contains("name=""Chart""", text)
-        ' Calibrated columns are formulas down to the last row (30); the chart sheet repeats the cone id.
-        StringAssert.Contains("(A30-$B$8)*$B$9", text)
-        StringAssert.Contains("SQRT(E30^2+F30^2)", text)
-        StringAssert.Contains("DS15 cone", text)
+        ' The calibrated columns come from the log's values with the header's zeros and gains. Row 14 holds its fourth
+        ' sample: load cell 1500, qc, fs and u2 15000, 2700 and 150 over their zeros, ix 0.3 and iy 0.2.
+        Dim raw = Sheet(book, "Raw")
+        Assert.AreEqual(15, Calculated(raw, "H14"), 0.000001, "load cell (1500 - 1200) x 0.05 kN")
+        Assert.AreEqual(1.8, Calculated(raw, "I14"), 0.000001, "qc")
+        Assert.AreEqual(0.081, Calculated(raw, "J14"), 0.000001, "fs")
+        Assert.AreEqual(0.0015, Calculated(raw, "K14"), 0.000001, "u2")
+        Assert.AreEqual(Math.Sqrt(0.13), Calculated(raw, "G14"), 0.000001, "combined inclination")
+        Assert.AreEqual(95, Calculated(raw, "H30"), 0.000001, "the last sample")
+        ' The chart sheet names the cone.
+        Assert.AreEqual("DS15 cone", Sheet(book, "Chart")("N40"))
         FileAssert.Exists(Path.ChangeExtension(log, ".txt"))
     End Sub
 

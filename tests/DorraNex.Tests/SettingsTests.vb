@@ -52,14 +52,20 @@ Public Class SettingsTests
             StringAssert.IsMatch("QualityAsStaus[^/]*<value>True", userConfig)
 
             Dim log As LogWatch = Nothing
-            restarted = Steps.Restart(log, {})
+            ' The sheave factors are stored when a sheave is scanned; one is stored here as that does.
+            restarted = Steps.Restart(log, {"SheaveConversionFactorDistance", "3"})
             Assert.AreEqual("127.0.0.250", restarted.TxtBxBRIRIRO700IP.Text)
             Assert.AreEqual(rawFolder, restarted.TxtBxRawDataLocation.Text)
             Assert.AreEqual(calFolder, restarted.TxtBxRawCalibrationLocation.Text)
             Assert.AreEqual("38400", restarted.COMPortBaudrate.Text)
             Assert.IsTrue(restarted.ChcKBxWarningStatus.Checked AndAlso restarted.ChckBxCommunicationQuality.Checked)
-            ' The values stored after the baud rate are not read back under Mono: the baud-rate box's handler closes a
-            ' writable handle on the key while Load still reads through its own (see StartTests.Stored).
+            ' Read after boxes whose change handlers open and close the same registry key.
+            Assert.AreEqual("5 Hz", restarted.FreqOutSelect.Text)
+            Assert.IsTrue(restarted.auto_check.Checked AndAlso restarted.cb_inv.Checked AndAlso restarted.ChcBoxCPTestAlarm.Checked AndAlso restarted.ChcBoxOrca.Checked)
+            CollectionAssert.IsSubsetOf({"GEF", "Orca"}, StartTests.Tabs(restarted))
+            Assert.AreEqual(3D, restarted.SheaveConversionFactorDistance)
+            ' Autoscan ran the start-up at Load: nothing answers on 127.0.0.250.
+            StringAssert.Contains("BRIRIRO-700 is offline", restarted.TxtBoxStatusLog.Text)
         Finally
             If restarted IsNot Nothing Then Steps.CloseRestarted(restarted)
             For Each b In boxes

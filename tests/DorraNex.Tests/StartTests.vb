@@ -82,12 +82,9 @@ Public Class StartTests
         Steps.RestoreRegistry(saved)
     End Sub
 
-    ''' <summary>Restarts with these values stored besides the gateway's address. Under Mono, closing a writable handle on a
-    ''' key makes every other open handle on it read Nothing, so Load reads the stored values only up to the first control
-    ''' whose handler stores a value; a baud rate outside the list (shown as plain text, which the code allows) keeps the
-    ''' baud-rate box, read early, from being that control.</summary>
+    ''' <summary>Restarts with these values stored besides the gateway's address.</summary>
     Private Function Stored(ByRef log As LogWatch, ParamArray values As String()) As Mainform
-        Return Steps.Restart(log, {"GMEIP", Run.Ip, "default_com_baudrate", "4800"}.Concat(values).ToArray)
+        Return Steps.Restart(log, {"GMEIP", Run.Ip}.Concat(values).ToArray)
     End Function
 
     Friend Shared Function Tabs(f As Mainform) As String()
@@ -100,7 +97,7 @@ End Class
 Friend Module Steps
     ''' <summary>Registry values the start and settings tests change; saved before and put back after.</summary>
     Private ReadOnly Names As String() = {"GMEIP", "default_raw", "default_cal", "default_com", "default_com_baudrate", "refreshrate",
-        "autoscan", "invertion", "GSNTimeout", "orcagui", "MemoMode", "CPTestAlarm"}
+        "autoscan", "invertion", "GSNTimeout", "orcagui", "MemoMode", "CPTestAlarm", "SheaveConversionFactorDistance"}
     Private pick As String
     Private WithEvents Picker As New Timer With {.Interval = 100}
 
@@ -126,7 +123,8 @@ Friend Module Steps
                 key.SetValue(values(i), values(i + 1))
             Next
         End Using
-        ' A forgotten key closed by the finalizer during Load would end Load's reading (see StartTests.Stored).
+        ' Under Mono, closing a handle of the key empties every other handle of it; a forgotten key closed by the finalizer
+        ' during Load would end Load's reading.
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Dim f As New Mainform()

@@ -97,7 +97,12 @@ Public Class ValidationTests
         Ui.Answer("No")
         w.BtnProcess.PerformClick()
         Assert.AreEqual("Data is ready, do you want to open it?|No", Ui.Shown.Last)
-        FileAssert.Exists(logFile.Replace(".csv", "_calc.xlsx"))
+        ' The workbook's load column starts with the log's first sample: (raw - zero) x gain of the log's header.
+        Dim lines = text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).ToList
+        Dim header = Function(label As String) CDbl(lines.First(Function(l) l.StartsWith("E|" & label & "|")).Split("|"c)(2))
+        Dim first = CDbl(lines(lines.IndexOf("E|LC raw|qc_raw|fs_raw|u2_raw|ix_deg|iy_deg") + 1).Split("|"c)(2))
+        Dim raw = PostProcessTests.Sheet(logFile.Replace(".csv", "_calc.xlsx"), "Raw")
+        Assert.AreEqual((first - header("Loadcell zero")) * header("Loadcell raw2kn gain"), PostProcessTests.Calculated(raw, "H11"), 0.000001)
     End Sub
 
     <Test, Order(4)>

@@ -115,6 +115,9 @@ Public Class WirelineTests
         Assert.IsTrue(Ui.WaitFor(Function() d.GroupBox_Orca.ForeColor = Color.Black AndAlso d.GroupBox_Sheave.ForeColor = Color.Red, 5))
         Assert.AreEqual(Color.Red, d.GroupBox_Latch.ForeColor)
         Assert.IsTrue(Ui.WaitFor(Function() Run.Main.OrcaStrokeDistance > 1 AndAlso Math.Abs(d.Disp_Orca_Distance.CurrentValue - Run.Main.OrcaStrokeDistance) <= 1, 5))
+        ' The Signal gauge shows the link quality (received of sent, in %) that the main window shows.
+        Assert.IsTrue(Ui.WaitFor(Function() Run.Main.ApprovedSignalQualityIndicator > 50 AndAlso d.Disp_Orca_Signal.CurrentValue.ToString = Run.Main.LblSignalQuality.Text, 15),
+                      d.Disp_Orca_Signal.CurrentValue & " % on the gauge, " & Run.Main.LblSignalQuality.Text & " in the main window")
 
         ' A click on the signal gauge opens the keypad: 1, 0, 0 and OK set its low alarm to 100 %.
         Dim title = ""
