@@ -174,10 +174,18 @@ Public Class AdvancedModeTests
     <Test, Order(5)>
     Public Sub EraseFlashEmptiesTheActiveConesFlash()
         Advanced.StopCommunication()
-        Assert.Greater(Run.Gateway.Find(Cone).Records.Count, 0, "the cone recorded while sampling")
+        Dim records = Run.Gateway.Find(Cone).Records
+        Assert.Greater(records.Count, 0, "the cone recorded while sampling")
+        Dim recorded As List(Of String)
+        SyncLock records
+            recorded = records.ToList
+        End SyncLock
         Advanced.Press(Run.Main.BtnEraseEEPROM)
         Assert.IsTrue(Ui.WaitFor(Function() Run.Main.MemoDataTable.Controls.OfType(Of Button).Any(Function(b) CStr(b.Tag) = Cone AndAlso b.Text = "Erased"), 5), "the cone's erase button shows the device's answer")
-        Assert.AreEqual(0, Run.Gateway.Find(Cone).Records.Count)
+        ' The cone goes on sampling, so a new record may follow the erase; none of the earlier ones is left.
+        SyncLock records
+            CollectionAssert.IsEmpty(records.Intersect(recorded))
+        End SyncLock
     End Sub
 
     <Test, Order(6)>
