@@ -277,7 +277,6 @@ Partial Class Mainform
                 ChcBoxCPTestAlarm.Checked = False
             End If
 
-            ' Under Mono, closing another handle of this key (the handlers of the boxes set above do) closes this one too.
             regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
 
             ' A missing value takes a separate path that creates a key named GSNTimeout directly
