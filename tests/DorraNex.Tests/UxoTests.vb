@@ -14,6 +14,8 @@ Public Class UxoTests
         Assert.IsTrue(Run.Main.TabControl1.TabPages.Contains(Run.Main.TabUXO))
         Run.Main.TabControl1.SelectedTab = Run.Main.TabUXO
         Run.Main.TxtBxPuls2cmUXO.Text = "23"
+        ' As a user does, the test starts once the tab shows the tool's tilt (zeroing reads its latest reply).
+        Assert.IsTrue(Ui.WaitFor(Function() Run.Main.TxtBxUXOIx.Text <> "", 10), "the tool's tilt")
     End Sub
 
     ''' <summary>Presses "Stop test" and waits for the CSV to be written.</summary>
