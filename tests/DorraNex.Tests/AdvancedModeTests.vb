@@ -175,11 +175,11 @@ Public Class AdvancedModeTests
     Public Sub EraseFlashEmptiesTheActiveConesFlash()
         Advanced.StopCommunication()
         Dim records = Run.Gateway.Find(Cone).Records
-        Assert.Greater(records.Count, 0, "the cone recorded while sampling")
         Dim recorded As List(Of String)
         SyncLock records
             recorded = records.ToList
         End SyncLock
+        Assert.Greater(recorded.Count, 0, "the cone recorded while sampling")
         Advanced.Press(Run.Main.BtnEraseEEPROM)
         Assert.IsTrue(Ui.WaitFor(Function() Run.Main.MemoDataTable.Controls.OfType(Of Button).Any(Function(b) CStr(b.Tag) = Cone AndAlso b.Text = "Erased"), 5), "the cone's erase button shows the device's answer")
         ' The cone goes on sampling, so a new record may follow the erase; none of the earlier ones is left.
