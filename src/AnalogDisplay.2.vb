@@ -244,7 +244,6 @@ Friend Class AnalogDisplay
     ''' layout.
     ''' </summary>
     Private Sub Gauge_Resize(sender As Object, e As EventArgs) Handles Me.Load, Gauge.LocationChanged, Gauge.Resize
-        PlaceGauge()
         Alarm.Width = Me.Width - 7
         Alarm.Height = Me.Height - 7
         ' Width 96 and gauge width 19 give 48 - 9.5 - 2 = 36.5, stored as 36.
@@ -256,6 +255,7 @@ Friend Class AnalogDisplay
         LblAlarmValue.Left = LblMaxValue.Left
         LblMaxValue.Top = Gauge.Top - LblMaxValue.Height / 2 - 3
         LblMinValue.Top = Gauge.Bottom - LblMinValue.Height / 2 + 3
+        PlaceGauge()
     End Sub
 #End Region
     Public Delegate Sub ClickedEventHandler(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -297,8 +297,8 @@ Friend Class AnalogDisplay
     Private Sub PlaceGauge()
         If _UpdateEnabled Then
             If UseAlarmRange Then
-                Dim Frac As Single = Limit(0, (_AlarmValue - _MinValue) / (_MaxValue - _MinValue), 1)
-                Dim Delta As Double = (_MaxValue - _MinValue) / 20 '5% Gauge that is outside the alarm limit
+                Dim Frac As Single = Limit(0, (CDbl(_AlarmValue) - _MinValue) / (CDbl(_MaxValue) - _MinValue), 1)
+                Dim Delta As Double = (CDbl(_MaxValue) - _MinValue) / 20 '5% Gauge that is outside the alarm limit
                 If NonLiniar Then Frac = NonLiniarAlarmFrac
                 If _AutoScale Then
                     If _AlarmHigh Then
@@ -310,10 +310,10 @@ Friend Class AnalogDisplay
                         ' gauge.
                         MaxDisplayValue = IIf(Frac > AutoScaleLow And Frac < AutoScaleHigh, _MaxValue, Int((_AlarmValue + Delta) * (2 - AutoScaleHigh) / 5) * 5)
                     Else
-                        ' A low alarm keeps the bottom at 0 when it lies between 5% and 40% of the
+                        ' A low alarm keeps the bottom at MinValue when it lies between 5% and 40% of the
                         ' range. Otherwise the bottom becomes (alarm - 5% of range) * 1.05,
                         ' rounded down to a multiple of 5.
-                        MinDisplayValue = IIf(Frac < 1 - AutoScaleLow And Frac > 1 - AutoScaleHigh, 0, Int((_AlarmValue - Delta) * (2 - AutoScaleHigh) / 5) * 5)
+                        MinDisplayValue = IIf(Frac < 1 - AutoScaleLow And Frac > 1 - AutoScaleHigh, _MinValue, Int((_AlarmValue - Delta) * (2 - AutoScaleHigh) / 5) * 5)
                         MaxDisplayValue = _MaxValue
                     End If
                     Frac = Limit(0, (_AlarmValue - MinDisplayValue) / (MaxDisplayValue - MinDisplayValue), 1)
@@ -373,6 +373,7 @@ Friend Class AnalogDisplay
         A_UpdateNow = False
         Unit = Obj.Unit
         DisplayName = Obj.DisplayName
+        UseAlarmRange = Obj.UseAlarmRange
         _NonLiniar = Obj.NonLiniar
         _AutoScale = Obj.AutoScale
         _MinAlarmValue = Obj.MinValueAlarm
@@ -381,9 +382,10 @@ Friend Class AnalogDisplay
         _MaxValue = Obj.MaxValue
         _AlarmValue = Obj.AlarmValue
         _AlarmHigh = Obj.AlarmHigh
-        ' Setting the field leaves the button and alarm state as they are, while the property also
-        ' hides the button and recomputes the alarm.
+        ' Setting the field leaves the button as it is, while the property also hides the button.
+        ' The alarm state is recomputed either way.
         If NoAlarm Then _AlarmDisabled = True Else AlarmDisabled = Obj.AlarmDisabled
+        AlarmActive = CheckAlarm()
         Z_UpdateNow = True
     End Sub
 #End Region
