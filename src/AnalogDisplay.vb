@@ -23,13 +23,11 @@ Class AnalogDisplay
     End Sub
 
     ''' <summary>
-    ''' Runs on load and when the bar moves or resizes. PlaceGauge runs first, so it places the
-    ''' alarm label against the min and max labels' previous positions. The bar is then centred and
-    ''' those labels are hung off its ends.
+    ''' Runs on load and when the bar moves or resizes. The bar is centred and the min and max
+    ''' labels are hung off its ends, then PlaceGauge places the alarm label against their new
+    ''' positions.
     ''' </summary>
     Private Sub Gauge_Resize(sender As Object, e As EventArgs) Handles Gauge.Resize, Gauge.LocationChanged, Me.Load
-        PlaceGauge()
-
         Alarm.Width = Me.Width - 7
         Alarm.Height = Me.Height - 7
 
@@ -44,6 +42,8 @@ Class AnalogDisplay
 
         LblMaxValue.Top = Gauge.Top - LblMaxValue.Height / 2 - 3
         LblMinValue.Top = Gauge.Bottom - LblMinValue.Height / 2 + 3
+
+        PlaceGauge()
     End Sub
 
     ''' <summary>
@@ -113,10 +113,10 @@ Class AnalogDisplay
                         ' 0.82.
                         MaxDisplayValue = IIf(Frac > AutoScaleLow And Frac < AutoScaleHigh, _MaxValue, Int((_AlarmValue + DeltaValue) * (2 - AutoScaleHigh) / 5) * 5)
                     Else
-                        ' For a low alarm the bottom is 0 when Frac lies between 0.05 and 0.4.
-                        ' Otherwise it is (alarm - headroom) * 1.05, rounded down to a multiple of
-                        ' 5, so max 1000 with alarm 800 gives 785.
-                        MinDisplayValue = IIf(Frac < 1 - AutoScaleLow And Frac > 1 - AutoScaleHigh, 0, Int((_AlarmValue - DeltaValue) * (2 - AutoScaleHigh) / 5) * 5)
+                        ' For a low alarm the bottom is the minimum when Frac lies between 0.05 and
+                        ' 0.4. Otherwise it is max - (max - alarm + headroom) * 1.05, rounded down
+                        ' to a multiple of 5, so max 1000 with alarm 800 gives 735.
+                        MinDisplayValue = IIf(Frac < 1 - AutoScaleLow And Frac > 1 - AutoScaleHigh, _MinValue, Int((_MaxValue - (_MaxValue - _AlarmValue + DeltaValue) * (2 - AutoScaleHigh)) / 5) * 5)
                         MaxDisplayValue = _MaxValue
                     End If
 
@@ -259,6 +259,7 @@ Class AnalogDisplay
         Set(ByVal value As Boolean)
             Me._AlarmHigh = value
             PlaceGauge()
+            AlarmActive = CheckAlarm()
         End Set
     End Property
 
@@ -429,6 +430,7 @@ Class AnalogDisplay
         A_UpdateNow = False
         Me.Unit = Obj.Unit
         Me.DisplayName = Obj.DisplayName
+        Me.UseAlarmRange = Obj.UseAlarmRange
         Me._NonLiniar = Obj.NonLiniar
         Me._AutoScale = Obj.AutoScale
         Me._MinAlarmValue = Obj.MinValueAlarm
@@ -438,8 +440,8 @@ Class AnalogDisplay
         Me._AlarmValue = Obj.AlarmValue
         Me._AlarmHigh = Obj.AlarmHigh
         If NoAlarm Then
-            ' The field is set directly, so AlarmActive is not re-evaluated on this path.
-            _AlarmDisabled = True
+            ' The source's setting is ignored and the alarm is disabled here.
+            Me.AlarmDisabled = True
         Else
             Me.AlarmDisabled = Obj.AlarmDisabled
         End If
