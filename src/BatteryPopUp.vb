@@ -31,7 +31,11 @@ Public Class BatteryPopUp
 	End Sub
 
 	Private Sub AliveTimer_Handler(sender As Object, e As EventArgs) Handles AliveTimer.Tick
-		If AliveStopwatch.ElapsedMilliseconds >= 2000 Then Me.Close()
+		If AliveStopwatch.ElapsedMilliseconds >= 2000 Then
+			AliveTimer.Stop()
+			AliveTimer.Dispose()
+			Me.Close()
+		End If
 
 	End Sub
 End Class
