@@ -56,6 +56,13 @@ Friend Class DigitalInputRxTx
         End Get
         Set(value As String)
             Try
+                If WriteThread.IsAlive OrElse ReadThread.IsAlive Then
+                    KillMe = True
+                    If ComPort.IsOpen Then ComPort.Close()
+                    WriteThread.Join()
+                    ReadThread.Join()
+                    KillMe = disposed
+                End If
                 If ComPort.IsOpen Then ComPort.Close()
                 ComPort.PortName = value
                 If value = "" Then Exit Property
