@@ -92,6 +92,9 @@ Partial Friend Class Mainform
         End If
         TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Processing wireline records, this can take a while" & vbNewLine)
 
+        Dim xlapp As Object = Nothing
+        Dim xlbook As Excel.Workbook = Nothing
+        Dim PreProcessSW As StreamWriter = Nothing
         Try
             Dim ts As DateTime = DateTime.Now
             ' The name carries the current time to the second, so each run writes a new workbook;
@@ -103,10 +106,10 @@ Partial Friend Class Mainform
                 File.Delete(s)
             End If
             'spreadsheet
-            Dim xlapp As Object = CreateObject("Excel.Application")
+            xlapp = CreateObject("Excel.Application")
             ' The Excel instance is late bound; if it cannot be created, control lands in the
             ' outer Catch and the fallback export runs.
-            Dim xlbook As Excel.Workbook = xlapp.Workbooks.Add
+            xlbook = xlapp.Workbooks.Add
             Dim xlsheet As Excel.Worksheet = xlapp.Worksheets(1)
             xlsheet.Name = "Raw data"
 
@@ -127,19 +130,19 @@ Partial Friend Class Mainform
             Dim sp_out_str As String = ""
             Dim ec_out_str As String = ""
             Dim processedstring As String = ""
-            Dim ctr As Int16 = 0
+            Dim ctr As Integer = 0
             ' WriteLine already ends each line, and every text passed to it also ends in
             ' vbNewLine, so each log entry is followed by a blank line.
-            Dim PreProcessSW As StreamWriter = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & ts.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
+            PreProcessSW = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & ts.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
             Try
                 ' B2 to B7 are the zero and gain cells that the J, K and L formulas read; B8 to
                 ' B11 hold the x and y tilt zero and scale factors.
                 xlsheet.Range("B1").Value = current_cone_typen
-                xlsheet.Range("B2").Value = _qc_zero
+                xlsheet.Range("B2").Value = Wireline_qc_zero
                 xlsheet.Range("B3").Value = gain_ch1.ToString()
-                xlsheet.Range("B4").Value = _fs_zero
+                xlsheet.Range("B4").Value = Wireline_fs_zero
                 xlsheet.Range("B5").Value = gain_ch2.ToString()
-                xlsheet.Range("B6").Value = _u_zero
+                xlsheet.Range("B6").Value = Wireline_u2_zero
                 xlsheet.Range("B7").Value = gain_ch3.ToString()
                 xlsheet.Range("B8").Value = Wireline_zero_ixiy0
                 xlsheet.Range("B9").Value = Wireline_k_ixiy0
@@ -164,6 +167,7 @@ Partial Friend Class Mainform
                 TxtBoxStatusLog.SelectionColor = Drawing.Color.Black
                 Console.WriteLine("Error! - cone info missing")
                 Console.WriteLine(ex.ToString)
+                CloseWirelineOutputs(xlapp, xlbook, PreProcessSW)
                 GoTo LeaveSub
             End Try
 
@@ -308,6 +312,7 @@ Partial Friend Class Mainform
                             Catch ex As Exception
                                 Console.WriteLine("cone_out_str build error:")
                                 Console.WriteLine(ex.Message)
+                                If pack_length < 2 Then pack_length = 2
 
                             End Try
                             ' Advance to the packet's last byte so that Step 2 lands on the next
@@ -338,7 +343,7 @@ Partial Friend Class Mainform
                             tempcount += 1
                             ' Progress is based on the record index: for example, k = 5 of 11
                             ' records gives Truncate(500 / 10) = 50%.
-                            Dim value As Double = Truncate((k * 100.0) / (temp_flash_ls.Count - 1))
+                            Dim value As Double = Truncate((k * 100.0) / Max(temp_flash_ls.Count - 1, 1))
                             SetProcessButtons(value.ToString() & "%")
 
                             'write processed data to spreadsheet file
@@ -432,6 +437,7 @@ Partial Friend Class Mainform
         Catch ex As Exception
             ' Any exception in the Excel path hands the same calibration values to
             ' DumpDataSpreadsheetlight for the fallback export.
+            CloseWirelineOutputs(xlapp, xlbook, PreProcessSW)
             DumpDataSpreadsheetlight(current_cone_typen, Wireline_qc_zero, Wireline_fs_zero, Wireline_u2_zero, gain_ch1, gain_ch2, gain_ch3, Wireline_zero_ixiy0, Wireline_zero_ixiy1, Wireline_k_ixiy0, Wireline_k_ixiy1)
         End Try
 
@@ -439,6 +445,24 @@ Partial Friend Class Mainform
 LeaveSub:
 
 
+    End Sub
+
+    Private Sub CloseWirelineOutputs(xlapp As Object, xlbook As Excel.Workbook, sw As StreamWriter)
+        Try
+            If sw IsNot Nothing Then sw.Close()
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+        End Try
+        Try
+            If xlbook IsNot Nothing Then xlbook.Close(False)
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+        End Try
+        Try
+            If xlapp IsNot Nothing Then xlapp.Quit()
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+        End Try
     End Sub
 #End Region
 
