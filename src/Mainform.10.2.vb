@@ -332,11 +332,15 @@ Partial Friend Class Mainform
         Dim temp_value As Single
         Dim output As String
         ' Requires at least 11 characters, or Substring(3, 8) throws. "01131.0000E" gives 11
-        ' degrees plus 31.0000 / 60 minutes, which is 11.516667. The hemisphere letter is not read
-        ' here, so the result is never negative.
+        ' degrees plus 31.0000 / 60 minutes, which is 11.516667. A "W" hemisphere letter makes
+        ' the result negative.
         degree = Convert.ToInt16(input.Substring(0, 3))
         temp_value = Val(input.Substring(3, 8)) / 60
-        output = Format((degree + temp_value), "0.000000").ToString.Replace(",", ".")
+        If input.ToLower.Contains("w") = True Then
+            output = Format((-1 * (degree + temp_value)), "0.000000").ToString.Replace(",", ".")
+        Else
+            output = Format((degree + temp_value), "0.000000").ToString.Replace(",", ".")
+        End If
         Return output
     End Function
     'COM port selection------------------------------------------------------------
@@ -385,7 +389,12 @@ Partial Friend Class Mainform
                 regKey = Registry.CurrentUser.OpenSubKey(RegSubKey, False)
                 ' Without a port in the combo box, the port name comes from the registry value
                 ' saved by COMPortSelect.
-                Bririro500.PortName = regKey.GetValue("default_com")
+                If regKey IsNot Nothing Then
+                    If regKey.GetValue("default_com") IsNot Nothing Then
+                        Bririro500.PortName = regKey.GetValue("default_com")
+                    End If
+                    regKey.Close()
+                End If
             End If
             ' Convert.ToInt32 throws if the combo text is not a number.
             Bririro500.BaudRate = Convert.ToInt32(COMPortBaudrate.Text)
