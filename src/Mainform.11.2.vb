@@ -191,7 +191,7 @@ Partial Class Mainform
 
             ' Only the PC end is offered in the list and saved as default_com. The other end is
             ' shown for the test software.
-            If virtualcom_watch.ElapsedMilliseconds > 60000 Then
+            If virtualcom_watch.ElapsedMilliseconds > 30000 Then
                 BtnCreateNew.Enabled = True
                 Label8.Text = "Time out error"
                 virtualcom_watch.Reset()
@@ -260,7 +260,8 @@ Partial Class Mainform
             ' port names were requested. The loop ends when it appears, when KillThreads is set,
             ' or 30 s after the stopwatch was restarted in BtnCreateNew_Click.
             reg_Key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\\DEVICEMAP\\SERIALCOMM", False)
-            a = reg_Key.GetValue("\Device\com0com20", "") <> ""
+            a = reg_Key IsNot Nothing AndAlso reg_Key.GetValue("\Device\com0com20", "") <> ""
+            If reg_Key IsNot Nothing Then reg_Key.Close()
             UpdateTextBox(IIf(a = True, "Success", "Installing"))
             System.Threading.Thread.Sleep(100)
         Loop Until (a = True Or KillThreads = True Or virtualcom_watch.ElapsedMilliseconds > 30000)
@@ -376,7 +377,9 @@ Partial Class Mainform
                 If TxtBoxStatusLog.Lines.Count >= 100 Then
                     Dim lines As List(Of String) = TxtBoxStatusLog.Lines.ToList
                     lines.RemoveAt(0)
+                    RemoveHandler TxtBoxStatusLog.TextChanged, AddressOf TxtBoxStatusLog_TextChanged
                     TxtBoxStatusLog.Lines = lines.ToArray
+                    AddHandler TxtBoxStatusLog.TextChanged, AddressOf TxtBoxStatusLog_TextChanged
                 End If
 
                 TxtBoxStatusLog.SelectionStart = TxtBoxStatusLog.Text.Length
