@@ -70,12 +70,15 @@ Partial Friend Class Mainform
                 str = ""
                 str2 = ""
                 ' Latitude and longitude are the first two comma fields before any "|". A record
-                ' without a comma makes the index throw, and the outer catch ends the whole tick.
-                str = gps_rec.Last.Split("|")(0).Split(",")(0)
+                ' without a comma leaves the longitude empty.
+                Dim gps_fields As String() = gps_rec.Last.Split("|")(0).Split(",")
+                str = gps_fields(0)
                 If Not str = "" Then
                     lb_lat.Text = Gpgga_to_lat(str)
                 End If
-                str2 = gps_rec.Last.Split("|")(0).Split(",")(1)
+                If gps_fields.Length > 1 Then
+                    str2 = gps_fields(1)
+                End If
                 If Not str2 = "" Then
                     lb_lng.Text = Gpgga_to_long(str2)
                 End If
@@ -156,12 +159,11 @@ Partial Friend Class Mainform
                                         data_all_list(ii)(3).Text = Convert.ToInt16(pidList_String(ii).Substring(48, 4), 16).ToString 'incliniation X
                                         data_all_list(ii)(4).Text = Convert.ToInt16(pidList_String(ii).Substring(44, 4), 16).ToString 'incliniation Y
                                         If EngineeringRequired = True Then
-                                            ' gain_ch(0) is applied twice here, once at full
-                                            ' precision and once rounded to 2 decimals. For
-                                            ' example, raw 1500, zero 500 and gain 1.234 give 1000
-                                            ' × 1.234 × 1.23 = 1517.82. Val of an empty zero box
-                                            ' is 0.
-                                            display_all_list(ii)(0).Text = ((((Val(data_all_list(ii)(0).Text) - Val(qc_zero.Text))) * gain_ch(0)) * CDbl(gain_ch(0).ToString("f2"))) 'CORRECTION FACTOR ADDED
+                                            ' gain_ch(0) is applied once here, times area_ch(0).
+                                            ' For example, raw 1500, zero 500, gain 1.234 and area
+                                            ' 1 give 1000 × 1.234 × 1 = 1234.00. Val of an empty
+                                            ' zero box is 0.
+                                            display_all_list(ii)(0).Text = (((Val(data_all_list(ii)(0).Text) - Val(qc_zero.Text)) * gain_ch(0)) * area_ch(0)).ToString("f2")
                                             Try
                                                 display_all_list(ii)(2).Text = (((Val(data_all_list(ii)(2).Text) - Val(u_zero.Text)) * (gain_ch(2) * 10)) * Bar2MPa).ToString("f3")
                                             Catch ex As Exception
@@ -394,8 +396,8 @@ Partial Friend Class Mainform
                                         MessageBox.Show("Pulses at -113412851 error, from the following: " + pidList_String(ii).ToString)
                                     End If
                                     Console.WriteLine("Strange input from orcatool")
-                                    Console.WriteLine(Convert.ToInt32(pidList_String(ii).ToString))
-                                    Console.WriteLine(Convert.ToInt32(pidList_String(ii).Substring(16, 8).ToString))
+                                    Console.WriteLine(pidList_String(ii).ToString)
+                                    Console.WriteLine(Convert.ToInt32(pidList_String(ii).Substring(16, 8).ToString, 16))
                                 End If
                                 data_all_list(ii)(1).Text = Format((Val(data_all_list(ii)(0).Text) * 1) / Val(PulsesPerCm), "0.0")
 
@@ -409,9 +411,9 @@ Partial Friend Class Mainform
 
 
                                 ' The list grows until it holds OrcaRunningAvarage + 1 entries. A
-                                ' tick that finds it at that size only trims it back to
-                                ' OrcaRunningAvarage and adds no sample. The timestamp list is
-                                ' trimmed in step so that indexes stay paired.
+                                ' tick that finds it at that size trims it back to
+                                ' OrcaRunningAvarage and then adds the new sample. The timestamp
+                                ' list is trimmed in step so that indexes stay paired.
                                 If Orca_distance_list.Count < OrcaRunningAvarage + 1 Then
                                     Orca_distance_list.Add(Convert.ToDouble(data_all_list(ii)(1).Text))
                                     tsp_list_orca.Add(tsp_orca)
@@ -425,6 +427,8 @@ Partial Friend Class Mainform
                                         Orca_distance_list.RemoveAt(0)
                                         tsp_list_orca.RemoveAt(0)
                                     End Try
+                                    Orca_distance_list.Add(Convert.ToDouble(data_all_list(ii)(1).Text))
+                                    tsp_list_orca.Add(tsp_orca)
                                 End If
 
 
@@ -561,7 +565,7 @@ Partial Friend Class Mainform
                                     ' 26. It uses the same scaling.
                                     tsp_sheave = (Convert.ToUInt64(pidList_String(ii).Substring(34, 16), 16) * 10) / 1000000.0
                                     ' The list holds at most 10 samples. A tick that finds it full
-                                    ' only drops the oldest sample and adds none.
+                                    ' drops the oldest sample before adding the new one.
                                     If Sheave_distance_list.Count < 10 Then
                                         Sheave_distance_list.Add(Convert.ToDouble(data_all_list(ii)(1).Text))
                                         tsp_list_sheave.Add(tsp_sheave)
@@ -575,6 +579,8 @@ Partial Friend Class Mainform
                                             Sheave_distance_list.RemoveAt(0)
                                             tsp_list_sheave.RemoveAt(0)
                                         End Try
+                                        Sheave_distance_list.Add(Convert.ToDouble(data_all_list(ii)(1).Text))
+                                        tsp_list_sheave.Add(tsp_sheave)
 
 
                                     End If
