@@ -503,13 +503,15 @@ Partial Class Mainform
 
             ' The install process is not waited on. Instead, the SERIALCOMM device map is checked
             ' every 100 ms for a fixed device value. The loop ends when that value appears, when
-            ' KillThreads is set, or when 30 s have passed on virtualcom_watch. Progress is shown
+            ' KillThreads is set, or when 60 s have passed on virtualcom_watch. Progress is shown
             ' on the button.
             Do
-                comport_exist = Registry.LocalMachine.OpenSubKey("HARDWARE\\DEVICEMAP\\SERIALCOMM", False).GetValue("\Device\com0com20", "") <> ""
+                Using serialcomm As RegistryKey = Registry.LocalMachine.OpenSubKey("HARDWARE\\DEVICEMAP\\SERIALCOMM", False)
+                    comport_exist = serialcomm IsNot Nothing AndAlso CStr(serialcomm.GetValue("\Device\com0com20", "")) <> ""
+                End Using
                 UpdateTextBox(IIf(comport_exist, "Success", "Installing"))
                 System.Threading.Thread.Sleep(100)
-            Loop Until comport_exist Or KillThreads Or virtualcom_watch.ElapsedMilliseconds > 30000
+            Loop Until comport_exist Or KillThreads Or virtualcom_watch.ElapsedMilliseconds > 60000
 
             Updatecomport()
         End If
@@ -622,11 +624,13 @@ Partial Class Mainform
                     all_rec_raw.Insert(0, TxtBoxStatusLog.Lines(TxtBoxStatusLog.Lines.Count - 2) & vbNewLine)
                 End If
                 ' Once the box holds 100 lines, the oldest line is removed. Assigning Lines
-                ' replaces Text, which raises this handler again.
+                ' replaces Text, so this handler is detached while it is assigned.
                 If TxtBoxStatusLog.Lines.Count >= 100 Then
                     Dim temp As List(Of String) = TxtBoxStatusLog.Lines.ToList
                     temp.RemoveAt(0)
+                    RemoveHandler TxtBoxStatusLog.TextChanged, AddressOf TxtBoxStatusLog_TextChanged
                     TxtBoxStatusLog.Lines = temp.ToArray()
+                    AddHandler TxtBoxStatusLog.TextChanged, AddressOf TxtBoxStatusLog_TextChanged
                 End If
                 TxtBoxStatusLog.SelectionStart = TxtBoxStatusLog.Text.Length
                 TxtBoxStatusLog.ScrollToCaret()
