@@ -53,9 +53,9 @@ Partial Class Mainform
 
         ' Segment 0 is used only for normal channels below Y1. The reading is offset by the zero
         ' value, scaled so that Y1 maps to 1000, and the zero value is added back. Example with
-        ' zero 100, Y1 2000 and reading 1000: (1000 - 100) * 0.5 + 100 = 550.
+        ' zero 100, Y1 2000 and reading 1000: (1000 - 100) * (900 / 1900) + 100 = 526.
         If (channelOutput < ADBoxChannelY1Values(channelNumber) And calibrationTwo = False) Then
-            Dim temp As Double = (Convert.ToInt32((channelOutput - ADBoxChannelZeroValue(channelNumber)) * (1000.0 / ADBoxChannelY1Values(channelNumber)) + ADBoxChannelZeroValue(channelNumber)))
+            Dim temp As Double = (Convert.ToInt32((channelOutput - ADBoxChannelZeroValue(channelNumber)) * ((1000.0 - ADBoxChannelZeroValue(channelNumber)) / (ADBoxChannelY1Values(channelNumber) - ADBoxChannelZeroValue(channelNumber))) + ADBoxChannelZeroValue(channelNumber)))
 
             ' The 50 limit is tested on the value before correction. Convert.ToInt32 rounds half
             ' to even, so 49.5 becomes 50 and passes.
