@@ -44,12 +44,6 @@ Partial Friend Class Mainform
             Return
         End If
 
-        If gateway_attemp >= gateway_max_attemp Then
-            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) + "Updating node attemp exceeds" + Space(1) + vbNewLine)
-        End If
-
-        gateway_attemp = 0
-
         If total_found_node > 0 And gateway_attemp <= gateway_max_attemp And node_check < total_found_node Then
             If ready_for_next_node Then
                 node_check += 1
@@ -84,7 +78,7 @@ Partial Friend Class Mainform
             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) + "Updating node attemp exceeds" + Space(1) + vbNewLine)
         End If
 
-        If total_found_node < 0 Then
+        If total_found_node <= 0 Then
             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) + "No node is found" + Space(1) + vbNewLine)
 
         End If
