@@ -23,7 +23,7 @@ Partial Friend Class Mainform
         If f1.ToLower.Contains(".csv") = False Then f1 = f1 & ".csv"
         ' Example: "C:\data\log.csv" gives "C:\data\log.txt". The later output name is derived
         ' from this path.
-        Dim txt_f1 = f1.Replace(".csv", ".txt")
+        Dim txt_f1 = Microsoft.VisualBasic.Strings.Replace(f1, ".csv", ".txt", Compare:=CompareMethod.Text)
         If (File.Exists(txt_f1) = False) Then
             Dim myFile As FileStream = File.Create(txt_f1)
             myFile.Dispose()
@@ -37,6 +37,8 @@ Partial Friend Class Mainform
         Dim xlApp = New Microsoft.Office.Interop.Excel.Application
         Dim xlWorkBook As Workbook
         Dim last_row As Long = 0
+        Dim dres As DialogResult
+        Try
         xlWorkBook = xlApp.Workbooks.Open(txt_f1)
         ' These are FieldInfo pairs of (column, format): columns 1 and 2 both get format 2,
         ' xlTextFormat, so those fields are kept as text rather than converted.
@@ -45,7 +47,6 @@ Partial Friend Class Mainform
         cell_array(0, 1) = 2
         cell_array(1, 0) = 2
         cell_array(1, 1) = 2
-        Dim dres As DialogResult
         With xlWorkBook
             Dim raw_sheet As Excel.Worksheet = CType(.Worksheets(1), Excel.Worksheet)
             With raw_sheet
@@ -182,11 +183,14 @@ Partial Friend Class Mainform
                         .Values = raw_sheet.Range("h" & last_row.ToString & ":h11")
                         .Format.Line.ForeColor.RGB = RGB(255, 128, 0)
                     End With
+                    newseries_bb.Delete()
 
                 Else
                     With newseries4b
                         .Name = "LC bar"
                     End With
+                    newseries2.Delete()
+                    newseries3b.Delete()
 
                     With newseries_bb
                         .Name = "Pressure sensor"
@@ -347,11 +351,13 @@ Partial Friend Class Mainform
 
         End With
 
-
+        Finally
         'Excel Clean up
+        xlApp.DisplayAlerts = False
         xlApp.Quit()
-        ' Quit closes this Excel instance; the workbook is already closed above.
+        ' Quit closes this Excel instance and discards any workbook left open by an error above.
         xlApp = Nothing
+        End Try
 
 
         dres = MessageBox.Show("Data is ready, do you want to open it?", "Attention", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
@@ -363,8 +369,8 @@ Partial Friend Class Mainform
             Dim xl_exe = ""
             ' The output name is rebuilt from Input, not from the full path. A relative Input is
             ' therefore resolved against the current directory by File.Exists.
-            If Input.Contains(".csv") = True Then
-                xl_exe = Input.Replace(".csv", "_calc.xlsx")
+            If Input.ToLower.Contains(".csv") = True Then
+                xl_exe = Microsoft.VisualBasic.Strings.Replace(Input, ".csv", "_calc.xlsx", Compare:=CompareMethod.Text)
             Else
                 xl_exe = Input & "_calc.xlsx"
             End If
