@@ -47,12 +47,6 @@ Partial Class Mainform
                         sck_bririro.Send(msg, 0, msg.Length, SocketFlags.None)
                     Else
 
-                        If gateway_attemp >= gateway_max_attemp Then
-                            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Updating node attemp exceeds" & Space(1) & vbCrLf)
-                        End If
-                        ' Cleared on every pass through this branch, including before each node
-                        ' query.
-                        gateway_attemp = 0
                         If total_found_node > 0 And gateway_attemp <= gateway_max_attemp And node_check < total_found_node Then
                             If ready_for_next_node = True Then
                                 node_check += 1
@@ -93,7 +87,7 @@ Partial Class Mainform
                             If gateway_attemp > gateway_max_attemp Then
                                 TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Updating node attemp exceeds" & Space(1) & vbCrLf)
                             End If
-                            If total_found_node < 0 Then
+                            If total_found_node <= 0 Then
                                 TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "No node is found" & Space(1) & vbCrLf)
                             End If
                             If tweeter_is_found = True Then
