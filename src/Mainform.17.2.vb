@@ -104,10 +104,11 @@ Partial Class Mainform
             Else
                 ' A cancelled login always leaves write cal-file mode off.
                 enable_write_cal = False
+                cal_pp_pw_control = False
                 Exit Sub
             End If
         End If
-        ' The flag is cleared after every pass that does not cancel, so the next prompt defaults
+        ' The flag is cleared after every pass, so the next prompt defaults
         ' to write cal-file mode.
         cal_pp_pw_control = False
     End Sub
