@@ -21,7 +21,7 @@ Partial Friend Class Mainform
     Friend Shared Sub Post_cal_psensor(Input As String)
         ' Input may come with or without the extension: "C:\log\run1" becomes "C:\log\run1.csv",
         ' and "run1.csv" resolved against the current directory keeps its name. The test ignores
-        ' case, but the Replace below only matches a lower-case ".csv".
+        ' case, and so does the Replace below.
         Dim FullFilePath As String = System.IO.Path.GetFullPath(Input)
 
         If Not FullFilePath.ToLower().Contains(".csv") Then
@@ -29,7 +29,7 @@ Partial Friend Class Mainform
         End If
         ' The .txt twin sits next to the log and is the file Excel opens, so the .csv itself is
         ' only ever read by the copy below.
-        Dim FullFilePath2 As String = FullFilePath.Replace(".csv", ".txt")
+        Dim FullFilePath2 As String = Microsoft.VisualBasic.Strings.Replace(FullFilePath, ".csv", ".txt", Compare:=Microsoft.VisualBasic.CompareMethod.Text)
 
         ' Creates an empty placeholder and disposes the returned FileStream at once, so no open
         ' handle is left on the path the copy writes to.
@@ -56,6 +56,7 @@ Partial Friend Class Mainform
 
         ' Opening the .txt puts the imported log on sheet 1, which becomes "Raw"; sheets 2 to 5
         ' are inserted after it later, each by index.
+        Try
         xlWorkBook = xlApp.Workbooks.Open(FullFilePath2)
         ' Each pair is a column number and an Excel column data type, where 2 is xlTextFormat, so
         ' the first two split columns stay as text and the hex records and IDs are not turned into
@@ -163,11 +164,11 @@ Partial Friend Class Mainform
         ' does not exist and the Try reports the ID as missing.
         For i = 1 To 30 Step 1
 
-            If xlWorkSheet.Cells(i, 1).Value2.tolower().Contains("loadcell geobus") Then
+            If Convert.ToString(xlWorkSheet.Cells(i, 1).Value2).ToLower().Contains("loadcell geobus") Then
 
 
-                Console.WriteLine("Loadcel geobus ID is :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
                 Try
+                    Console.WriteLine("Loadcel geobus ID is :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
 
                     pressure_load_id = xlWorkSheet.Cells(i, 1).Value2.Split("\")(1)
 
@@ -190,9 +191,9 @@ Partial Friend Class Mainform
 
             ' When no row contains "gain", pressure_load_gain stays 0.0, and every p-sensor bar
             ' value on Raw2digits then evaluates to 0.
-            If xlWorkSheet.Cells(i, 1).Value2.tolower().Contains("gain") Then
-                Console.WriteLine("Loadcel gain :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
+            If Convert.ToString(xlWorkSheet.Cells(i, 1).Value2).ToLower().Contains("gain") Then
                 Try
+                    Console.WriteLine("Loadcel gain :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
 
                     pressure_load_gain = Convert.ToDouble(xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
 
@@ -210,9 +211,9 @@ Partial Friend Class Mainform
 
         For i = 1 To 30 Step 1
 
-            If xlWorkSheet.Cells(i, 1).Value2.tolower().Contains("zero") Then
-                Console.WriteLine("Loadcel zero :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
+            If Convert.ToString(xlWorkSheet.Cells(i, 1).Value2).ToLower().Contains("zero") Then
                 Try
+                    Console.WriteLine("Loadcel zero :" + xlWorkSheet.Cells(i, 1).Value2.Split("\")(1))
 
                     ' The split text is converted implicitly into the Integer, so a decimal value
                     ' is rounded and non-numeric text throws into the Catch.
@@ -338,6 +339,10 @@ Partial Friend Class Mainform
         ' The value is read back right after the formula is written, so it depends on Excel having
         ' calculated the formula on assignment.
         Dim T_start As Integer = CInt(xlWorkSheet2.Range("m1").Value2)
+        If T_start = 0 Then
+            MessageBox.Show("Error - No pressure cycle start is found")
+            Exit Sub
+        End If
         ' The range starts at row 3, so row 2 never counts. auto_load_start is the last row above
         ' 190 bar (MAX) and auto_load_end the first (MIN); auto_load_end is only printed.
         xlWorkSheet2.Range("l1").Formula = "=MAX(k3:K" & TextLine.ToString & ")"
@@ -420,7 +425,7 @@ Partial Friend Class Mainform
         Dim p_up_end As Integer = CInt(TextLine)
 
 
-        xlWorkSheet4.Cells(1, 9) = "polynoimal constants for loading"
+        xlWorkSheet4.Cells(1, 8) = "polynoimal constants for loading"
 
         ' LINEST with x^{1,2,3} returns coefficients in the order x^3, x^2, x, constant. INDEX row
         ' 1, columns 1 to 4 puts A, B, C, D of "y_up=A*x^3+B*x^2+C*x+D" into H2:H5, fitting u2
@@ -441,7 +446,7 @@ Partial Friend Class Mainform
         Dim second_part_end As Integer = CInt(pre_auto_load_Base - auto_load_start + 100 + p_up_end + 2)
 
         xlWorkSheet4.Range("a" & second_part_start.ToString & ":e" & second_part_end.ToString).PasteSpecial(Paste:=Excel.XlPasteType.xlPasteValues, Operation:=Excel.XlPasteSpecialOperation.xlPasteSpecialOperationNone, SkipBlanks:=False, Transpose:=False)
-        xlWorkSheet4.Cells(1, 8) = "polynoimal constants for unloading"
+        xlWorkSheet4.Cells(1, 9) = "polynoimal constants for unloading"
 
         ' The same cubic fit applied to the unloading rows only, giving the report's a to d in
         ' I2:I5.
@@ -670,9 +675,9 @@ Partial Friend Class Mainform
 
         ' No XValues are set, so each point is plotted against its index. The range runs from the
         ' last row up to row 2.
-        ActualPres_seriesu2.Values = xlWorkSheet2.Range("c" & TextLine.ToString & ":c2")
+        ActualPres_seriesu2.Values = xlWorkSheet2.Range("g" & TextLine.ToString & ":g2")
 
-        Actual_Pres_series.Values = xlWorkSheet2.Range("g" & TextLine.ToString & ":g2")
+        Actual_Pres_series.Values = xlWorkSheet2.Range("c" & TextLine.ToString & ":c2")
         ActualPres_series2u2.Name = "u2"
         Actual_Pres_series2.Name = "P-load cell"
 
@@ -803,12 +808,19 @@ Partial Friend Class Mainform
 
         ' 51 is Excel's xlOpenXMLWorkbook format, matching the .xlsx name derived from the .txt
         ' path.
+        xlApp.DisplayAlerts = False
         xlWorkBook.SaveAs(FullFilePath2.Replace(".txt", "_calc.xlsx"), 51, CreateBackup:=False)
 
         ' Close(True) saves once more under the new name before the Excel instance is quit.
         xlWorkBook.Close(True)
+        xlWorkBook = Nothing
+        Finally
+            If xlWorkBook IsNot Nothing Then
+                xlWorkBook.Close(False)
+            End If
         xlApp.Quit()
         xlApp = Nothing
+        End Try
 
         Dim user_ans As DialogResult = MessageBox.Show("Data is ready, do you want to open it?", "Attention", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
@@ -819,8 +831,8 @@ Partial Friend Class Mainform
             ' The name is rebuilt from Input rather than from the saved path, so a relative input
             ' is checked against the current directory: "run1" and "run1.csv" both give
             ' "run1_calc.xlsx".
-            If Input.Contains(".csv") Then
-                re_file_name = Input.Replace(".csv", "_calc.xlsx")
+            If Input.ToLower.Contains(".csv") Then
+                re_file_name = Microsoft.VisualBasic.Strings.Replace(Input, ".csv", "_calc.xlsx", Compare:=Microsoft.VisualBasic.CompareMethod.Text)
 
             Else
                 re_file_name = Input + "_calc.xlsx"

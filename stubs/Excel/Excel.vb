@@ -14,6 +14,7 @@ Namespace Microsoft.Office.Interop.Excel
     <ProgId("Excel.Application")>
     Public Class Application
         Public ReadOnly Property Workbooks As New Workbooks
+        Public Property DisplayAlerts As Boolean = True
 
         Public Sub Quit()
         End Sub
