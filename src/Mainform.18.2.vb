@@ -198,6 +198,9 @@ Partial Friend Class Mainform
                     ' display_all_list grows only in engineering mode and only for rows with a
                     ' calibration grid. It is indexed with active_pl - 1, so that index matches
                     ' this row only if every earlier row also added an entry here.
+                    Do While display_all_list.Count < active_pl - 1
+                        display_all_list.Add(New List(Of Label))
+                    Loop
                     display_all_list.Add(New List(Of Label))
                     For i = 0 To ch_st Step 1
                         display_all_list(active_pl - 1).Add(New Label)
@@ -412,6 +415,9 @@ Partial Friend Class Mainform
                 Next
 
                 If EngineeringRequired Then
+                    Do While display_all_list.Count < active_pl - 1
+                        display_all_list.Add(New List(Of Label))
+                    Loop
                     display_all_list.Add(New List(Of Label))
                     ' Converted values take the same cells as the raw labels, columns 3..9.
                     For i = 0 To 6 Step 1
@@ -633,6 +639,9 @@ Partial Friend Class Mainform
                 ' Converted-value labels take the same cells as the raw labels would have,
                 ' starting at column 3.
                 If EngineeringRequired Then
+                    Do While display_all_list.Count < active_pl - 1
+                        display_all_list.Add(New List(Of Label))
+                    Loop
                     display_all_list.Add(New List(Of Label))
                     For i = 0 To 7 Step 1
                         display_all_list(active_pl - 1).Add(New Label)
@@ -904,11 +913,11 @@ Partial Friend Class Mainform
 
             ' Removing before adding keeps exactly one handler on each shared button when a rescan
             ' runs this again. Without the removal, every scan would add one more call per click.
-            RemoveHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoad
-            RemoveHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistance
+            RemoveHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoadClick
+            RemoveHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistanceClick
 
-            AddHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoad
-            AddHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistance
+            AddHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoadClick
+            AddHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistanceClick
 
 
             With cb_all_new(active_pl - 1)
@@ -2018,6 +2027,8 @@ Partial Friend Class Mainform
                 tbl_list(active_pl - 1).Controls.Add(clm_6, 5, 0)
                 tbl_list(active_pl - 1).Controls.Add(BMS2StandbyBtn, 5, 1)
 
+                RemoveHandler BMS2UPSModeBtn.Click, AddressOf Bms2UPSToggle
+                RemoveHandler BMS2StandbyBtn.Click, AddressOf Bms2_Standby
                 AddHandler BMS2UPSModeBtn.Click, AddressOf Bms2UPSToggle
                 AddHandler BMS2StandbyBtn.Click, AddressOf Bms2_Standby
 
@@ -2597,16 +2608,16 @@ Partial Friend Class Mainform
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 70))
             tbl_list(active_pl - 1).Controls.Add(clm_3, 2, 0)
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(clm_4_1, 3, 0)
+            tbl_list(active_pl - 1).Controls.Add(clm_4_1, 4, 0)
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
             tbl_list(active_pl - 1).Controls.Add(clm_4, 3, 0)
             tbl_list(active_pl - 1).Controls.Add(start_cw_t, 4, 1)
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(clm_5, 4, 0)
-            tbl_list(active_pl - 1).Controls.Add(get_wireless_sect, 4, 1)
+            tbl_list(active_pl - 1).Controls.Add(clm_5, 5, 0)
+            tbl_list(active_pl - 1).Controls.Add(get_wireless_sect, 5, 1)
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(clm_6, 5, 0)
-            tbl_list(active_pl - 1).Controls.Add(stop_wireless_sect, 4, 1)
+            tbl_list(active_pl - 1).Controls.Add(clm_6, 6, 0)
+            tbl_list(active_pl - 1).Controls.Add(stop_wireless_sect, 6, 1)
             tbl_list(active_pl - 1).RowStyles.Add(New RowStyle(SizeType.Absolute, 30))
             AddHandler start_cw_t.Click, AddressOf Update_wireless_node_nr
             AddHandler start_wireless_sect.Click, AddressOf Start_wireless_section
@@ -2632,6 +2643,9 @@ Partial Friend Class Mainform
             End With
             tbl_list(active_pl - 1).Controls.Add(ld_list(active_pl - 1), 1, 1)
 
+            Do While data_all_list.Count < active_pl - 1
+                data_all_list.Add(New List(Of Label))
+            Loop
             data_all_list.Add(New List(Of Label))
             ' Two labels in columns 2 and 3; index 0 is under "Node nr".
             For i = 0 To 1 Step 1
@@ -2729,7 +2743,7 @@ Partial Friend Class Mainform
                             ' If this lookup throws, the exception is swallowed. The header label
                             ' is still placed, but with no text and default colour.
                             Try
-                                cal_label.Text = mAInputDevice.DeviceConstants(i).SensorName & " [" & mAInputDevice.DeviceConstants(i).Unit & "]"
+                                cal_label.Text = mAInputDevice.DeviceConstants(i - 1).SensorName & " [" & mAInputDevice.DeviceConstants(i - 1).Unit & "]"
                                 cal_label.ForeColor = Color.Black
                             Catch ex As Exception
                                 'probably a mAInput module where one channel should be skipped. (deviceconstat voltage py code/constat excell heeft ien sensortype minder dan het aantal modules dat je verneemt tijdens het scannen op het netwerk)'
@@ -2758,6 +2772,9 @@ Partial Friend Class Mainform
                     End If
                 Next
                 If EngineeringRequired Then
+                    Do While display_all_list.Count < active_pl - 1
+                        display_all_list.Add(New List(Of Label))
+                    Loop
                     display_all_list.Add(New List(Of Label))
                     For i = 0 To mAInputDevice.NumberOfSensors - 1 Step 1
                         display_all_list(active_pl - 1).Add(New Label)
@@ -2836,6 +2853,9 @@ Partial Friend Class Mainform
             cb_all_new.Add(New CheckBox With {
                         .Name = "unknown"
                         })
+            Do While data_all_list.Count < active_pl
+                data_all_list.Add(New List(Of Label))
+            Loop
             ' No write-cal check here: an unknown device always gets the same four-column layout.
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -2941,6 +2961,14 @@ Partial Friend Class Mainform
         ' Repaints the form at once, so the new row shows up even if the caller keeps the UI
         ' thread busy with the next device.
         Me.Refresh()
+    End Sub
+
+    Private Sub ZeroSheaveLoadClick(sender As Object, e As EventArgs)
+        ZeroSheaveLoad()
+    End Sub
+
+    Private Sub ZeroSheaveDistanceClick(sender As Object, e As EventArgs)
+        ZeroSheaveDistance()
     End Sub
 
 #End Region
