@@ -18,7 +18,7 @@ Partial Class Mainform
         ' The workbook is opened from a .txt copy that sits beside the source, so the source .csv
         ' itself is never opened or written by Excel; the saved name later comes from this .txt
         ' path.
-        Dim ftemp As String = fin.Replace(".csv", ".txt")
+        Dim ftemp As String = System.Text.RegularExpressions.Regex.Replace(fin, "\.csv", ".txt", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         ' An empty .txt is created first when none exists, and the .csv content is then copied
         ' onto that path.
         If (Not System.IO.File.Exists(ftemp)) Then
@@ -27,6 +27,7 @@ Partial Class Mainform
         My.Computer.FileSystem.CopyFile(fin, ftemp, True)
 
         Dim exapp As New Microsoft.Office.Interop.Excel.Application
+        Try
         Dim exbook As Microsoft.Office.Interop.Excel.Workbook
         Dim exsheet As Microsoft.Office.Interop.Excel.Worksheet
         Dim chartsheet As Microsoft.Office.Interop.Excel.Worksheet
@@ -127,7 +128,7 @@ Partial Class Mainform
                 c4.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterSmoothNoMarkers
                 c5.ChartType = Microsoft.Office.Interop.Excel.XlChartType.xlXYScatterSmoothNoMarkers
 
-                ' Two series go on the top-left and top-right charts and two on the bottom-left
+                ' Two series are created on the top-left and top-right charts and two on the bottom-left
                 ' chart, so a load-cell trace can share a plot with tip, sleeve or pore pressure.
                 Dim series1 As Microsoft.Office.Interop.Excel.Series = c3.SeriesCollection.NewSeries()
                 Dim series3 As Microsoft.Office.Interop.Excel.Series = c3.SeriesCollection.NewSeries()
@@ -159,11 +160,14 @@ Partial Class Mainform
                     series4.Name = "Load cell"
                     series4.Values = exsheet.Range("h" & last.ToString & ":h" & "11")
                     series4.Format.Line.ForeColor.RGB = RGB(255, 128, 0)
+                    series8.Delete()
                 Else
                     series6.Name = "LC bar"
                     series8.Name = "Pressure sensor"
                     series8.Values = exsheet.Range("h" & last.ToString & ":h" & "11")
                     series8.Format.Line.ForeColor.RGB = RGB(255, 128, 0)
+                    series3.Delete()
+                    series4.Delete()
                 End If
                 ' Column H always feeds the bottom-centre chart, whatever the load-cell mode.
                 series6.Values = exsheet.Range("h" & last.ToString & ":h" & "11")
@@ -319,8 +323,13 @@ Microsoft.Office.Interop.Excel.XlAxisGroup.xlPrimary).AxisTitle.Caption = "[bar]
             .SaveAs(ftemp.Replace(".txt", "_calc.xlsx"), FileFormat:=51, ReadOnlyRecommended:=False)
             .Close(SaveChanges:=True)
         End With
+        Catch
+            exapp.DisplayAlerts = False
+            exapp.Quit()
+            Throw
+        End Try
 
-        ' Excel is quit only after the workbook has been saved and closed; the reference is then
+        ' On success Excel is quit after the workbook has been saved and closed; the reference is then
         ' dropped.
         exapp.Quit()
         exapp = Nothing
@@ -338,8 +347,8 @@ Microsoft.Office.Interop.Excel.XlAxisGroup.xlPrimary).AxisTitle.Caption = "[bar]
             ' The output name is rebuilt from Input as given rather than from the full path, so a
             ' relative Input is resolved against the current directory. Both "run1" and "run1.csv"
             ' lead to "run1_calc.xlsx".
-            If (Input.Contains(".csv")) Then
-                f = Input.Replace(".csv", "_calc.xlsx")
+            If (Input.ToLower.Contains(".csv")) Then
+                f = System.Text.RegularExpressions.Regex.Replace(Input, "\.csv", "_calc.xlsx", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             Else
                 f = Input & "_calc.xlsx"
             End If

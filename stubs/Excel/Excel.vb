@@ -389,6 +389,9 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Series
         Inherits Decor
+
+        Public Sub Delete()
+        End Sub
     End Class
 
     ''' <summary>
