@@ -20,8 +20,8 @@ Partial Friend Class Mainform
                         ' Takes the eight hex digits at offset 24 of this node's record and
                         ' subtracts the fixed offset 625119. For example, "000A0000" is 655360,
                         ' which gives a zero value of 30241. The record must hold at least 32
-                        ' characters, or Substring throws and the Catch only writes to the
-                        ' console. If more than one checkbox name contains "sheave", the last one
+                        ' characters, or Substring throws and the Catch tells the user the zero
+                        ' was not set. If more than one checkbox name contains "sheave", the last one
                         ' in the list sets the value.
                         SheaveLoadZeroValue = (Convert.ToInt32(pidList_String(index).Substring(24, 8), 16)) - 625119
                         WriteLog("Sheave load zero: " + SheaveLoadZeroValue.ToString() + Space(10) + DateTime.Now.ToString("H:mm") + vbCrLf)
@@ -30,6 +30,7 @@ Partial Friend Class Mainform
             Catch ex As Exception
                 Console.WriteLine("ZeroSheaveLoad error")
                 Console.WriteLine(ex.Message)
+                MessageBox.Show("Error! - sheave load zero not set: " + ex.Message)
             End Try
         End If
     End Sub
@@ -50,6 +51,7 @@ Partial Friend Class Mainform
             Catch ex As Exception
                 Console.WriteLine("ZeroSheaveDistance error")
                 Console.WriteLine(ex.Message)
+                MessageBox.Show("Error! - sheave distance zero not set: " + ex.Message)
             End Try
         End If
     End Sub
@@ -150,16 +152,15 @@ Partial Friend Class Mainform
         ' Validate_form_show uses "|".
         all_rec_raw.Add("Calibrated cone id" + "\" + active_cone_type + vbCrLf)
         all_rec_raw.Add("P loadcell geobus id" + "\" + sender.Name.Split("|")(1) + vbCrLf)
-        ' Logs only the first non-zero zero among indexes 0–4. The lists need five entries unless
-        ' a non-zero value comes earlier. There is no Try here, so a shorter list throws to the
-        ' caller.
-        For index = 0 To 4
+        ' Logs only the first non-zero zero among indexes 0–4. A shorter list is only checked as
+        ' far as it goes.
+        For index = 0 To Math.Min(4, lc_zero_list.Count - 1)
             If Not lc_zero_list(index) = 0 Then
                 all_rec_raw.Add("Loadcell zero" + "\" + lc_zero_list(index).ToString + vbCrLf)
                 Exit For
             End If
         Next
-        For index = 0 To 4
+        For index = 0 To Math.Min(4, lc_gain.Count - 1)
             If Not lc_gain(index) = 0 Then
                 all_rec_raw.Add("Loadcell raw2kn gain" + "\" + lc_gain(index).ToString + vbCrLf)
                 Exit For
@@ -201,7 +202,7 @@ Partial Friend Class Mainform
             k2 = False
             k3 = False
             Dim filename As String = OpenFileDialog1.FileName
-            ' Any exception ends the upload with no message. Blocks already sent stay sent.
+            ' Any exception ends the upload and the user is told. Blocks already sent stay sent.
             Try
                 function_code = 700
                 Dim lines As String() = IO.File.ReadAllLines(filename)
@@ -242,11 +243,10 @@ Partial Friend Class Mainform
                         adjusted_cal_file_1e += "_endcal_"
                         Dim raw_data_bytes As Byte() = Encoding.ASCII.GetBytes(header + adjusted_cal_file_1e)
                         For index = 0 To raw_data_bytes.Length - 1
-                            ' ToString("x") does not pad to two digits. This still gives exactly
-                            ' two hex digits per byte because Encoding.ASCII output, including "?"
-                            ' for non-ASCII, is never below 0x10. The length below depends on
-                            ' that.
-                            data_convert_b.Append(raw_data_bytes(index).ToString("x"))
+                            ' ToString("x2") pads to two digits, so every byte, including ones
+                            ' below 0x10 such as a tab, gives exactly two hex digits. The length
+                            ' below depends on that.
+                            data_convert_b.Append(raw_data_bytes(index).ToString("x2"))
                         Next
                         ' Hex text length halved equals the byte count. For example, "[Device]" is
                         ' 8 bytes, 16 hex characters, and is sent as length "0008". X4 only holds
@@ -268,7 +268,7 @@ Partial Friend Class Mainform
                         Next
                         Dim raw_data_bytes As Byte() = Encoding.ASCII.GetBytes(header + adjusted_cal_file_1e)
                         For index = 0 To raw_data_bytes.Length - 1
-                            data_convert_b.Append(raw_data_bytes(index).ToString("x"))
+                            data_convert_b.Append(raw_data_bytes(index).ToString("x2"))
                         Next
                         Dim data_length_1e As Integer = data_convert_b.ToString.Length \ 2
                         Console.WriteLine(data_length_1e.ToString)
@@ -300,7 +300,7 @@ Partial Friend Class Mainform
 
                         Dim adjusted_to_send_cal_2e As Byte() = Encoding.ASCII.GetBytes(watermark_line_cal_2e)
                         For index = 0 To adjusted_to_send_cal_2e.Length - 1
-                            data_convert_2e.Append(adjusted_to_send_cal_2e(index).ToString("x"))
+                            data_convert_2e.Append(adjusted_to_send_cal_2e(index).ToString("x2"))
                         Next
                         Dim data_length_2e As Integer = data_convert_2e.ToString.Length \ 2
                         Dim data_to_send_cal_2e() As Byte = System.Text.Encoding.Default.GetBytes("write_2e_ee|" + target_sn + "|" + data_length_2e.ToString("X4") + data_convert_2e.ToString)
@@ -323,7 +323,7 @@ Partial Friend Class Mainform
 
                             Dim adjusted_to_send_cal_3e As Byte() = Encoding.ASCII.GetBytes(watermark_line_cal_3e)
                             For index = 0 To adjusted_to_send_cal_3e.Length - 1
-                                data_convert.Append(adjusted_to_send_cal_3e(index).ToString("x"))
+                                data_convert.Append(adjusted_to_send_cal_3e(index).ToString("x2"))
                             Next
 
                             Dim data_length_3e As Integer = data_convert.ToString.Length \ 2
@@ -338,7 +338,7 @@ Partial Friend Class Mainform
                             Dim adjusted_to_send_cal_3e As Byte() = Encoding.ASCII.GetBytes(watermark_line_cal_3e)
 
                             For index = 0 To adjusted_to_send_cal_3e.Length - 1
-                                data_convert.Append(adjusted_to_send_cal_3e(index).ToString("x"))
+                                data_convert.Append(adjusted_to_send_cal_3e(index).ToString("x2"))
                             Next
 
                             Dim data_length_3e As Integer = data_convert.ToString.Length \ 2
@@ -354,7 +354,8 @@ Partial Friend Class Mainform
                 Else
                 End If
             Catch ex As Exception
-
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") + Space(5) + "Cal file upload failed: " + ex.Message + vbCrLf)
+                MessageBox.Show("Error! - cal file upload failed, the device may hold a partial calibration: " + ex.Message)
             End Try
 
         ElseIf resultOpen = Windows.Forms.DialogResult.Cancel Then
