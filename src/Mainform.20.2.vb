@@ -118,19 +118,19 @@ Partial Class Mainform
                     End If
                 ElseIf paths(j).ToLower.Contains("p1x=0") Then
                     If _regimetode = 3 Then
-                        _zero_ixiy0 = CInt(Val(paths(j).Split("=")(1)))
+                        _zero_ixiy0 = CInt(Val(paths(j + 1).Split("=")(1)))
 
                     ElseIf _regimetode = 4 Then
-                        _zero_ixiy1 = CInt(Val(paths(j).Split("=")(1)))
+                        _zero_ixiy1 = CInt(Val(paths(j + 1).Split("=")(1)))
 
                     End If
                 ElseIf paths(j).ToLower.Contains("p2x=20") Then
                     If _regimetode = 3 Then
                         ' For example, 1200 here and 800 at p0x=-20 gives 20 / 400 = 0.05.
-                        _k_ixiy0 = CStr(20 / (Val(paths(j).Split("=")(1)) - _ixiy_0_keff1))
+                        _k_ixiy0 = CStr(20 / (Val(paths(j + 1).Split("=")(1)) - _ixiy_0_keff1))
                         _regimetode = 4
                     ElseIf _regimetode = 4 Then
-                        _k_ixiy1 = CStr(20 / (Val(paths(j).Split("=")(1)) - _ixiy_1_keff1))
+                        _k_ixiy1 = CStr(20 / (Val(paths(j + 1).Split("=")(1)) - _ixiy_1_keff1))
                         _regimetode = 5
                     End If
 
