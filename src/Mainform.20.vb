@@ -249,7 +249,9 @@ Partial Class Mainform
                 ' as the raw labels, placed in the same cells i + 3. The raw values are then held
                 ' off-screen while these labels show converted units.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
@@ -445,7 +447,9 @@ Partial Class Mainform
                 ' In engineering mode, two display labels take cells (3,1) and (4,1) in place of
                 ' the raw ones.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
@@ -633,7 +637,9 @@ Partial Class Mainform
 
                 ' Engineering mode puts two display labels into the same cells instead.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
@@ -841,7 +847,9 @@ Partial Class Mainform
 
                 ' Engineering mode places seven display labels into the same cells.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     For i As Int16 = 0 To 6
                         display_all_list(active_pl - 1).Add(New Label())
@@ -1224,10 +1232,12 @@ Partial Class Mainform
                 Next
 
 
-                ' In engineering mode a display list is appended for this row and addressed at
-                ' active_pl - 1.
+                ' In engineering mode display_all_list is padded up to this row, which is
+                ' addressed at active_pl - 1.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     ' The engineering set is fixed at eight labels, 0..7, in columns 3..10,
                     ' regardless of ADBoxChannelCount.
@@ -1449,13 +1459,13 @@ Partial Class Mainform
             RemoveHandler b_change_settings.Click, AddressOf ChangeSheaveSettings
             AddHandler b_change_settings.Click, AddressOf ChangeSheaveSettings
 
-            RemoveHandler ZeroSheaveLoadBtn.Click, Sub() ZeroSheaveLoad()
-            RemoveHandler ZeroSheaveDistanceBtn.Click, Sub() ZeroSheaveDistance()
+            RemoveHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoadClick
+            RemoveHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistanceClick
 
-            ' The zero buttons call ZeroSheaveLoad and ZeroSheaveDistance through argument-less
-            ' lambdas, so those routines never receive the clicked button as sender.
-            AddHandler ZeroSheaveLoadBtn.Click, Sub() ZeroSheaveLoad()
-            AddHandler ZeroSheaveDistanceBtn.Click, Sub() ZeroSheaveDistance()
+            ' The zero buttons call ZeroSheaveLoad and ZeroSheaveDistance through small handlers
+            ' that pass no arguments on, so those routines never receive the clicked button as sender.
+            AddHandler ZeroSheaveLoadBtn.Click, AddressOf ZeroSheaveLoadClick
+            AddHandler ZeroSheaveDistanceBtn.Click, AddressOf ZeroSheaveDistanceClick
 
             ' Here the box auto-sizes to its text, while the cone-family rows keep a fixed size.
             With cb_all_new(active_pl - 1)
@@ -2829,7 +2839,7 @@ Partial Class Mainform
             tbl_list(active_pl - 1).Controls.Add(l_node_nr, 2, 0)
 
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(l_init_c, 3, 0)
+            tbl_list(active_pl - 1).Controls.Add(l_init_c, 4, 0)
 
 
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
@@ -2837,12 +2847,12 @@ Partial Class Mainform
             tbl_list(active_pl - 1).Controls.Add(b_set_val, 4, 1)
 
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(l_parrot, 4, 0)
-            tbl_list(active_pl - 1).Controls.Add(b_get, 4, 1)
+            tbl_list(active_pl - 1).Controls.Add(l_parrot, 5, 0)
+            tbl_list(active_pl - 1).Controls.Add(b_get, 5, 1)
 
             tbl_list(active_pl - 1).ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 95))
-            tbl_list(active_pl - 1).Controls.Add(l_stop_c, 5, 0)
-            tbl_list(active_pl - 1).Controls.Add(b_stop_c, 4, 1)
+            tbl_list(active_pl - 1).Controls.Add(l_stop_c, 6, 0)
+            tbl_list(active_pl - 1).Controls.Add(b_stop_c, 6, 1)
 
             tbl_list(active_pl - 1).RowStyles.Add(New RowStyle(SizeType.Absolute, 30))
 
@@ -3023,7 +3033,9 @@ Partial Class Mainform
 
                 ' Engineering mode adds as many display labels as sensors, in the same cells.
                 If EngineeringRequired = True Then
-                    display_all_list.Add(New List(Of Label))
+                    Do While display_all_list.Count < active_pl
+                        display_all_list.Add(New List(Of Label))
+                    Loop
 
                     For i As Int16 = 0 To mAInputDevice.NumberOfSensors - 1
                         display_all_list(active_pl - 1).Add(New Label())
@@ -3099,6 +3111,7 @@ Partial Class Mainform
 
             ' The unknown-device check box is named by function_type and has no handler.
             cb_all_new.Add(New CheckBox With {.Name = function_type})
+            data_all_list.Add(New List(Of Label))
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -3188,5 +3201,13 @@ Partial Class Mainform
         ' The form is invalidated and repainted at once, so the new row shows without waiting for
         ' the next paint cycle.
         Me.Refresh()
+    End Sub
+
+    Private Sub ZeroSheaveLoadClick(sender As Object, e As EventArgs)
+        ZeroSheaveLoad()
+    End Sub
+
+    Private Sub ZeroSheaveDistanceClick(sender As Object, e As EventArgs)
+        ZeroSheaveDistance()
     End Sub
 End Class
