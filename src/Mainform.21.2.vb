@@ -55,6 +55,8 @@ Partial Friend Class Mainform
             Dim sens As String
             Dim index1 As Integer
             Dim row_count As Integer
+            Dim excelapp As Object = Nothing
+            Dim str_data_txt As IO.StreamWriter = Nothing
 
             Try
                 Dim time As Date = DateTime.Now()
@@ -65,7 +67,7 @@ Partial Friend Class Mainform
                     File.Delete(excelfilename)
                 End If
 
-                Dim excelapp As Object = CreateObject("Excel.Application")
+                excelapp = CreateObject("Excel.Application")
                 Dim excelbook As Excel.Workbook = excelapp.Workbooks.Add
                 Dim excelsheet As Excel.Worksheet = excelapp.Worksheets(1)
 
@@ -95,8 +97,8 @@ Partial Friend Class Mainform
                 ' later.
                 raw_data_txt.Close()
 
-                Dim count1 As Int16 = 0
-                Dim str_data_txt As New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" + time.ToString("yyyy_MM_dd HH_mm_ss") + ".log")
+                Dim count1 As Integer = 0
+                str_data_txt = New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" + time.ToString("yyyy_MM_dd HH_mm_ss") + ".log")
                 Try
                     excelsheet.Range("B1").Value = cone_id
                     excelsheet.Range("B2").Value = ch1_zero
@@ -130,6 +132,9 @@ Partial Friend Class Mainform
                     TxtBoxStatusLog.SelectionColor = Color.Black
                     Console.WriteLine("Error! - cone info missing")
                     Console.WriteLine(ex.ToString())
+                    str_data_txt.Close()
+                    excelapp.DisplayAlerts = False
+                    excelapp.Quit()
                     ' Leaving here skips the spreadsheet, but the raw log written above remains.
                     Exit Sub
                 End Try
@@ -249,6 +254,7 @@ Partial Friend Class Mainform
                                 Catch ex As Exception
                                     Console.WriteLine("cone_out_str build error:")
                                     Console.WriteLine(ex.Message)
+                                    If index1 < 2 Then index1 = 2
                                 End Try
 
                                 ' Together with the loop's Step 2, this advances i by exactly
@@ -281,9 +287,9 @@ Partial Friend Class Mainform
 
                                 ' Progress is the record index over the last index. Example:
                                 ' record 50 of 201 gives 50 * 100 / 200 = 25%.
-                                Wireline.BtnProcessWirelineData.Text = Math.Truncate(sens_count * 100 / (temp_flash_ls.Count - 1)).ToString + "%"
-                                Controls_form.BtnProcess.Text = Math.Truncate(sens_count * 100 / (temp_flash_ls.Count - 1)).ToString + "%"
-                                BtnManualWirelineProcess.Text = Math.Truncate(sens_count * 100 / (temp_flash_ls.Count - 1)).ToString + "%"
+                                Wireline.BtnProcessWirelineData.Text = Math.Truncate(sens_count * 100 / Math.Max(temp_flash_ls.Count - 1, 1)).ToString + "%"
+                                Controls_form.BtnProcess.Text = Math.Truncate(sens_count * 100 / Math.Max(temp_flash_ls.Count - 1, 1)).ToString + "%"
+                                BtnManualWirelineProcess.Text = Math.Truncate(sens_count * 100 / Math.Max(temp_flash_ls.Count - 1, 1)).ToString + "%"
 
                                 row_count = row_count + 1
 
@@ -307,10 +313,15 @@ Partial Friend Class Mainform
                                 ' 46.85 = 41.01 °C.
                                 excelsheet.Range(temp_cell).Formula = "=(((175.72*" + tempcell + ")/65536)-46.85)"
 
+                                sens2 = "N/A"
+                                sens3 = "N/A"
+                                sens4 = "N/A"
+                                sens5 = "N/A"
+                                sens6 = "N/A"
                                 Try
                                     ' These values repeat the sheet formulas so the pre-processed
                                     ' log carries the computed results too. If a conversion fails,
-                                    ' the fields after it keep their previous values.
+                                    ' the fields after it are written as N/A.
                                     sens2 = ((Convert.ToInt32(channel1) - Convert.ToInt32(ch1_zero)) * ch1_gain).ToString
                                     sens3 = ((Convert.ToInt32(channel2) - Convert.ToInt32(ch2_zero)) * ch2_gain).ToString
                                     sens4 = ((Convert.ToInt32(channel3) - Convert.ToInt32(ch3_zero)) * ch3_gain).ToString
@@ -356,6 +367,18 @@ Partial Friend Class Mainform
                 TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") + Space(5) + "All flash memory processed" + vbNewLine)
 
             Catch ae As Exception
+                Try
+                    If str_data_txt IsNot Nothing Then
+                        str_data_txt.Close()
+                    End If
+                    If excelapp IsNot Nothing Then
+                        excelapp.DisplayAlerts = False
+                        excelapp.Quit()
+                        excelapp = Nothing
+                    End If
+                Catch cleanupEx As Exception
+                    Console.WriteLine(cleanupEx.Message)
+                End Try
                 ' Any failure in the Excel path falls back to the other spreadsheet writer, using
                 ' the same calibration values.
                 DumpDataSpreadsheetlight(cone_id, ch1_zero, ch2_zero, ch3_zero, ch1_gain, ch2_gain, ch3_gain, ch4_zero, ch5_zero, ch4_kn_raw, ch5_kn_raw)
