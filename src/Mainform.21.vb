@@ -35,7 +35,7 @@ Partial Friend Class Mainform
         If AnswerbuttonCalU = System.Windows.Forms.DialogResult.Yes Then
             Try
                 ' A pid string shorter than 32 characters makes Substring throw. The error is
-                ' written to the console only, and devices after it are not processed.
+                ' written to the console and shown, and devices after it are not processed.
                 For i = 0 To NumberOfDevicesFound - 1
                     If cb_all_new.Item(i).Name.ToLower.Contains("sheave") Then
                         SheaveLoadZeroValue = Convert.ToInt32(pidList_String.Item(i).Substring(24, 8), 16) - 6251190
@@ -45,6 +45,7 @@ Partial Friend Class Mainform
             Catch ex As Exception
                 Console.WriteLine("ZeroSheaveLoad error")
                 Console.WriteLine(ex.Message)
+                MessageBox.Show("Error! - sheave load zero not set: " & ex.Message)
             End Try
         End If
     End Sub
@@ -67,6 +68,7 @@ Partial Friend Class Mainform
             Catch ex As Exception
                 Console.WriteLine("ZeroSheaveDistance error")
                 Console.WriteLine(ex.Message)
+                MessageBox.Show("Error! - sheave distance zero not set: " & ex.Message)
 
             End Try
         End If
@@ -191,15 +193,15 @@ Partial Friend Class Mainform
         all_rec_raw.Add("E|P loadcell geobus id\" + sender.Name.Split("|")(1) + Environment.NewLine)
         Dim i As Integer
         ' Only the first nonzero zero value and the first nonzero gain are recorded. If all five
-        ' are zero, no line is added. If the list ends before a nonzero entry is found, Item
-        ' throws, and nothing here catches it.
-        For i = 0 To 4
+        ' are zero, no line is added. If the list ends before a nonzero entry is found, no line
+        ' is added either.
+        For i = 0 To Math.Min(4, lc_zero_list.Count - 1)
             If lc_zero_list.Item(i) <> 0 Then
                 all_rec_raw.Add("E|Loadcell zero\" + lc_zero_list.Item(i).ToString + Environment.NewLine)
                 Exit For
             End If
         Next
-        For i = 0 To 4
+        For i = 0 To Math.Min(4, lc_gain.Count - 1)
             If lc_gain.Item(i) <> 0 Then
                 all_rec_raw.Add("E|Loadcell raw2kn gain\" + lc_gain.Item(i).ToString + Environment.NewLine)
                 Exit For
@@ -310,12 +312,11 @@ Partial Friend Class Mainform
 
                         b1 = System.Text.Encoding.ASCII.GetBytes(split_string_1e & full_string)
 
-                        ' ToString("x") has no zero padding. This works because printable ASCII
-                        ' bytes are 0x20 or above and always give two digits, so half the hex
+                        ' ToString("x2") pads every byte to two digits, so half the hex
                         ' length equals the byte count. Example: "AB" becomes "4142", with count
                         ' "0002".
                         For k As Integer = 0 To b1.Length - 1
-                            sb.Append(b1(k).ToString("x"))
+                            sb.Append(b1(k).ToString("x2"))
                         Next
 
                         split_count_1e = sb.ToString.Length \ 2
@@ -342,7 +343,7 @@ Partial Friend Class Mainform
                         Dim b1 As Byte()
                         b1 = System.Text.Encoding.ASCII.GetBytes(split_string_1e & full_string)
                         For k As Integer = 0 To b1.Length - 1
-                            sb.Append(b1(k).ToString("x"))
+                            sb.Append(b1(k).ToString("x2"))
                         Next
                         Console.WriteLine(sb.ToString.Length \ 2)
 
@@ -381,7 +382,7 @@ Partial Friend Class Mainform
                         b2 = System.Text.Encoding.ASCII.GetBytes(split_string_2e)
 
                         For k As Integer = 0 To b2.Length - 1
-                            sb_2e.Append(b2(k).ToString("x"))
+                            sb_2e.Append(b2(k).ToString("x2"))
                         Next
                         split_count_2e = sb_2e.ToString.Length \ 2
 
@@ -415,7 +416,7 @@ Partial Friend Class Mainform
                             b3 = System.Text.Encoding.ASCII.GetBytes(split_string_3e)
 
                             For k As Integer = 0 To b3.Length - 1
-                                sb_3e.Append(b3(k).ToString("x"))
+                                sb_3e.Append(b3(k).ToString("x2"))
                             Next
                             split_count_3e = sb_3e.ToString.Length \ 2
 
@@ -442,7 +443,7 @@ Partial Friend Class Mainform
                             sb_3e = New StringBuilder()
 
                             For k As Integer = 0 To b3.Length - 1
-                                sb_3e.Append(b3(k).ToString("x"))
+                                sb_3e.Append(b3(k).ToString("x2"))
                             Next
 
                             split_count_3e = sb_3e.ToString.Length \ 2
@@ -463,7 +464,8 @@ Partial Friend Class Mainform
                 End If
 
             Catch ex As Exception
-
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Uploading cal file stopped: " & ex.Message & Environment.NewLine)
+                MessageBox.Show("Error! - cal file upload stopped: " & ex.Message)
             End Try
 
         ElseIf result = DialogResult.Cancel Then
