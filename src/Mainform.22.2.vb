@@ -31,6 +31,7 @@ Partial Friend Class Mainform
         Dim nowtime_excel As DateTime
         Dim path_excel As String
         Dim excel_row As Integer
+        Dim writer2 As System.IO.StreamWriter = Nothing
         Try
 
             Using document As New SLDocument()
@@ -39,7 +40,7 @@ Partial Friend Class Mainform
                 ' matched by name.
                 path_excel = My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\WireLine\Processed_" & nowtime_excel.ToString("yyyy_MM_dd HH_mm_ss") & ".xlsx"
                 document.RenameWorksheet(document.GetCurrentWorksheetName, "Raw data")
-                document.SetCellValue("A1", "Calibrated cone ch1 zero value")
+                document.SetCellValue("A1", "Calibrated cone id")
                 document.SetCellValue("A2", "Calibrated cone ch1 zero value")
                 document.SetCellValue("A3", "Calibrated cone ch1 gain raw2kn")
                 document.SetCellValue("A4", "Calibrated cone ch2 zero value")
@@ -64,10 +65,10 @@ Partial Friend Class Mainform
                 Next
 
                 writer_raw.Close()
-                Dim cone_p As Short = 0
+                Dim cone_p As Integer = 0
 
                 'Pre processed data dump to file
-                Dim writer2 As New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & nowtime_excel.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
+                writer2 = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & nowtime_excel.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
                 Try
                     document.SetCellValue("B1", _Active_cone)
                     ' An empty or non-numeric zero value throws here. The Catch below then ends
@@ -100,6 +101,7 @@ Partial Friend Class Mainform
                     TxtBoxStatusLog.SelectionColor = Color.Black
                     Console.WriteLine("Error! - cone info missing")
                     Console.WriteLine(ex.ToString)
+                    writer2.Close()
                     ' This exit happens before the buttons are disabled, so nothing needs
                     ' restoring.
                     Exit Sub
@@ -224,7 +226,9 @@ Partial Friend Class Mainform
                                 End Try
                                 ' Together with Step 2, this moves cone_ord exactly one package
                                 ' length.
-                                cone_ord = cone_ord + (Pacage_length - 2)
+                                If Pacage_length > 0 Then
+                                    cone_ord = cone_ord + (Pacage_length - 2)
+                                End If
                             End If
                             ' A row is written only when a measurement and an encoder value are
                             ' both held. Both are then cleared. They are kept across memory lines,
@@ -247,9 +251,9 @@ Partial Friend Class Mainform
                                 Dim excel_cal_col_N = "N" & (excel_row + 14).ToString
                                 tempcount += 1
 
-                                wireline.BtnProcessWirelineData.Text = Math.Truncate((i * 100.0) / (temp_flash_ls.Count - 1)).ToString & "%"
-                                Controls_form.BtnProcess.Text = Math.Truncate((i * 100.0) / (temp_flash_ls.Count - 1)).ToString & "%"
-                                Me.BtnManualWirelineProcess.Text = Math.Truncate((i * 100.0) / (temp_flash_ls.Count - 1)).ToString & "%"
+                                wireline.BtnProcessWirelineData.Text = Math.Truncate((i * 100.0) / Math.Max(temp_flash_ls.Count - 1, 1)).ToString & "%"
+                                Controls_form.BtnProcess.Text = Math.Truncate((i * 100.0) / Math.Max(temp_flash_ls.Count - 1, 1)).ToString & "%"
+                                Me.BtnManualWirelineProcess.Text = Math.Truncate((i * 100.0) / Math.Max(temp_flash_ls.Count - 1, 1)).ToString & "%"
 
                                 excel_row = excel_row + 1
                                 document.SetCellValue(excel_col_raw1, Convert.ToInt32(channel1))
@@ -279,6 +283,7 @@ Partial Friend Class Mainform
                                 ' 22.86 °C.
                                 document.SetCellValue(excel_cal_col_N, "=(((175.72*" & excel_col_raw6 & ")/65536)-46.85)")
 
+                                temp_dc = "N/A"
                                 Try
                                     ' Same calculations as the sheet formulas, repeated so the
                                     ' pre-processed log has calibrated values without the
@@ -314,15 +319,24 @@ Partial Friend Class Mainform
                 Controls_form.BtnProcess.Text = "Process data"
                 Me.BtnManualWirelineProcess.Enabled = True
                 Me.BtnManualWirelineProcess.Text = "Process"
-                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory processed" & vbCrLf)
 
                 ' The workbook is saved only after every line is processed. An exception earlier
-                ' skips the save, and the outer Catch only restores the buttons.
+                ' skips the save, and the outer Catch restores the buttons and logs the failure.
                 document.SaveAs(path_excel)
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory processed" & vbCrLf)
 
 
             End Using
         Catch ex As Exception
+            If writer2 IsNot Nothing Then
+                Try
+                    writer2.Close()
+                Catch
+                End Try
+            End If
+            TxtBoxStatusLog.SelectionColor = Color.Red
+            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Processing failed, workbook not saved: " & ex.Message & vbCrLf)
+            TxtBoxStatusLog.SelectionColor = Color.Black
             wireline.BtnProcessWirelineData.Enabled = True
             wireline.BtnProcessWirelineData.Text = "Process data without CPTest"
             Controls_form.BtnProcess.Enabled = True
@@ -346,10 +360,6 @@ Partial Friend Class Mainform
 
         TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Starting manual download of wireline data from the orcatool" & vbCrLf)
         function_code = &H2BF
-        ' Pipe-delimited request: "test_dl", the active ec, the begin record and the end record.
-        Dim value_str As String = "test_dl|" & active_ec & "|" & Me.TxtBxManualBeginRecord.Text & "|" & Me.TxtBxManualEndRecord.Text
-        Dim raw_msg As Byte() = Encoding.Default.GetBytes(value_str)
-        sck_bririro.Send(raw_msg, 0, raw_msg.Length, SocketFlags.None)
         total_rd = ""
         If Me.TxtBxManualEndRecord.Text = "" Then
             MessageBox.Show("Stopping flash record number cannot be empty")
@@ -365,6 +375,12 @@ Partial Friend Class Mainform
                 End Try
             End If
         End If
+        If total_rd <> "" Then
+            ' Pipe-delimited request: "test_dl", the active ec, the begin record and the end record.
+            Dim value_str As String = "test_dl|" & active_ec & "|" & Me.TxtBxManualBeginRecord.Text & "|" & Me.TxtBxManualEndRecord.Text
+            Dim raw_msg As Byte() = Encoding.Default.GetBytes(value_str)
+            sck_bririro.Send(raw_msg, 0, raw_msg.Length, SocketFlags.None)
+        End If
 
 
         ' Counters and the start time reset for each download.
@@ -373,7 +389,7 @@ Partial Friend Class Mainform
         ttl_bits = 0
         ' An empty or failed range leaves total_rd as "", and Val gives 0. The previous records
         ' are then kept rather than cleared.
-        If CShort(Val(total_rd)) > 0 Then
+        If Val(total_rd) > 0 Then
             temp_flash_ls.Clear()
         End If
     End Sub
@@ -482,6 +498,9 @@ Partial Friend Class Mainform
         Try
             ' CShort throws on non-numeric text or values outside the Short range. Invalid text is
             ' therefore rejected before it reaches the registry.
+            If CShort(TxtBxRunningAvarageSize.Text) < 1 Then
+                Throw New ArgumentOutOfRangeException("TxtBxRunningAvarageSize")
+            End If
             OrcaRunningAvarage = CShort(TxtBxRunningAvarageSize.Text)
             mRegKey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
             If mRegKey Is Nothing Then
@@ -489,6 +508,7 @@ Partial Friend Class Mainform
             End If
 
             mRegKey.SetValue("orca_running_avarage", TxtBxRunningAvarageSize.Text)
+            mRegKey.Close()
         Catch ex As Exception
             MessageBox.Show("Running avarage size is Not allowed, it must be between 1 and 32767", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
