@@ -238,9 +238,10 @@ Partial Class Mainform
     ''' since each key comes from the row before. The raw data row gives the calibration and
     ''' wireline IDs, the wireline row gives the cone ID and test metadata, the cone ID selects the
     ''' sensor ID, and the calibration ID selects the calibration date. Any exception outside the
-    ''' inner Try ends the run with only a console message, and processing is not called.
+    ''' inner Try ends the run with a message in the console and the status log, and processing is not called.
     ''' </summary>
     Friend Sub PreProcessDownloadedWirelineData()
+        Dim COnnection As SqlConnection = Nothing
         Try
             If DBUsed Then
                 temp_flash_ls.Clear()
@@ -269,7 +270,7 @@ Partial Class Mainform
                 ' returning no rows, leaves its variable at its default: Nothing, 0 or
                 ' DateTime.MinValue.
                 sqlQuery = "SELECT Data, CalibrationID, WirelineStartID FROM dbo.OrcaWirelineRawData WHERE ID = @ID"
-                Dim COnnection As New SqlConnection(SQLFileConnectionString)
+                COnnection = New SqlConnection(SQLFileConnectionString)
                 COnnection.Open()
                 Dim mycommand As New SqlCommand(sqlQuery, COnnection)
                 mycommand.Parameters.AddWithValue("@ID", OrcaWirelineRawDataID)
@@ -396,6 +397,8 @@ Partial Class Mainform
 
         Catch ex As Exception
             Console.WriteLine(ex.Message)
+            If COnnection IsNot Nothing Then COnnection.Dispose()
+            ChangeTxtBoxStatusLog(ex.Message + vbNewLine)
 
         End Try
     End Sub
