@@ -48,7 +48,7 @@ Partial Class Mainform
                 TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Sending flash data to serial com port, this can take a while" & vbNewLine)
 
                 'EC shit
-                Dim junc_counter As Int16 = 0
+                Dim junc_counter As Integer = 0
 
                 For i As Integer = 0 To temp_flash_ls.Count - 1
                     Dim logged_line As String = temp_flash_ls(i)
@@ -101,7 +101,7 @@ Partial Class Mainform
                                 j = j + 24
                             ElseIf Mid(logged_line, j + 1, 2) = "34" Then
                                 'L4
-                                Dim data_end As Integer
+                                Dim data_end As Integer = 2
                                 Try
 
                                     Dim data_count As String = Convert.ToInt16(Mid(flash_data_hexstr, j + 13, 4), 16)
@@ -157,7 +157,7 @@ Partial Class Mainform
                                     Console.WriteLine("cone_out_str error2:")
                                     Console.WriteLine(excep.Message)
                                 End Try
-                                j = j + (data_end - 2)
+                                j = j + Math.Max(data_end - 2, 0)
                             End If
                             ' A line goes out only once both a "34" data record and a "33" depth
                             ' record have been read. These strings live outside the line loop, so
@@ -198,7 +198,11 @@ Partial Class Mainform
                 Next
             End If
 
-            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory data is sent" & vbNewLine)
+            If Bririro500.IsOpen() Then
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory data is sent" & vbNewLine)
+            Else
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Serial com port could not be opened, flash data was not sent" & vbNewLine)
+            End If
             Wireline.BtnSendWirelineDataToCPTest.Text = "Send data to CPTest"
         End If
     End Sub
@@ -268,11 +272,13 @@ Partial Class Mainform
             TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Starting download of wireline data from the orcatool" & vbNewLine)
             function_code = 703
             Dim buffer() As Byte = System.Text.Encoding.Default.GetBytes("test_dl|" + active_ec + "|" + TxtBxFlashRecordBefore.Text + "|" + TxtBxFlashRecordAfter.Text)
-            sck_bririro.Send(buffer, 0, buffer.Length, SocketFlags.None)
+            If TxtBxFlashRecordAfter.Text <> "" Then
+                sck_bririro.Send(buffer, 0, buffer.Length, SocketFlags.None)
+            End If
             total_rd = ""
 
             ' An empty After box means no stop result has arrived. Both Start_offline and
-            ' Stop_offline clear it. The download request has already been sent at this point.
+            ' Stop_offline clear it. The download request is then not sent.
             If TxtBxFlashRecordAfter.Text = "" Then
                 Wireline.BtnDownloadRecordedData.Text = "Failed, retry stopping wireline"
                 Controls_form.BtnRetrieve.Text = "Failed, retry stopping wireline"
@@ -290,7 +296,7 @@ Partial Class Mainform
             dl_st_time = DateTime.Now
             ttl_bits = 0
             ' Val("") is 0, so a failed parse leaves the previous temp_flash_ls untouched.
-            If CShort(Val(total_rd)) > 0 Then
+            If Val(total_rd) > 0 Then
                 'We have a couple seconds to start the saving process and catch the first bit coming out of the orcatool 
                 temp_flash_ls.Clear()
             End If
