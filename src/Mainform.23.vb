@@ -82,7 +82,7 @@ Partial Friend Class Mainform
         sw_before = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Engineering_values_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + Date.Now.ToString("yyyy_MM_dd") + ".csv")
 
         ' The outer Try logs any failure to the console and skips the rest, including the GEF
-        ' output, but the final status message still runs.
+        ' output and the final status message.
         Try
             ' A failure while writing the header is logged and the data section is written anyway.
             Try
@@ -253,7 +253,9 @@ Partial Friend Class Mainform
 
                             ' Skip to the end of the cluster
                             ' *******************************************************************************************
-                            Start_idx += (Big_Data_Byte_Index - 2)
+                            If Big_Data_Byte_Index > 0 Then
+                                Start_idx += (Big_Data_Byte_Index - 2)
+                            End If
                         End If
 
                     Next
@@ -325,6 +327,7 @@ Partial Friend Class Mainform
                 ' Subtracting −1 × offset adds Wireline_zero_ixiy1 before scaling: raw 100, offset
                 ' 20 and k 0.01 give 1.2.
                 iy_before_ls(i) = (iy_before_ls(i) - -1 * Wireline_zero_ixiy1) * Wireline_k_ixiy1
+                itot_before_ls(i) = (ix_before_ls(i) ^ 2 + iy_before_ls(i) ^ 2) ^ 0.5
                 ' With 500 pulses and a PulsesPerCm of 5, the depth becomes 100 cm.
                 depth_before_ls(i) = depth_before_ls(i) / PulsesPerCm               'To convert from pulses per cm to cm, the array with the return 10 is divided by the pulses per cm setting (2, 5, or 10)
                 ' A counter of 1,234,567 becomes 12.34567.
@@ -346,7 +349,7 @@ Partial Friend Class Mainform
                     End If
                 End If
 
-                ' The row holds converted values, except Itot, which is still the raw magnitude.
+                ' The row holds converted values, Itot included.
                 ' The State column includes any promotion to 5.
                 sw_before.WriteLine(qc_before_ls(i).ToString &
                                "|" & fs_before_ls(i).ToString &
@@ -367,8 +370,8 @@ Partial Friend Class Mainform
 
             Next
 
-            ' The deepest converted depth, in cm, is passed to the GEF files as MaxCPTDepth.
-            Dim waterdepth As Double = depth_before_ls.Max()
+            ' The deepest converted depth, in metres, is passed to the GEF files as MaxCPTDepth.
+            Dim waterdepth As Double = depth_before_ls.Max() * 0.01
 
             ' Depends on the converted lists and final states; it writes both the after-zeroing
             ' and the filtered GEF files.
@@ -380,14 +383,15 @@ Partial Friend Class Mainform
             ' The CSV is closed only after the GEF files are written.
             sw_before.Close()
 
+            ' This status line is posted only when processing completes.
+            ChangeTxtBoxStatusLog("Wireline data processed and saved" & vbNewLine)
+
         Catch ex As Exception
             ' Any exception from parsing, conversion or GEF writing ends processing here.
             Console.WriteLine("ProcessDownloadedWirelineData exception: " + ex.Message)
+        Finally
+            sw_before.Close()
         End Try
-
-
-        ' This status line is posted whether or not processing raised.
-        ChangeTxtBoxStatusLog("Wireline data processed and saved" & vbNewLine)
     End Sub
 
     ''' <summary>
