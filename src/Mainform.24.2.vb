@@ -16,6 +16,9 @@ Partial Class Mainform
         Console.WriteLine("LoadMemoData")
 
         ' The old buttons are dropped so that DownloadTestList positions match the new rows.
+        Do While MemoTestDataTable.Controls.Count > 0
+            MemoTestDataTable.Controls(0).Dispose()
+        Loop
         MemoTestDataTable.Controls.Clear()
         DownloadTestList.Clear()
 
@@ -34,7 +37,7 @@ Partial Class Mainform
             'adding rows
             With MemoTestDataTable
                 ' Row 0 holds the headers and test i goes in row i + 1, hence Count + 1.
-                .RowCount += AvailableTestsList.Count + 1
+                .RowCount = AvailableTestsList.Count + 1
             End With
 
             'filling table with column cells
@@ -356,7 +359,10 @@ Partial Class Mainform
                     sck_bririro.Send(bytes_to_send, 0, bytes_to_send.Length, SocketFlags.None)
 
                 Catch msg As Exception
-
+                    Console.WriteLine(msg.Message)
+                    If AdvancedMode Then MessageBox.Show(msg.Message)
+                    sender.Text = "Get memo data"
+                    sender.enabled = True
                 End Try
             Else
                 ' On cancel, the button is restored so the download can be retried.
