@@ -59,7 +59,7 @@ Partial Class Mainform
                 Dim curr_time As DateTime = DateTime.Now
                 Dim full_out_path As String = My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\WireLine\" & "Processed_" & curr_time.ToString("yyyy_MM_dd HH_mm_ss") & ".xlsx"
                 spr_sht.RenameWorksheet(spr_sht.GetCurrentWorksheetName, "Raw data")
-                spr_sht.SetCellValue("A1", "Calibrated cone ch1 zero value")
+                spr_sht.SetCellValue("A1", "Calibrated cone id")
                 spr_sht.SetCellValue("A2", "Calibrated cone ch1 zero value")
                 spr_sht.SetCellValue("A3", "Calibrated cone ch1 gain raw2kn")
                 spr_sht.SetCellValue("A4", "Calibrated cone ch2 zero value")
@@ -76,13 +76,13 @@ Partial Class Mainform
                 Dim raw_w As System.IO.StreamWriter
                 ' The raw log is written and closed before any calibration check, so it survives a
                 ' failed processing run. The folders must exist, or StreamWriter throws and the
-                ' outer catch only resets the buttons.
+                ' outer catch resets the buttons and reports the failure.
                 raw_w = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Raw data\WireLine\" & "Raw_" & curr_time.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
                 For Each raw_flash_rd In temp_flash_ls
                     raw_w.WriteLine(raw_flash_rd)
                 Next
                 raw_w.Close()
-                Dim i As Short
+                Dim i As Integer
                 i = 0
                 Dim cone_w As System.IO.StreamWriter
                 cone_w = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\" & "Pre-Processed_" & curr_time.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
@@ -124,6 +124,7 @@ Partial Class Mainform
                     Me.TxtBoxStatusLog.SelectionColor = Color.Black
                     Console.WriteLine("Error! - cone info missing")
                     Console.WriteLine(ex.ToString)
+                    cone_w.Close()
                     Exit Sub
                 End Try
                 spr_sht.SetCellValue("A13", "qc_raw")
@@ -229,8 +230,8 @@ Partial Class Mainform
                                 End Try
                                 ' Together with the loop step this moves j exactly rec_len
                                 ' characters forward; if parsing threw before rec_len was set, the
-                                ' previous block's length is used.
-                                j = j + (rec_len - 2)
+                                ' previous block's length is used, or only the loop step if none.
+                                j = j + Math.Max(rec_len - 2, 0)
                             End If
 
                             ' A row is written only when both a 33 and a 34 block have been seen
@@ -257,7 +258,7 @@ Partial Class Mainform
 
                                 tempcount += 1
                                 ' e.g. 3 entries with flash_idx 1 give 100 / 2 = 50%.
-                                SetProcessButtons(Math.Truncate((flash_idx * 100) / (temp_flash_ls.Count - 1)).ToString & "%")
+                                SetProcessButtons(Math.Truncate((flash_idx * 100) / Math.Max(temp_flash_ls.Count - 1, 1)).ToString & "%")
                                 row_nr += 1
                                 spr_sht.SetCellValue(r_cell, Convert.ToInt32(channel1))
                                 spr_sht.SetCellValue(Y_cell, Convert.ToInt32(channel2))
@@ -286,9 +287,10 @@ Partial Class Mainform
                                 ' 0.5 - 46.85 = 41.01.
                                 spr_sht.SetCellValue(Temp_cell, "=(((175.72*" & T_cell & ")/65536)-46.85)")
 
-                                ' These variables live outside the loop, so when a conversion
-                                ' throws (channel6 "N/A" for Temp), the swallowed error leaves the
-                                ' previous row's value, or "N/A" if there is none.
+                                ' These variables live outside the loop; Temp is reset for each
+                                ' row, so when its conversion throws (channel6 "N/A"), the
+                                ' swallowed error leaves "N/A" in that field.
+                                Temp = "N/A"
                                 Try
                                     qc = ((Convert.ToInt32(channel1) - Convert.ToInt32(_qc_zero)) * _gain_ch0).ToString()
                                     fs = ((Convert.ToInt32(channel2) - Convert.ToInt32(_fs_zero)) * _gain_ch1).ToString()
@@ -312,23 +314,28 @@ Partial Class Mainform
                 Console.WriteLine("test4")
                 cone_w.Close()
                 ResetProcessButtons()
-                Me.TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "All flash memory processed" & vbNewLine)
                 ' Saved only after every entry is processed; an exception anywhere above skips the
                 ' save.
                 spr_sht.SaveAs(full_out_path)
+                Me.TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "All flash memory processed" & vbNewLine)
 
             End Using
         Catch ex As Exception
-            ' This path writes no status message and only resets the buttons.
+            ' This path resets the buttons and reports the failure in the status log.
             ResetProcessButtons()
+            Me.TxtBoxStatusLog.SelectionColor = Color.Red
+            Me.TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Processing failed, processed data not saved" & vbNewLine)
+            Me.TxtBoxStatusLog.SelectionColor = Color.Black
+            Console.WriteLine(ex.ToString)
         End Try
     End Sub
 #End Region
 
     ''' <summary>
     ''' Starts a manual download, but only while communication is stopped. It records the addresses
-    ''' and the calibration ID, optionally looks up the matching database IDs and sends the request
-    ''' on sck_bririro. It then resets the counters and the list that receive the data.
+    ''' and the calibration ID, optionally looks up the matching database IDs, resets the counters
+    ''' and the list that receive the data, and sends the request on sck_bririro when both record
+    ''' numbers parse.
     ''' </summary>
     Private Sub BtnManualWireline_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnManualWirelineDownload.Click
         Try
@@ -355,7 +362,7 @@ Partial Class Mainform
                     query = "SELECT ID FROM dbo.Wireline" _
                     & " WHERE StopAddress = @StopAddress" &
                 " AND Started = 1"
-                    Dim SQLFileConnection As New SqlConnection(SQLFileConnectionString)
+                    Using SQLFileConnection As New SqlConnection(SQLFileConnectionString)
                     SQLFileConnection.Open()
                     Dim CMD As New SqlCommand(query, SQLFileConnection)
                     CMD.Parameters.AddWithValue("@StopAddress", TxtBxManualBeginRecord.Text)
@@ -382,16 +389,13 @@ Partial Class Mainform
                         End If
                     Loop
                     SQLFileConnection.Close()
+                    End Using
                 End If
             Catch ex As Exception
                 ' A failed lookup is only logged to the console, leaves the IDs unchanged, and the
                 ' request below is still sent.
                 Console.WriteLine(ex.Message)
             End Try
-            ' Request format is "test_dl|active_ec|begin|end", encoded with the system default
-            ' code page.
-            Dim dat_2_send As Byte() = System.Text.Encoding.Default.GetBytes("test_dl|" & active_ec & "|" & TxtBxManualBeginRecord.Text & "|" & TxtBxManualEndRecord.Text)
-            sck_bririro.Send(dat_2_send, 0, dat_2_send.Length, System.Net.Sockets.SocketFlags.None)
             total_rd = ""
             If TxtBxManualEndRecord.Text = "" Then
                 MessageBox.Show("Stopping flash record number cannot be empty")
@@ -415,6 +419,12 @@ Partial Class Mainform
             ' is positive.
             If CInt(Val(total_rd)) > 0 Then
                 temp_flash_ls.Clear()
+            End If
+            If total_rd <> "" Then
+                ' Request format is "test_dl|active_ec|begin|end", encoded with the system default
+                ' code page.
+                Dim dat_2_send As Byte() = System.Text.Encoding.Default.GetBytes("test_dl|" & active_ec & "|" & TxtBxManualBeginRecord.Text & "|" & TxtBxManualEndRecord.Text)
+                sck_bririro.Send(dat_2_send, 0, dat_2_send.Length, System.Net.Sockets.SocketFlags.None)
             End If
         End If
     End Sub
