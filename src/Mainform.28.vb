@@ -6,6 +6,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Threading
 Imports System.Data.SqlClient
+Imports System.Globalization
 
 Partial Class Mainform
     Inherits System.Windows.Forms.Form
@@ -53,8 +54,8 @@ Partial Class Mainform
         outfile.Close()
 
         ' If opening the port fails, the error goes only to the console, or to a message box in
-        ' AdvancedMode; the send is then skipped, but the completion message at the end is still
-        ' logged.
+        ' AdvancedMode; the send is then skipped, and the status log reports that no data was
+        ' sent.
         If Bririro500.IsOpen = False Then
             Try
                 Bririro500.Open()
@@ -71,7 +72,7 @@ Partial Class Mainform
             Wireline.BtnSendWirelineDataToCPTest.Text = "Sending data to CPTest"
             TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Sending flash data to serial com port, this can take a while" & vbCrLf)
 
-            Dim cur_line_nr As Int16 = 0
+            Dim cur_line_nr As Integer = 0
 
             For i = 0 To temp_flash_ls.Count - 1
 
@@ -176,8 +177,8 @@ Partial Class Mainform
                                 Console.WriteLine(ex.Message)
                             End Try
                             ' Skips the rest of the channel frame; together with Step 2 this
-                            ' advances exactly chn_length chars.
-                            index += (chn_length - 2)        '16 hex length index
+                            ' advances chn_length chars, and always at least one byte.
+                            index += Math.Max(chn_length - 2, 0)        '16 hex length index
                         End If
                         ' Nothing is sent until a depth and a channel record are both pending.
                         If outstr <> "" And outdepth <> "" Then
@@ -223,8 +224,10 @@ Partial Class Mainform
                     Next
                 End If
             Next
+            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory data is sent" & vbCrLf)
+        Else
+            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Serial com port could not be opened, no flash data was sent" & vbCrLf)
         End If
-        TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "All flash memory data is sent" & vbCrLf)
         Wireline.BtnSendWirelineDataToCPTest.Text = "Send data to CPTest"
     End Sub
 
@@ -338,6 +341,7 @@ Partial Class Mainform
                 UpdateChart(MyReturnClass.IxList, MyReturnClass.IyList, MyReturnClass.ItotList, MyReturnClass.DepthList)
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
+                Thread.Sleep(RefreshTimer_update_new.Interval)
             End Try
 
         Loop Until BckgrndWorkerUXO.CancellationPending = True
@@ -357,7 +361,7 @@ Partial Class Mainform
         Using sw As New StreamWriter(TxtBxRawDataLocation.Text & "\UXO\" & TxtBxUxoTestName.Text & ".csv")
             sw.WriteLine("Ix[°],Iy[°],Itot[°],Depth[m],Time[Seconds:hundredth of a second]")
             For i As Integer = 0 To outputList.IxList.Count - 1
-                sw.WriteLine(outputList.IxList(i).ToString & "," & outputList.IyList(i).ToString & "," & outputList.ItotList(i).ToString & "," & outputList.DepthList(i).ToString & "," & outputList.TimeList(i).ToString)
+                sw.WriteLine(String.Format(CultureInfo.InvariantCulture, "{0},{1},{2},{3},{4}", outputList.IxList(i), outputList.IyList(i), outputList.ItotList(i), outputList.DepthList(i), outputList.TimeList(i)))
             Next
             sw.Flush()
             sw.Close()
@@ -425,7 +429,7 @@ Partial Class Mainform
     ''' True, it looks up the calibration by date and checksum. If a match is found and the user
     ''' accepts it, the calibration comes from the database and PreProcessDownloadedWirelineData
     ''' runs; otherwise the calibration is read from file and ProcessDownloadedWirelineData runs.
-    ''' When DBUsed is False, nothing follows the header parse. All errors are written only to the
+    ''' When DBUsed is False, the calibration is read from file as well. All errors are written only to the
     ''' console.
     ''' </summary>
     Private Sub BtnProcessWirelineFromFile_Click(sender As Object, e As EventArgs) Handles BtnProcessWirelineFromFile.Click
@@ -462,7 +466,7 @@ Partial Class Mainform
             If openFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 CalibrationString = File.ReadAllLines(openFileDialog1.FileName)
                 ' Only the header region is scanned, with indices up to 20.
-                For i = 0 To If(CalibrationString.Count >= 20, 20, CalibrationString.Count - 1)
+                For i = 0 To If(CalibrationString.Count > 20, 20, CalibrationString.Count - 1)
                     ' Each field takes its first match because of the = Nothing test, and ElseIf
                     ' lets a line fill at most one field, so the order of the checks matters. The
                     ' value is the text between the first and second colon.
@@ -559,6 +563,9 @@ Partial Class Mainform
                         GetCalibrationValuesFromFile()
                         ProcessDownloadedWirelineData(VesselNumber, ProjectID, OperatorName, BoreholeID, TestSequenceNumber, TestDepth, ConeUsed, ConeCalibrated, Remark, CalibrationString, ZeroTimeInt, CreationInt, CreationDate)
                     End If
+                Else
+                    GetCalibrationValuesFromFile()
+                    ProcessDownloadedWirelineData(VesselNumber, ProjectID, OperatorName, BoreholeID, TestSequenceNumber, TestDepth, ConeUsed, ConeCalibrated, Remark, CalibrationString, ZeroTimeInt, CreationInt, CreationDate)
                 End If
             End If
         Catch ex As Exception
