@@ -85,7 +85,6 @@ Partial Class Mainform
             ' Both branches write the same value, so GSNTimeout ends up holding the new timeout in
             ' either case.
             If Regkey.GetValue("GSNTimeout") Is Nothing Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("GSNTimeout")
                 Regkey.SetValue("GSNTimeout", GSNTimeout)
             Else
                 Regkey.SetValue("GSNTimeout", GSNTimeout)
@@ -184,9 +183,9 @@ Partial Class Mainform
             End While
             sqlConnection1.Close()
 
-            ' Loops over the start rows and indexes the end lists at the same position, so each
-            ' start row needs an end row in the same order.
-            For i = 0 To CompletedTestStartAdd.Count - 1
+            ' Loops over the start rows that have an end row and indexes the end lists at the same
+            ' position, so start and end rows are paired in the same order.
+            For i = 0 To Math.Min(CompletedTestStartAdd.Count, CompletedTestStopAdd.Count) - 1
                 ' For example, start "1200", stop "1800", start ID 5 and end ID 6 give
                 ' "1200,1800,5,6".
                 OrcaSartStop.Add(CompletedTestStartAdd(i) & "," & CompletedTestStopAdd(i) & "," & CompletedTestId(i) & "," & completedtestWireID(i))
@@ -261,6 +260,11 @@ Partial Class Mainform
                         End If
                     End While
                     sqlConnection1.Close()
+                    ' With no Wireline row for this download, placeholders keep the lists in step.
+                    If OrcaCptIds.Count = CPTList.Count Then
+                        OrcaCptIds.Add(lastest_count)
+                        OrcaTestCreaTiondatepDate.Add(DateTime.MinValue)
+                    End If
                     ' Uses the ConeID just added (Last) to fetch the SensorID for this download.
                     If OrcaCptIds.Count > 0 Then
                         sql = "SELECT SensorID FROM dbo.Devices" & " WHERE ID=@ID"
@@ -269,13 +273,15 @@ Partial Class Mainform
                         Dim cmd4 As New SqlCommand(sql, sqlConnection1)
                         cmd4.Parameters.AddWithValue("@ID", OrcaCptIds.Last.ToString)
                         reader = cmd4.ExecuteReader()
+                        Dim SensorName As String = ""
 
                         While reader.Read()
                             If Not reader.IsDBNull(reader.GetOrdinal("SensorID")) Then
-                                CPTList.Add(reader.GetString(reader.GetOrdinal("SensorID")))
+                                SensorName = reader.GetString(reader.GetOrdinal("SensorID"))
                             End If
                         End While
                         sqlConnection1.Close()
+                        CPTList.Add(SensorName)
                     End If
 
                 Next OrcaWirelineID
@@ -647,8 +653,12 @@ Partial Class Mainform
         ' CancelAsync only requests a stop; the test ends when the worker sees the cancellation
         ' request.
         BckgrndWorkerUXO.CancelAsync()
-        ' The buttons are switched back at once, without waiting for the worker to finish.
+        ' The buttons are switched back only after the worker has finished.
         BtnStopUXOTest.Enabled = False
+        While BckgrndWorkerUXO.IsBusy
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(10)
+        End While
         BtnStartUXOTest.Enabled = True
     End Sub
 
