@@ -47,10 +47,12 @@ Partial Friend Class Mainform
             count = count + 1
         Next
         If count > 1 Then
-            ' When more than one process has this name, every instance is killed, this one
-            ' included.
+            ' When more than one process has this name, only this instance is killed; the one
+            ' already running is kept.
             For Each proc As Process In Process.GetProcessesByName("BRIRIRO-Connect")
-                proc.Kill()
+                If proc.Id = Process.GetCurrentProcess.Id Then
+                    proc.Kill()
+                End If
             Next
         End If
         MaximizeBox = False 'disable maximize
@@ -246,7 +248,9 @@ Partial Friend Class Mainform
             Console.WriteLine("registry error")
             Console.WriteLine(ex.Message)
         End Try
-        SubKey.Close()
+        If SubKey IsNot Nothing Then
+            SubKey.Close()
+        End If
 
         ' This runs after the saved IP has been put in the textbox, because the check reads the
         ' textbox.
@@ -472,7 +476,11 @@ Partial Friend Class Mainform
                             RefreshTimer_send_new.Stop() ' Stopping refreshtimer
                             ' The refresh timers are stopped before Buffer_ns is sent, so no
                             ' refresh runs while the test is being ended.
-                            sck_bririro.Send(Buffer_ns, 0, Buffer_ns.Length, SocketFlags.None)
+                            Try
+                                sck_bririro.Send(Buffer_ns, 0, Buffer_ns.Length, SocketFlags.None)
+                            Catch ex As Exception
+                                Console.WriteLine(ex)
+                            End Try
                             Thread.Sleep(100)
                             cptest_started = False
 
@@ -510,7 +518,7 @@ Partial Friend Class Mainform
                             End If
                         End If
                         ' unknow how to reuse controlroom procedure 
-                        If OptionCPTALARM = True AndAlso CPTAlarmable = True Then
+                        If OptionCPTALARM = True AndAlso CPTAlarmable = True AndAlso TxtBxCPTest.Lines.Length > 3 Then
                             ' X1T010C switches the junction box output off and X0T010C switches it
                             ' on. This only happens while a test runs and both alarm flags are
                             ' set.
