@@ -71,7 +71,7 @@ Partial Friend Class Mainform
             ' When no database is used, OrcaDatabaseStartID and OrcaDatabaseStopID keep whatever
             ' values they had before.
             If DBUsed Then
-                Dim SqlConnectionOrca = New SqlConnection(SQLFileConnectionString)
+                Using SqlConnectionOrca = New SqlConnection(SQLFileConnectionString)
                 SqlConnectionOrca.Open()
 
                 ' Takes the newest Wireline row as the stop ID for this download.
@@ -90,6 +90,7 @@ Partial Friend Class Mainform
                 End While
 
                 SqlConnectionOrca.Close()
+                End Using
 
                 ' The start ID is derived only from the stop ID, always exactly one below it.
                 OrcaDatabaseStartID = OrcaDatabaseStopID - 1
@@ -102,11 +103,13 @@ Partial Friend Class Mainform
         End Try
 
         ' Pipe-delimited request: "test_dl", the active EC, the start address, then the stop
-        ' address, encoded with the system default code page. It is sent before the stop address
-        ' is checked.
+        ' address, encoded with the system default code page. It is sent only when the stop
+        ' address is filled in.
         Dim message As Byte() = Encoding.Default.GetBytes("test_dl|" & active_ec & "|" & TxtBxFlashRecordBefore.Text & "|" & TxtBxFlashRecordAfter.Text)
         ' start sending the message
-        sck_bririro.Send(message, 0, message.Length, 0)
+        If TxtBxFlashRecordAfter.Text <> "" Then
+            sck_bririro.Send(message, 0, message.Length, 0)
+        End If
 
         total_rd = ""
 
@@ -366,6 +369,7 @@ Partial Friend Class Mainform
 
         Try
             'Retrieve was neccessary metadata and what orcalines needs to be donwloaded from flash
+            Dim sqlConnectionWireline As SqlConnection = Nothing
             Try
 
                 ' If the database is off, or any lookup throws, the file is still written. Fields
@@ -376,7 +380,7 @@ Partial Friend Class Mainform
                                                         "Operator, CPTSTartDepth, TestSequence, BoreHoleID, StartZeroDate, StopZeroDate FROM dbo.Wireline " &
                                                         "WHERE ID = @ID"
 
-                    Dim sqlConnectionWireline = New SqlConnection(SQLFileConnectionString)
+                    sqlConnectionWireline = New SqlConnection(SQLFileConnectionString)
                     sqlConnectionWireline.Open()
 
                     Dim cmdWireline As New SqlCommand(MetaDataWirelineCommand, sqlConnectionWireline)
@@ -503,10 +507,12 @@ Partial Friend Class Mainform
 
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
+            Finally
+                If sqlConnectionWireline IsNot Nothing Then sqlConnectionWireline.Close()
             End Try
 
             ' write metadata lines to file
-            Dim MetaDataWrite As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Raw data\WireLine\" & "Raw_Data_" & OrcaBoreHole & "." & OrcaTestSequence.ToString & "_" & DateTime.Now.ToString("yyyy_MM_dd HH.mm.ss") & ".data")
+            Using MetaDataWrite As New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Raw data\WireLine\" & "Raw_Data_" & OrcaBoreHole & "." & OrcaTestSequence.ToString & "_" & DateTime.Now.ToString("yyyy_MM_dd HH.mm.ss") & ".data")
 
             Try
                 ' The test metadata block. A blank line separates it from the address block that
@@ -551,6 +557,7 @@ Partial Friend Class Mainform
 
             'Close metadata file
             MetaDataWrite.Close()
+            End Using
         Catch ex As Exception
             Console.WriteLine(ex.Message)
         End Try
