@@ -46,6 +46,9 @@ Partial Class Mainform
 
     Private Sub BtnLoadMemoData_Click(sender As Object, e As EventArgs) Handles BtnLoadMemoData.Click
         Console.WriteLine("LoadMemoData")
+        Do While MemoTestDataTable.Controls.Count > 0
+            MemoTestDataTable.Controls(0).Dispose()
+        Loop
         MemoTestDataTable.Controls.Clear()
         DownloadTestList.Clear()
 
@@ -58,7 +61,7 @@ Partial Class Mainform
             MemoTestDataTable.Controls.Add(New Label With {.Text = "Stop data and time", .FlatStyle = FlatStyle.Popup}, 1, 0)
             MemoTestDataTable.Controls.Add(New Label With {.Text = "Download", .FlatStyle = FlatStyle.Popup}, 2, 0)
 
-            MemoTestDataTable.RowCount += (TempTest.Count + 1)
+            MemoTestDataTable.RowCount = (TempTest.Count + 1)
 
             If TempTest.Count > 0 Then
                 For i As ULong = 0 To TempTest.Count - 1
@@ -234,7 +237,10 @@ Partial Class Mainform
                         Dim run_send_cmd As Byte() = Encoding.Default.GetBytes("DownloadMemoData|" & MemoDevices.Device(MemoDevices.Current).HardwareID & "|" & f.LowerAddress.ToString("X8") & "|" & f.UpperAddress.ToString("X8"))
                         sck_bririro.Send(run_send_cmd, 0, run_send_cmd.Length, SocketFlags.None)
                     Catch ex As Exception
-
+                        Console.WriteLine(ex.Message)
+                        MessageBox.Show(ex.Message)
+                        sender.Text = "Get memo data"
+                        sender.enabled = True
                     End Try
                 Else
                     sender.Text = "Get memo data"
