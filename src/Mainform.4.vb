@@ -104,7 +104,11 @@ Partial Friend Class Mainform
                             ' ms.
                             RefreshTimer_update_new.Stop()
                             RefreshTimer_send_new.Stop()
-                            sck_bririro.Send(Buffer_ns, 0, Buffer_ns.Length, SocketFlags.None)
+                            Try
+                                sck_bririro.Send(Buffer_ns, 0, Buffer_ns.Length, SocketFlags.None)
+                            Catch ex As Exception
+                                Console.WriteLine(ex)
+                            End Try
                             Thread.Sleep(100)
                             cptest_started = False
                             MemoStarted = False
@@ -147,7 +151,7 @@ Partial Friend Class Mainform
                         ' This runs only while a test is running: "X1T010C" switches the output
                         ' for active_ec off and "X0T010C" switches it on. Failures go to the
                         ' console so that message handling continues.
-                        If OptionCPTALARM = True Then
+                        If OptionCPTALARM = True AndAlso TxtBxCPTest.Lines.Length > 3 Then
                             If CPTAlarmable Then
 
                                 If TxtBxCPTest.Lines(TxtBxCPTest.Lines.Length - 2) = "X1T010C" Then
