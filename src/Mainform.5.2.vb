@@ -373,6 +373,7 @@ Partial Class Mainform
                         ' Any completed line returns to sampling; its content is not checked.
                         function_code = 300
                         unknow_str = ""
+                        unknow_str_bbb = ""
                     End If
                 ElseIf function_code = 302 Then ' Referestimer restart
                     If byte_str <> vbLf Then
@@ -380,6 +381,7 @@ Partial Class Mainform
                     Else
                         function_code = 300
                         unknow_str = ""
+                        unknow_str_bbb = ""
                     End If
                 ElseIf function_code = 202 Then ' Referestimer stop
                     If Hexbyte_str <> "0A" Then
@@ -459,6 +461,8 @@ Partial Class Mainform
                             unknow_str_bbb = ""
                             byte_str = ""
                         End If
+                        unknow_str_bbb = ""
+                        byte_str = ""
                     End If
                 ElseIf function_code = 801 Then 'Check BMS relais 'power'
                     If byte_str <> vbLf Then
@@ -602,10 +606,10 @@ Partial Class Mainform
                     If byte_str <> vbLf Then
                         unknow_str_bbb = unknow_str_bbb & byte_str
                     Else
-                        ' The request is resent only when both tests fail, that is, when the line
-                        ' neither starts with 02 nor is 36 characters long. It is then sent again
-                        ' with stop_ss.
-                        If unknow_str_bbb.Substring(0, 2) <> "02" And unknow_str_bbb.Length <> 36 Then
+                        ' The request is resent when either test fails, that is, when the line
+                        ' does not start with 02 or is not 36 characters long. It is then sent
+                        ' again with stop_ss.
+                        If unknow_str_bbb.Length <> 36 OrElse unknow_str_bbb.Substring(0, 2) <> "02" Then
                             unknow_str_bbb = ""
                             byte_str = ""
                             sck_bririro.Send(System.Text.Encoding.Default.GetBytes("get_record|" & print_list(0) & "|" & "stop_ss"))
@@ -653,6 +657,8 @@ Partial Class Mainform
                                 byte_str = ""
                             End If
                         End If
+                        unknow_str_bbb = ""
+                        byte_str = ""
                     End If
                 ElseIf function_code = 1000 Then 'start wireline recording "0200000000A7000115BBF0" cord cleaen
                     If byte_str <> vbLf Then
@@ -1019,8 +1025,8 @@ Partial Class Mainform
                                                 ' FileMode.Create empties an existing file first.
                                                 ' Finally closes the stream even when Serialize
                                                 ' fails. The rethrown exception then ends in the
-                                                ' empty Catch of this branch, and nothing is logged
-                                                ' to the status box.
+                                                ' Catch of this branch, which logs it to the status
+                                                ' box.
                                                 Dim fs As New FileStream(DataDialog.FileName, FileMode.Create)
                                                 Dim formatter As New BinaryFormatter
                                                 Try
@@ -1042,7 +1048,9 @@ Partial Class Mainform
 
                             End If
                         Catch ex As Exception
-
+                            TxtBoxStatusLog.SelectionColor = Color.Red
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Memo data download error: " & ex.Message & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.SelectionColor = Color.Black
                         End Try
                         byte_str = ""
                         unknow_str_bbb = ""
@@ -1081,7 +1089,13 @@ Partial Class Mainform
                                     MemoDevices.Current = MemoDevices.ActiveCone
 
                                 Catch
-
+                                    TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Invalid flash address response" & Chr(13) + Chr(10))
+                                    If MemoDevices.Current = MemoDevices.ActiveCone Then
+                                        ResumeGSN()
+                                    Else
+                                        sck_bririro.Send(System.Text.Encoding.Default.GetBytes("get_memo_address|" & MemoDevices.Device(MemoDevices.ActiveCone).HardwareID))
+                                        MemoDevices.Current = MemoDevices.ActiveCone
+                                    End If
                                 End Try
                             End If
 
@@ -1180,7 +1194,9 @@ Partial Class Mainform
                                 End If
                             End If
                         Catch ex As Exception
-
+                            TxtBoxStatusLog.SelectionColor = Color.Red
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Test data download error: " & ex.Message & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.SelectionColor = Color.Black
                         End Try
                         byte_str = ""
                         unknow_str_bbb = ""
@@ -1598,11 +1614,12 @@ Partial Class Mainform
 
             End If ''
         Catch ex As Exception
-            ' Only these three buffers are cleared after an error. unknow_str_bbb, unknow_str_dis,
+            ' Only these four buffers are cleared after an error. unknow_str_dis,
             ' record_str, GPS and write_ee_status keep their text.
             cal_read = ""
             unknow_str = ""
             unknow_str_syn = ""
+            unknow_str_bbb = ""
             Console.WriteLine(ex)
 
 
