@@ -400,6 +400,7 @@ Partial Class Mainform
                     Else
                         function_code = 300
                         unknow_str = ""
+                        unknow_str_bbb = ""
                     End If
                 ElseIf function_code = 302 Then
                     If data <> vbLf Then
@@ -407,6 +408,7 @@ Partial Class Mainform
                     Else
                         function_code = 300
                         unknow_str = ""
+                        unknow_str_bbb = ""
                     End If
                 ElseIf function_code = 202 Then
                     ' The collected hex must equal this sequence exactly before the stop is
@@ -538,6 +540,7 @@ Partial Class Mainform
                             BtnEmptyOrcaFlash.Text = "Flash erased"
 
                         End If
+                        unknow_str_bbb = ""
                     End If
 
                     '##################### end of orca wireline #####################################
@@ -778,7 +781,8 @@ Partial Class Mainform
                             End If
 
                         End If
-
+                        unknow_str_bbb = ""
+                        data = ""
 
                     End If
                     'Switch mode to wireline mode
@@ -1243,20 +1247,24 @@ Partial Class Mainform
 
                                                     ' FileMode.Create replaces an existing file; the
                                                     ' dialog has already asked about overwriting.
-                                                    Dim stream As New FileStream(savedialogDializer.FileName, FileMode.Create)
-                                                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                                                     Try
-                                                        ' BinaryFormatter writes the whole MemoRecordStorage
-                                                        ' object graph. A SerializationException is logged
-                                                        ' and rethrown, but the empty catch around this
-                                                        ' branch absorbs it; Finally still closes the
-                                                        ' stream.
-                                                        formatter.Serialize(stream, MemoRecordStorage)
-                                                    Catch ex As SerializationException
-                                                        Console.WriteLine("Failed to serialize. Reason: " & ex.Message)
-                                                        Throw
-                                                    Finally
-                                                        stream.Close()
+                                                        Dim stream As New FileStream(savedialogDializer.FileName, FileMode.Create)
+                                                        Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                                                        Try
+                                                            ' BinaryFormatter writes the whole MemoRecordStorage
+                                                            ' object graph. A SerializationException is logged
+                                                            ' and rethrown, and the catch around the save
+                                                            ' reports it to the user; Finally still closes the
+                                                            ' stream.
+                                                            formatter.Serialize(stream, MemoRecordStorage)
+                                                        Catch ex As SerializationException
+                                                            Console.WriteLine("Failed to serialize. Reason: " & ex.Message)
+                                                            Throw
+                                                        Finally
+                                                            stream.Close()
+                                                        End Try
+                                                    Catch saveEx As Exception
+                                                        MessageBox.Show("The memo data could not be saved: " & saveEx.Message, "Save memo data", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                                     End Try
                                                 End If
 
@@ -1313,6 +1321,14 @@ Partial Class Mainform
                                     MemoDevices.Current = MemoDevices.ActiveCone
 
                                 Catch ex As Exception
+                                    TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Invalid flash address response" & vbCrLf)
+                                    If MemoDevices.Current = MemoDevices.ActiveCone Then
+                                        ResumeGSN()
+                                    Else
+                                        Dim resend() As Byte = System.Text.Encoding.Default.GetBytes("get_memo_address|" & MemoDevices.Device(MemoDevices.ActiveCone).HardwareID)
+                                        sck_bririro.Send(resend, 0, resend.Length, SocketFlags.None)
+                                        MemoDevices.Current = MemoDevices.ActiveCone
+                                    End If
                                 End Try
                                 '============================================================================================================================
 
@@ -1419,6 +1435,7 @@ Partial Class Mainform
                             End If
 
                         Catch ex As Exception
+                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Test data download error: " & ex.Message & vbCrLf)
                         End Try
                         data = ""
                         unknow_str_bbb = ""
@@ -1863,8 +1880,9 @@ Partial Class Mainform
             End If                      'Else of invoke required
 
         Catch ex As Exception
-            ' unknow_str_bbb is not among the buffers cleared here. Text gathered in it before
-            ' the exception stays, and the next reply is appended to it.
+            ' unknow_str_bbb is cleared here with the other buffers, so text gathered in it
+            ' before the exception does not run into the next reply.
+            unknow_str_bbb = ""
             cal_read = ""
             unknow_str = ""
             unknow_str_syn = ""
