@@ -145,11 +145,11 @@ Partial Friend Class Mainform
                 Exit Sub
 
 
-            ElseIf dsply(22) = "CalType=0" Then
+            ElseIf dsply.Length > 22 AndAlso dsply(22) = "CalType=0" Then
                 ReDim Preserve aryText(txtlines - 1)
 
                 'remove all "_" and load all lines to the string
-                For x = 0 To 71
+                For x = 0 To txtlines - 1
                     aryText(x) = dsply(x)
                 Next
             Else
@@ -223,6 +223,8 @@ Partial Friend Class Mainform
                                             End Select
                                             aryText_digit(x) = dsply(x)
 
+                                        Else
+                                            aryText(x) = dsply(x)
                                         End If
                                     Else
                                         aryText(x) = dsply(x)
@@ -817,6 +819,7 @@ Partial Friend Class Mainform
                     .Filter = ""}
                 With save_dialog
                     Dim sWriter As New StreamWriter(.FileName, False)
+                    Try
                     For x = 1 To aryText.Length - 1
                         ' Any "UnitStr=?" line is written with the degree sign instead.
                         If aryText(x) = "UnitStr=?" Then
@@ -830,7 +833,9 @@ Partial Friend Class Mainform
                         End If
                     Next
                     sWriter.WriteLine("Print version " & print_v)
-                    sWriter.Close()
+                    Finally
+                        sWriter.Close()
+                    End Try
                     TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Cal file is automatically stored at: " & save_dialog.FileName & vbNewLine)
                 End With
 
