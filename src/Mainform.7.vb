@@ -181,13 +181,12 @@ Partial Class Mainform
                 ' printer table or the digital CSV below.
                 Exit Sub
                 'Bovenstaande regelt het oude renew LasercodesNieuwe renew-probe
-            ElseIf m(22) = "CalType=0" Then
+            ElseIf m.Length > 22 AndAlso m(22) = "CalType=0" Then
                 ' Other counter types
                 ReDim Preserve aryText(last_count - 1)
-                ' Only entries 0 to 71 are copied, so a dump with CalType=0 at entry 22 needs at
-                ' least 72 entries. No conversion or value collection happens for it, and the copy
-                ' goes straight to the saving code below.
-                For j = 0 To 71
+                ' Every entry is copied as it is. No conversion or value collection happens for
+                ' it, and the copy goes straight to the saving code below.
+                For j = 0 To last_count - 1
                     aryText(j) = m(j)
                 Next
 
@@ -269,6 +268,8 @@ Partial Class Mainform
                                                     zero_list_16.Add(Val(m(j).Split("=")(1)))
                                             End Select
                                             aryText_digit(j) = m(j)
+                                        Else
+                                            aryText(j) = m(j)
                                         End If
                                     Else
                                         aryText(j) = m(j)
@@ -1102,6 +1103,7 @@ Partial Class Mainform
 
 
                 Dim saveFile As New StreamWriter(FileOpen2.FileName, False)
+                Try
                 ' Writes from entry 1 up to the first entry containing "endcal", skipping "v"
                 ' placeholders. A unit entry reading "UnitStr=?" is replaced by the degree sign in
                 ' aryText itself before it is written.
@@ -1117,7 +1119,9 @@ Partial Class Mainform
                 saveFile.WriteLine("Print version " & print_v)
                 ' After the file is closed, the whole decoded text (not the converted array) is
                 ' passed to CheckDeviceToDataBaseWithCal; this happens only for automatic saves.
-                saveFile.Close()
+                Finally
+                    saveFile.Close()
+                End Try
                 ' A search function will be performed to check the path of the digital cal values
                 CheckDeviceToDataBaseWithCal(cal_input)
                 TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") + Space(5) & "Cal file is automatically stored at: " & SaveFile2.FileName & vbCrLf)
