@@ -44,21 +44,21 @@ Partial Class Mainform
                     ' e.g. 1000 → "2826.70") for the cone file. CalDate, serial and p10x must
                     ' arrive before any inclination field, or the two groups shift.
                     If input_str_array.Count < 9 Then
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 ElseIf split_array(i).Contains("p4x=0") Then
                     If input_str_array.Count < 9 Then
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 ElseIf split_array(i).Contains("p8x=20") Then
                     If input_str_array.Count < 9 Then
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00"))
+                        input_str_array.Add(Format(Val(split_array(i + 1).Split("=")(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 End If
             Catch ex As Exception
@@ -301,7 +301,7 @@ Partial Class Mainform
                 temp_ee_cbList(port) = input
                 ' Only the first field containing "Count" is used. Val turns a non-numeric value
                 ' into 0.
-                For i = 0 To string_array.Length
+                For i = 0 To string_array.Length - 1
                     If string_array(i).Contains("Count") Then
                         ADBoxChannelCount = Val(string_array(i).Split("=")(1))
                         Exit For
@@ -431,6 +431,7 @@ Partial Class Mainform
                     ' p10y is looked for only in fields 20 to 50. A value below 5,000,000 sets
                     ' new_print. If the scan runs past the end of the array, False is added
                     ' instead.
+                    Dim new_print_count As Integer = new_print.Count
                     For w = 20 To 50
                         If string_array(w).ToLower.Contains("p10y") Then
                             Dim new_print_ As Boolean = IIf(Val(string_array(w).Split("=")(1)) < 5000000, True, False)
@@ -438,6 +439,9 @@ Partial Class Mainform
                             Exit For
                         End If
                     Next
+                    If new_print.Count = new_print_count Then
+                        new_print.Add(False)
+                    End If
                 Catch ex As Exception
                     new_print.Add(False)
                 End Try
@@ -565,10 +569,10 @@ Partial Class Mainform
                 bms_auto_enable = True
             End If
 
-            ' A bms2 device also matches "bms" here, so Startup can run a second time after the
-            ' one in its own branch.
+            ' A bms2 device also matches "bms" here, but it already ran Startup in its own
+            ' branch, so it is skipped.
             If cb_all_new(0).Name.ToLower.Contains("bms") Then
-                If bms_on_status_last Then
+                If bms_on_status_last AndAlso Not cb_all_new(0).Name.ToLower.Contains("bms2") Then
                     Startup()
                 End If
             Else
