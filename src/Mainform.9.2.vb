@@ -164,6 +164,10 @@ Partial Class Mainform
             Try
                 If sck_bririro.Connected = True Then
                     i = sck_bririro.Receive(bytes_rec, 0, bytes_rec.Length, SocketFlags.None)
+                    If i = 0 Then
+                        keeplistening = False
+                        Exit Do
+                    End If
                     Array.Resize(Of Byte)(bytes_rec, i)
 
                     Bririro_receive_update(bytes_rec)
@@ -226,6 +230,7 @@ Partial Class Mainform
                 Exit Sub
             Else
                 Update_reconnect_status("Reconnection fails")
+                sck_bririro.Close()
                 lost_connection = True
                 keeplistening = False
             End If
@@ -260,7 +265,6 @@ Partial Class Mainform
                 Dim Regkey As RegistryKey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
 
                 If Regkey.GetValue("SheaveConversionFactorDistance") Is Nothing Then
-                    My.Computer.Registry.CurrentUser.CreateSubKey("SheaveConversionFactorDistance")
                     Regkey.SetValue("SheaveConversionFactorDistance", SheaveConversionFactorDistance)
                 Else
                     Regkey.SetValue("SheaveConversionFactorDistance", SheaveConversionFactorDistance)
@@ -268,7 +272,6 @@ Partial Class Mainform
 
                 'Save sheave load conversion factor
                 If Regkey.GetValue("SheaveLoadConversionFactor") Is Nothing Then
-                    My.Computer.Registry.CurrentUser.CreateSubKey("SheaveLoadConversionFactor")
                     Regkey.SetValue("SheaveLoadConversionFactor", SheaveLoadConversionFactor)
                 Else
                     Regkey.SetValue("SheaveLoadConversionFactor", SheaveLoadConversionFactor)
@@ -418,15 +421,19 @@ Partial Class Mainform
                 sw.Write(text)
             End Using
         Catch ex As Exception
-            Dim p As Process() = Process.GetProcessesByName("EXCEL")
-            For Each proc As Process In p
-                proc.Kill()
-            Next
             Dim logDateTime As DateTime = DateTime.Now()
             Dim temp_string As String = TxtBxRawDataLocation.Text
             ' The resulting name has the form "<folder>\BRIRIRO-700_logyyyy_MM_dd HH_mm_ss" plus
             ' ".csv" when written.
             LogFilePrefix_par = temp_string & "\" & "BRIRIRO-700_log" & logDateTime.ToString("yyyy_MM_dd HH_mm_ss")
+
+            Try
+                Using sw As StreamWriter = New StreamWriter(LogFilePrefix_par + ".csv", True)
+                    sw.Write(text)
+                End Using
+            Catch ex2 As Exception
+
+            End Try
 
         End Try
 
