@@ -694,14 +694,17 @@ Partial Class Mainform
                 End Try
                 is_ang_dig.Add(Check_is_ang_dig)
                 Try 'this is for the new digital printing technique
+                    Dim p10y_found As Boolean = False
                     For I = 20 To 50
                         If string_array(I).ToLower.Contains("p10y") Then
                             Dim is_p10y As Boolean
                             is_p10y = IIf(Val(string_array(I).Split("=")(1)) < 5000000, True, False)
                             new_print.Add(is_p10y)
+                            p10y_found = True
                             Exit For
                         End If
                     Next
+                    If Not p10y_found Then new_print.Add(False)
                 Catch ex As Exception
                     new_print.Add(False)
                 End Try
