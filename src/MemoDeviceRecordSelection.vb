@@ -21,8 +21,8 @@ Public Class MemoDeviceRecordSelection
     Private Sub MemoDeviceRecordSelection_FormClosing(sender As Object, e As EventArgs) Handles MyBase.Closing
         ' Parsed as decimal, matching how LoadDataFromOwner displays the values and what the key
         ' filter allows.
-        LowerAddress = Convert.ToUInt32(TxtBxLowerAddress.Text)
-        UpperAddress = Convert.ToUInt32(TxtBxUpperAddress.Text)
+        UInt32.TryParse(TxtBxLowerAddress.Text, LowerAddress)
+        UInt32.TryParse(TxtBxUpperAddress.Text, UpperAddress)
     End Sub
 
     Private Sub BtnDownload_Click(sender As Object, e As EventArgs) Handles BtnDownload.Click
