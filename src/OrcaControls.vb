@@ -83,6 +83,12 @@ Class OrcaControls
         UpdateRefresh.Start()
     End Sub
 
+    'stop the refresh when the form goes away
+    Private Sub OrcaControls_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        UpdateRefresh.Stop()
+        UpdateRefresh.Dispose()
+    End Sub
+
     'always show latest text
     Private Sub TxtBoxStatusLog_TextChanged(sender As Object, e As EventArgs) Handles TxtBoxStatusLog.TextChanged
         ' The Rtf is replaced on every tick, which raises this event. Moving the caret to the end
@@ -326,7 +332,7 @@ Class OrcaControls
                             If li.SubItems(2).Text = iAlarm.ToString Then
                                 If li.SubItems(0).Text.Contains("alarm") Then
                                     'change alarm to inactive alarm
-                                    li.SubItems(0).Text = "In" & Mid(li.SubItems(0).Text, 2)
+                                    li.SubItems(0).Text = "In" & LCase(li.SubItems(0).Text)
                                     ' Once the background is no longer red, ResetAlarms will
                                     ' remove this row. An inactive alarm stays listed until the
                                     ' user resets it.
