@@ -197,7 +197,7 @@ Friend Class SettingsForm
                 If Selected = 3 And BtnCasing.Visible And Not BtnCasing.Checked Then
                     Selected += 1
                 End If
-                If Selected > IIf(ShowValue3 Is Nothing, 2, IIf(ShowValue4 Is Nothing, 3, 4)) Then Selected = 1
+                If Selected > IIf(ShowValue2 Is Nothing, 1, IIf(ShowValue3 Is Nothing, 2, IIf(ShowValue4 Is Nothing, 3, 4))) Then Selected = 1
 
                 SelectValue()
             Case Keys.Left, Keys.Right
