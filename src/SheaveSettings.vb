@@ -106,9 +106,9 @@ Friend Class SheaveSettings
         ' Setting the text fires the TextChanged handlers, which parse the values back into the
         ' fields.
         SheavePPRTxtBx.Text = SheavePPR
-        SheaveWidthTxtBx.Text = SheaveWidth
-        CableWidthTxtBx.Text = CableWidth
-        SheaveFormulaTxtBx.Text = SheaveLoadCorrection
+        SheaveWidthTxtBx.Text = SheaveWidth.ToString(New System.Globalization.CultureInfo("en-US"))
+        CableWidthTxtBx.Text = CableWidth.ToString(New System.Globalization.CultureInfo("en-US"))
+        SheaveFormulaTxtBx.Text = SheaveLoadCorrection.ToString(New System.Globalization.CultureInfo("en-US"))
     End Sub
 
     Private Sub SaveSheaveSettings()
@@ -117,35 +117,30 @@ Friend Class SheaveSettings
 
         ' Set values 
         If rk.GetValue("SheaveDirection") Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("SheaveDirection")
             rk.SetValue("SheaveDirection", SheaveDirection)
         Else
             rk.SetValue("SheaveDirection", SheaveDirection)
         End If
 
         If rk.GetValue("SheavePPR") Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("SheavePPR")
             rk.SetValue("SheavePPR", SheavePPR)
         Else
             rk.SetValue("SheavePPR", SheavePPR)
         End If
 
         If rk.GetValue("SheaveWidth") Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("SheaveWidth")
             rk.SetValue("SheaveWidth", SheaveWidth)
         Else
             rk.SetValue("SheaveWidth", SheaveWidth)
         End If
 
         If rk.GetValue("CableWidth") Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("CableWidth")
             rk.SetValue("CableWidth", CableWidth)
         Else
             rk.SetValue("CableWidth", CableWidth)
         End If
 
         If rk.GetValue("SheaveLoadCorrection") Is Nothing Then
-            My.Computer.Registry.CurrentUser.CreateSubKey("SheaveLoadCorrection")
             rk.SetValue("SheaveLoadCorrection", SheaveLoadCorrection)
         Else
             rk.SetValue("SheaveLoadCorrection", SheaveLoadCorrection)
