@@ -103,7 +103,7 @@ Friend Class ValueDisplay
             If Fill Then
 
                 Dim ziffern As Integer = 1
-                Dim teiler As String = "."
+                Dim teiler As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
 
                 Dim text As String = total.ToString
                 Dim pos As Integer = InStrRev(text, teiler, -1, CompareMethod.Binary)
