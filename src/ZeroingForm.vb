@@ -46,7 +46,7 @@ Public Class ZeroingForm
         Try
             BckgrndWrkrUpdateProgress.CancelAsync()
             Mainform.ChangeTxtBoxStatusLog("Stopped wireline pre-test zeroing" + vbNewLine)
-            Dim SQLdbConnection As New SqlClient.SqlConnection(Mainform.SQLFileConnectionString)
+            Using SQLdbConnection As New SqlClient.SqlConnection(Mainform.SQLFileConnectionString)
             SQLdbConnection.Open()
             ' Targets the row with the highest ID, and on an empty table it updates nothing
             ' without error. The date is stored via ToString, so its text follows the current
@@ -56,6 +56,7 @@ Public Class ZeroingForm
             UpdateDB.Parameters.AddWithValue("@StopZeroDate", DateTime.Now.ToString)
             Dim SQLrd As Integer = UpdateDB.ExecuteNonQuery()
             SQLdbConnection.Close()
+            End Using
             ChangeCursor(0)
             Wireline.Show()
             Me.Close()
@@ -116,13 +117,14 @@ Public Class ZeroingForm
             ' later Start call has no effect because the watch is already running.
             Call BckgrndWrkrUpdateProgress.RunWorkerAsync()
             Watch.Restart()
-            Dim SQLdbConnection As New SqlClient.SqlConnection(Mainform.SQLFileConnectionString)
+            Using SQLdbConnection As New SqlClient.SqlConnection(Mainform.SQLFileConnectionString)
             SQLdbConnection.Open()
             Dim SQLCommand As String = "UPDATE dbo.Wireline SET StartZeroDate = @StartZeroDate WHERE ID= (SELECT MAX(ID) FROM dbo.Wireline)"
             Dim UpdateDB As SqlClient.SqlCommand = New SqlClient.SqlCommand(SQLCommand, SQLdbConnection)
             UpdateDB.Parameters.AddWithValue("@StartZeroDate", DateTime.Now.ToString)
             Dim SQLrd As Integer = UpdateDB.ExecuteNonQuery()
             SQLdbConnection.Close()
+            End Using
             Watch.Start()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "BtnStartZero_Click", MessageBoxButtons.OK, MessageBoxIcon.Error)
