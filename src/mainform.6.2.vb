@@ -55,10 +55,11 @@ Partial Friend Class Mainform
                                 ' Mid is 1-based while IndexOf is 0-based, hence the +1. A
                                 ' discovery frame is 28 hex characters: the 16-character marker,
                                 ' an 8-character identifier and a 4-character CRC. If the marker
-                                ' is missing, Mid throws and newinput keeps its earlier value.
+                                ' is missing, Mid throws and parsing stops.
                                 newinput = Mid(input, input.IndexOf("0200000000010004") + 1, 28) 'V9 down 4 change
                             Catch ex As ArgumentException
                                 Console.WriteLine("{0}: {1}", ex.GetType().Name, ex.Message)
+                                Exit Do
 
                             End Try
 
@@ -121,7 +122,7 @@ Partial Friend Class Mainform
     Private Sub Dump_file()
 
         ' The loop runs at least once and checks keepdumping only after its 1 s sleep. An
-        ' exception ends the loop for good.
+        ' exception is logged and the loop goes on.
         Do
             ' all_rec_raw is a global variable. As Evaluate_data, which runs concurrently,
             ' finds data on the BUS, it adds it to this list. This Do loop removes and writes the contents 
@@ -136,7 +137,6 @@ Partial Friend Class Mainform
                 End If
             Catch ex As Exception
                 Console.WriteLine(ex.Message & ", in Dump_file()")
-                Exit Do
             End Try
             Thread.Sleep(1000) 'V7 change for ignoring cpu usage
         Loop Until keepdumping = False
@@ -177,13 +177,13 @@ Partial Friend Class Mainform
         Next
 
         ary_status = convert_output.Split("_"c)
-        If ary_status.Length >= 6 Then 'V9 comp testing
+        If ary_status.Length >= 7 Then 'V9 comp testing
             Dim y As String = TxtBxRawCalibrationLocation.Text & "\"
             Dim count As Integer = ary_status.Length
-            ' Reading index 22 assumes at least 23 fields, and the CalType=0 branch copies exactly
-            ' fields 0 to 71.
-            If ary_status(22) = "CalType=0" Then
-                For i As Integer = 0 To 71 'break if cal type is fixed for gsn 26
+            ' Index 22 is read only when present, and the CalType=0 branch copies fields 0 to 71,
+            ' or fewer when the data is shorter.
+            If count > 22 AndAlso ary_status(22) = "CalType=0" Then
+                For i As Integer = 0 To Math.Min(71, count - 1) 'break if cal type is fixed for gsn 26
                     ' ReDim Preserve leaves aryText with exactly the copied count, so longer data
                     ' from an earlier call is dropped.
                     ReDim Preserve aryText(i)
