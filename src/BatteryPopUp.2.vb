@@ -26,6 +26,8 @@ Public Class BatteryPopUp
         ' Checked on each 150 ms tick, so the window closes between 2000 and about 2150 ms after
         ' Load.
         If AliveStopwatch.ElapsedMilliseconds >= 2000 Then
+            AliveTimer.Stop()
+            AliveTimer.Dispose()
             Me.Close()
         End If
     End Sub
