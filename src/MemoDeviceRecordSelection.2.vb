@@ -19,9 +19,9 @@ Public Class MemoDeviceRecordSelection
     Private Sub MemoDeviceRecordSelection_FormClosing(sender As Object, e As EventArgs) Handles Me.Closing
 
         ' This runs on every close, after Download or Exit alike. The box text is read as decimal,
-        ' and an empty box throws FormatException.
-        LowerAddress = Convert.ToUInt32(TxtBxLowerAddress.Text)
-        UpperAddress = Convert.ToUInt32(TxtBxUpperAddress.Text)
+        ' and an empty box gives 0.
+        UInt32.TryParse(TxtBxLowerAddress.Text, LowerAddress)
+        UInt32.TryParse(TxtBxUpperAddress.Text, UpperAddress)
 
     End Sub
 
