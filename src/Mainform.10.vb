@@ -38,7 +38,7 @@ Partial Class Mainform
     ''' Body of the TCP listener thread started by Reconnect. It blocks on Receive, forwards each
     ''' chunk to Bririro_receive_update, and restarts nomessage_connection after every chunk. It
     ''' keeps going until keeplistening is cleared, lost_connection is set, the socket reports not
-    ''' connected, or a SocketException occurs.
+    ''' connected, a Receive returns 0 bytes (link closed), or a SocketException occurs.
     ''' </summary>
     Private Sub Rec_bririro()
         ' Room for 256 bytes per Receive call, since index 255 is the upper bound.
@@ -50,6 +50,10 @@ Partial Class Mainform
 
                 If sck_bririro.Connected Then
                     temp_byte_count = sck_bririro.Receive(receivebytes, 0, receivebytes.Length, SocketFlags.None)
+                    If temp_byte_count = 0 Then
+                        keeplistening = False
+                        Exit Do
+                    End If
                     ' Trims the array to the number of bytes actually received, so
                     ' Bririro_receive_update only sees the bytes that arrived in this call.
                     System.Array.Resize(receivebytes, temp_byte_count)
@@ -124,6 +128,7 @@ Partial Class Mainform
                 quick_detect = False
             Else
                 Update_reconnect_status("Reconnection fails")
+                sck_bririro.Close()
                 ' Keeping lost_connection True, with keepreconnect untouched, makes the loop
                 ' condition hold, so another attempt follows after the 2 s wait.
                 lost_connection = True
@@ -167,7 +172,6 @@ Partial Class Mainform
                 ' GetValue call then throws, the Catch only logs it, and neither factor is saved.
                 reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(RegSubKey, True)
                 If reg.GetValue("SheaveConversionFactorDistance") Is Nothing Then
-                    My.Computer.Registry.CurrentUser.CreateSubKey("SheaveConversionFactorDistance")
                     ' SetValue creates the value when it is missing, so both branches end with the
                     ' current factor stored under RegSubKey.
                     reg.SetValue("SheaveConversionFactorDistance", SheaveConversionFactorDistance)
@@ -175,7 +179,6 @@ Partial Class Mainform
                     reg.SetValue("SheaveConversionFactorDistance", SheaveConversionFactorDistance)
                 End If
                 If reg.GetValue("SheaveLoadConversionFactor") Is Nothing Then
-                    My.Computer.Registry.CurrentUser.CreateSubKey("SheaveLoadConversionFactor")
                     reg.SetValue("SheaveLoadConversionFactor", SheaveLoadConversionFactor)
                 Else
                     reg.SetValue("SheaveLoadConversionFactor", SheaveLoadConversionFactor)
@@ -511,8 +514,8 @@ Partial Class Mainform
                     sck_bririro.Send(stopGetmessagebyte, 0, stopGetmessagebyte.Length, SocketFlags.None)
                     Threading.Thread.Sleep(100)
                 ElseIf cb_all_new(0).Name.ToLower.Contains("bms2") Then
-                    ' For bms2, Startup is called right here. It may be called a second time
-                    ' below, because bms2 names also match the "bms" test that follows.
+                    ' For bms2, Startup is called right here. The "bms" test that follows also
+                    ' matches bms2 names, but skips them.
                     bms2_auto_enable = True
                     Bms2_enable()
                     '--------------------------------------
@@ -529,7 +532,7 @@ Partial Class Mainform
                 End If
                 '---------------------------------------
                 If cb_all_new(0).Name.ToLower.Contains("bms") Then
-                    If bms_on_status_last = True Then
+                    If bms_on_status_last = True AndAlso Not cb_all_new(0).Name.ToLower.Contains("bms2") Then
                         Startup()
                         Exit Sub
                     End If
