@@ -34,17 +34,19 @@ Partial Class Mainform
                 sw.Write(text)
             End Using
         Catch ex As Exception
-            ' On any write failure, every process with that name is killed and a new prefix is
-            ' built. The text that failed is not written again, so it is missing from both the old
-            ' and the new file.
-            For Each proc In Process.GetProcessesByName("EXCEL")
-                proc.Kill()
-            Next
+            ' On any write failure a new prefix is built and the text that failed is written once
+            ' more, to the new file. A second failure is ignored.
             Dim now1 As DateTime = DateTime.Now()
             ' The new name is the raw data folder, a fixed file stem and the current time as
             ' year_month_day hour_minute_second. Two failures in the same second therefore give
             ' the same name.
             LogFilePrefix_par = TxtBxRawDataLocation.Text + "\BRIRIRO-700_log" + now1.ToString("yyyy_MM_dd HH_mm_ss")
+            Try
+                Using sw As New StreamWriter(LogFilePrefix_par & ".csv", True)
+                    sw.Write(text)
+                End Using
+            Catch ex2 As Exception
+            End Try
 
         End Try
     End Sub
@@ -723,12 +725,15 @@ Partial Class Mainform
     End Function
     ''' <summary>
     ''' The first three characters are the degrees and the next eight are the minutes, so the input
-    ''' needs at least eleven characters or Substring throws. For example, "00452.1234W" gives 4 +
-    ''' 52.1234/60 = "4.868723". No sign is applied for a western position.
+    ''' needs at least eleven characters or Substring throws. For example, "00452.1234E" gives 4 +
+    ''' 52.1234/60 = "4.868723", and with "W" the result is "-4.868723".
     ''' </summary>
     Private Function Gpgga_to_long(ByVal input As String)
         Dim deg As Integer = Convert.ToInt16(input.Substring(0, 3))
         Dim min As Single = Convert.ToSingle(Val(input.Substring(3, 8)) / 60)
+        If input.ToLower.Contains("w") Then
+            Return (Format(-1 * (deg + min), "0.000000")).ToString.Replace(",", ".")
+        End If
         Return (Format(deg + min, "0.000000")).ToString.Replace(",", ".")
     End Function
     Private Sub COMPortSelect_update(sender As Object, e As EventArgs) Handles COMPortSelect.DropDown
@@ -768,15 +773,17 @@ Partial Class Mainform
             Bririro500.Close()
 
 
-            ' If the box is empty, the port name comes from the saved "default_com" value. The
-            ' registry subkey must already exist then, because OpenSubKey returns Nothing when it
-            ' is missing.
+            ' If the box is empty, the port name comes from the saved "default_com" value. When the
+            ' registry subkey is missing, the port keeps its current name.
             If COMPortSelect.Text <> "" Then
                 Bririro500.PortName = COMPortSelect.Text
             Else
                 Dim MyReg2 As RegistryKey
                 MyReg2 = Registry.CurrentUser.OpenSubKey(RegSubKey, False)
-                Bririro500.PortName = CStr(MyReg2.GetValue("default_com", Bririro500.PortName))
+                If MyReg2 IsNot Nothing Then
+                    Bririro500.PortName = CStr(MyReg2.GetValue("default_com", Bririro500.PortName))
+                    MyReg2.Close()
+                End If
             End If
             Bririro500.BaudRate = Convert.ToInt32(COMPortBaudrate.Text)
             ' The write timeout is set only here, for a port that was closed. The open-port branch
