@@ -34,15 +34,14 @@ Partial Class Mainform
 
                 ' The newest entry is read up to its first "|" and then split on commas, with
                 ' field 0 as the latitude text and field 1 as the longitude text. An entry
-                ' with no comma fails at the longitude read, which throws to the outermost
-                ' handler and ends the tick.
+                ' with no comma leaves the longitude empty.
                 gps_lat = gps_rec.Last.Split("|")(0).Split(",")(0)
 
                 If gps_lat <> "" Then
                     lb_lat.Text = Gpgga_to_lat(gps_lat)
                 End If
 
-                gps_lng = gps_rec.Last.Split("|")(0).Split(",")(1)
+                If gps_rec.Last.Split("|")(0).Split(",").Length > 1 Then gps_lng = gps_rec.Last.Split("|")(0).Split(",")(1)
 
                 If gps_lng <> "" Then
                     lb_lng.Text = Gpgga_to_long(gps_lng)
@@ -509,8 +508,8 @@ Partial Class Mainform
                                     End If
 
                                     Console.WriteLine("Strange input from orcatool")
-                                    Console.WriteLine(Convert.ToInt32(pidList_String(i).ToString))
-                                    Console.WriteLine(Convert.ToInt32((pidList_String(i).Substring(16, 8).ToString)))
+                                    Console.WriteLine(pidList_String(i).ToString)
+                                    Console.WriteLine(Convert.ToInt32((pidList_String(i).Substring(16, 8).ToString), 16))
                                 End If
 
                                 data_all_list(i)(1).Text = Format(Val(data_all_list(i)(0).Text) * 1 / Val(PulsesPerCm), "0.0")
@@ -536,6 +535,8 @@ Partial Class Mainform
                                         Orca_distance_list.RemoveAt(0)
                                         tsp_list_orca.RemoveAt(0)
                                     End Try
+                                    Orca_distance_list.Add((Convert.ToDouble(data_all_list(i)(1).Text)))
+                                    tsp_list_orca.Add(tsp_orca)
                                 End If
                                 If Orca_distance_list.Count >= 2 Then
                                     Try
@@ -716,6 +717,8 @@ Partial Class Mainform
                                             Sheave_distance_list.RemoveAt(0)
                                             tsp_list_sheave.RemoveAt(0)
                                         End Try
+                                        Sheave_distance_list.Add(Convert.ToDouble(data_all_list(i)(1).Text))
+                                        tsp_list_sheave.Add(tsp_sheave)
                                     End If
                                     ' Here speed needs more than two samples, one more than
                                     ' the orcatool branch. It is the last distance step over
