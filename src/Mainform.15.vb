@@ -71,12 +71,12 @@ Partial Friend Class Mainform
         End If
 
         ' First segment, used only when not on the channel8 path. The reading is rescaled from
-        ' the zero value with 1000 / Y1, the zero value is added back, and the sum is rounded
-        ' to an integer. On the channel8 path a reading below Y1 falls through to the next
-        ' branch instead, which extrapolates segment 2 below its 1000 base.
+        ' the zero value so that Y1 maps to 1000, the zero value is added back, and the sum is
+        ' rounded to an integer. On the channel8 path a reading below Y1 falls through to the
+        ' next branch instead, which extrapolates segment 2 below its 1000 base.
         If channelOutput < ADBoxChannelY1Values(channelNumber) And Not chan8isMA Then
             'zoom into smallest range
-            mAOutput = Convert.ToInt32((channelOutput - ADBoxChannelZeroValue(channelNumber)) * (1000 / (ADBoxChannelY1Values(channelNumber))) + ADBoxChannelZeroValue(channelNumber))
+            mAOutput = Convert.ToInt32((channelOutput - ADBoxChannelZeroValue(channelNumber)) * ((1000 - ADBoxChannelZeroValue(channelNumber)) / (ADBoxChannelY1Values(channelNumber) - ADBoxChannelZeroValue(channelNumber))) + ADBoxChannelZeroValue(channelNumber))
             ' A rescaled value under 50 is reported as the sentinel "-999" instead of a
             ' number. Example: zero 100, Y1 1000, reading 600 gives 500 + 100 = 600, which
             ' passes. Then (0.9917 × 600 + 7.8155) × 3 = 1808.5065, which rounds to "1809".
