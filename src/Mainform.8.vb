@@ -454,24 +454,24 @@ Partial Friend Class Mainform
                     ' While Values holds fewer than nine entries, the first six inclination values
                     ' are divided by 3 and go to indices 3 to 8; 300 gives "100.00". From the
                     ' ninth entry on, values fill indices 9 to 14 through the linear formula, so
-                    ' 100 gives 100 × 0.0517 + 2775 = "2780.17". Neither result goes through the
+                    ' 100 gives 100 × 0.0517 + 2775 = "2780.17". Both results go through the
                     ' comma replacement.
                     If Values.Count < 9 Then
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 ElseIf Parts(i).Contains("p4x=0") Then
                     If Values.Count < 9 Then
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 ElseIf Parts(i).Contains("p8x=20") Then
                     If Values.Count < 9 Then
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) / 3, "0.00").Replace(",", "."))
                     Else
-                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00"))
+                        Values.Add(Format(Val(Parts(i + 1).Split("="c)(1)) * 0.0517 + 2775, "0.00").Replace(",", "."))
                     End If
                 End If
             Catch ex As Exception
