@@ -94,9 +94,8 @@ Partial Class Mainform
 
         'prevent multiple instances of BRIRIRO-Connect
         Dim counter As Integer = 0
-        ' Counts running processes with this executable name. When there is more than one, every
-        ' process with that name is killed, and that includes this one whenever its own name
-        ' matches.
+        ' Counts running processes with this executable name. When there is more than one, only
+        ' this process is killed; the one already running is kept.
         For Each clsProcess As Process In Process.GetProcessesByName("BRIRIRO-Connect")
             counter = counter + 1
         Next
@@ -107,7 +106,7 @@ Partial Class Mainform
             processes = Process.GetProcessesByName("BRIRIRO-Connect")
 
             For Each p In processes
-                p.Kill()
+                If p.Id = Process.GetCurrentProcess.Id Then p.Kill()
             Next
         End If
 
@@ -279,11 +278,9 @@ Partial Class Mainform
 
             regkey = Registry.CurrentUser.OpenSubKey(RegSubKey, True)
 
-            ' A missing value takes a separate path that creates a key named GSNTimeout directly
-            ' under HKEY_CURRENT_USER and writes the GSNTimeout field into the application key; an
+            ' A missing value is written as the GSNTimeout field into the application key; an
             ' existing value is shown as stored and used as the timeout.
             If regkey.GetValue("GSNTimeout") Is Nothing Then
-                My.Computer.Registry.CurrentUser.CreateSubKey("GSNTimeout")
                 regkey.SetValue("GSNTimeout", GSNTimeout)
                 MskTxtBxTimeout.Text = 2000
             Else
@@ -402,7 +399,7 @@ Partial Class Mainform
             Console.WriteLine(ex.Message)
         End Try
 
-        regkey.Close()
+        If regkey IsNot Nothing Then regkey.Close()
 
         If OrcaDiscoveryHelper = True Then
             Dim ArraySubkeyNames() As String
