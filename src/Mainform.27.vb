@@ -393,12 +393,15 @@ Partial Friend Class Mainform
     End Sub
 
     ''' <summary>
-    ''' Converts and stores the running-average size. A conversion failure lands in the Catch and
-    ''' shows the warning, leaving both OrcaRunningAvarage and the registry unchanged. The registry
-    ''' keeps the text exactly as typed, not the converted number.
+    ''' Converts and stores the running-average size. A conversion failure or a value below 1
+    ''' lands in the Catch and shows the warning, leaving both OrcaRunningAvarage and the registry
+    ''' unchanged. The registry keeps the text exactly as typed, not the converted number.
     ''' </summary>
     Private Sub BtmUpdateRunningAvarageSize_Click(sender As Object, e As EventArgs) Handles BtmUpdateRunningAvarageSize.Click
         Try
+            If CShort(TxtBxRunningAvarageSize.Text) < 1 Then
+                Throw New ArgumentOutOfRangeException("TxtBxRunningAvarageSize")
+            End If
             OrcaRunningAvarage = CShort(TxtBxRunningAvarageSize.Text)
             Dim SubKey As RegistryKey
 
@@ -408,6 +411,7 @@ Partial Friend Class Mainform
             End If
 
             SubKey.SetValue("orca_running_avarage", TxtBxRunningAvarageSize.Text)
+            SubKey.Close()
         Catch ex As Exception
             MessageBox.Show("Running avarage size is Not allowed, it must be between 1 and 32767", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
