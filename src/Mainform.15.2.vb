@@ -24,7 +24,7 @@ Partial Friend Class Mainform
         If filename.ToLower.Contains(".csv") = False Then
             filename = filename & ".csv"
         End If
-        Dim filename2 As String = filename.Replace(".csv", ".txt")
+        Dim filename2 As String = Microsoft.VisualBasic.Strings.Replace(filename, ".csv", ".txt", Compare:=Microsoft.VisualBasic.CompareMethod.Text)
         If IO.File.Exists(filename2) = False Then
             IO.File.Create(filename2).Dispose()
         End If
@@ -38,6 +38,8 @@ Partial Friend Class Mainform
         Dim oRange As Excel.Range
 
         oBooks = xlsx.Workbooks
+        Dim Answer As System.Windows.Forms.DialogResult
+        Try
         oBook = oBooks.Open(filename2)
         Dim destinationArray(,) As Integer = New Integer(1, 1) {{1, 2}, {2, 2}}
         oSheets = oBook.Worksheets
@@ -50,7 +52,6 @@ Partial Friend Class Mainform
 
         nrec = oSheet.Range("A" & oSheet.Rows.Count).End(Excel.XlDirection.xlUp).Row
         Dim list_of_cone_ID As New List(Of String)
-        Dim Answer As System.Windows.Forms.DialogResult
         ' Filters for rows whose column A is exactly "Block" so the delete below removes them.
         ' nrec is measured again with the filter on, so the range ends at the last visible row.
         oSheet.Range("A1:A" & nrec.ToString).AutoFilter(Field:=1, Criteria1:="=Block", Operator:=Excel.XlAutoFilterOperator.xlFilterValues)
@@ -104,9 +105,9 @@ Partial Friend Class Mainform
         ' The ID is the text after the first backslash. A missing ID is reported only after all 30
         ' rows have been checked.
         For i As Integer = 1 To 30
-            If oSheet.Cells(i, 1).Value2.tolower.Contains("loadcell geobus") Then
-                Console.WriteLine("Loadcel geobus ID is :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
+            If Convert.ToString(oSheet.Cells(i, 1).Value2).ToLower.Contains("loadcell geobus") Then
                 Try
+                    Console.WriteLine("Loadcel geobus ID is :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
                     Ploadcellid = oSheet.Cells(i, 1).Value2.Split("\")(1)
                 Catch ex As Exception
                     MessageBox.Show("Error - No pressure load cell geobus ID is found")
@@ -123,9 +124,9 @@ Partial Friend Class Mainform
         ' Without a gain line, gain stays 0 and every bar value in column D becomes 0. Without a
         ' zero line, the default 8399550 is kept.
         For i As Integer = 1 To 30
-            If oSheet.Cells(i, 1).Value2.tolower.Contains("gain") Then
-                Console.WriteLine("Loadcel gain :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
+            If Convert.ToString(oSheet.Cells(i, 1).Value2).ToLower.Contains("gain") Then
                 Try
+                    Console.WriteLine("Loadcel gain :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
                     gain = System.Convert.ToDouble(oSheet.Cells(i, 1).Value2.Split("\")(1))
                 Catch ex As Exception
                     MessageBox.Show("Error - No pressure load cell gain is found")
@@ -135,9 +136,9 @@ Partial Friend Class Mainform
             End If
         Next
         For i As Integer = 1 To 30
-            If oSheet.Cells(i, 1).Value2.tolower.Contains("zero") Then
-                Console.WriteLine("Loadcel zero :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
+            If Convert.ToString(oSheet.Cells(i, 1).Value2).ToLower.Contains("zero") Then
                 Try
+                    Console.WriteLine("Loadcel zero :" + oSheet.Cells(i, 1).Value2.Split("\")(1))
                     Zero = CInt(oSheet.Cells(i, 1).Value2.Split("\")(1))
                 Catch ex As Exception
                     MessageBox.Show("Error - No pressure load cell zero value is found")
@@ -223,6 +224,10 @@ Partial Friend Class Mainform
         oSheet.Range("m1").Formula = "=MAX(m2:m" & nrec.ToString & ")"
         ' Reading Value2 returns the result Excel calculated for the formula just written.
         Dim mymax As Integer = CType(oSheet.Range("m1").Value2, Integer)
+        If mymax = 0 Then
+            MessageBox.Show("Error - No pressure cycle start is found")
+            Exit Sub
+        End If
 
         oSheet.Range("l1").Formula = "=MAX(k3:K" & nrec.ToString & ")"
         oSheet.Range("l2").Formula = "=MIN(k3:K" & nrec.ToString & ")"
@@ -299,7 +304,7 @@ Partial Friend Class Mainform
         oSheet.Range("a2:e" & max.ToString).PasteSpecial(Excel.XlPasteType.xlPasteValues, Excel.XlPasteSpecialOperation.xlPasteSpecialOperationNone, False, False)
         nrec = oSheet.Range("A" & oSheet.Rows.Count).End(Excel.XlDirection.xlUp).Row
         Dim Sx As Integer = CInt(nrec)
-        oSheet.Cells(1, 9) = "polynoimal constants for loading"
+        oSheet.Cells(1, 8) = "polynoimal constants for loading"
         ' LINEST with x^{1,2,3} returns coefficients highest power first, so H2..H5 hold the x^3,
         ' x^2, x and constant terms. This matches y_up=A*x^3+B*x^2+C*x+D on the report. Column E
         ' (u2 digits) is fitted against column A (p-sensor digits).
@@ -316,7 +321,7 @@ Partial Friend Class Mainform
         ' rows) into rows 502-802, leaving row 501 empty between the two phases.
         Dim Sx1 As Integer = u2start - max + 100 + Sx + 2
         oSheet.Range("a" & Sx_2.ToString & ":e" & Sx1.ToString).PasteSpecial(Excel.XlPasteType.xlPasteValues, Excel.XlPasteSpecialOperation.xlPasteSpecialOperationNone, False, False)
-        oSheet.Cells(1, 8) = "polynoimal constants for unloading"
+        oSheet.Cells(1, 9) = "polynoimal constants for unloading"
         oSheet.Range("i2").Formula = "=INDEX(LINEST(E" & Sx_2.ToString & ":E" & Sx1.ToString & ",A" & Sx_2.ToString & ":A" & Sx1.ToString & "^{1,2,3}),1)"
         oSheet.Range("i3").Formula = "=INDEX(LINEST(E" & Sx_2.ToString & ":E" & Sx1.ToString & ",A" & Sx_2.ToString & ":A" & Sx1.ToString & "^{1,2,3}),1,2)"
         oSheet.Range("i4").Formula = "=INDEX(LINEST(E" & Sx_2.ToString & ":E" & Sx1.ToString & ",A" & Sx_2.ToString & ":A" & Sx1.ToString & "^{1,2,3}),1,3)"
@@ -496,12 +501,12 @@ Partial Friend Class Mainform
         nrec = oSheets(2).Range("b" & oSheets(2).Rows.Count).End(Excel.XlDirection.xlUp).Row
         With ser1
             .Name = "u2"
-            .Values = oSheets(2).Range("c" & nrec.ToString & ":c2")
+            .Values = oSheets(2).Range("g" & nrec.ToString & ":g2")
         End With
 
         With ser1_2
             .Name = "P-load cell"
-            .Values = oSheets(2).Range("g" & nrec.ToString & ":g2")
+            .Values = oSheets(2).Range("c" & nrec.ToString & ":c2")
 
         End With
         With ser2
@@ -598,11 +603,18 @@ Partial Friend Class Mainform
         oSheets = Nothing
         ' FileFormat 51 is xlOpenXMLWorkbook, the .xlsx format. The name is taken from the .txt
         ' copy.
+        xlsx.DisplayAlerts = False
         oBook.SaveAs(Filename:=filename2.Replace(".txt", "_calc.xlsx"),
                     FileFormat:=51)
         oBook.Close(SaveChanges:=True)
+        oBook = Nothing
+        Finally
+            If oBook IsNot Nothing Then
+                oBook.Close(False)
+            End If
         xlsx.Quit()
         xlsx = Nothing
+        End Try
         Answer = MessageBox.Show("Data is ready, do you want to open it?",
             "Attention", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         Try
@@ -610,8 +622,8 @@ Partial Friend Class Mainform
             Dim Result As String = ""
             ' The output path is rebuilt from Input, so it matches the saved file only when Input
             ' names the same location as filename2.
-            If Input.Contains(".csv") Then
-                Result = Input.Replace(".csv", "_calc.xlsx")
+            If Input.ToLower.Contains(".csv") Then
+                Result = Microsoft.VisualBasic.Strings.Replace(Input, ".csv", "_calc.xlsx", Compare:=Microsoft.VisualBasic.CompareMethod.Text)
             Else
                 Result = Input & "_calc.xlsx"
             End If
