@@ -229,4 +229,12 @@ Public Class AdvancedModeTests
         Advanced.Press(Run.Main.BtnUpdateParrots)
         Assert.IsTrue(Ui.WaitFor(Function() Run.Gateway.Commands.Contains("write_byte|02" & Wireless & "210000"), 3))
     End Sub
+
+    <Test, Order(9)>
+    Public Sub EngineeringValuesShowForAConeScannedAfterOtherRows()
+        Assert.IsTrue(Advanced.ScanBus("Ready for CPTest", Advanced.Device("junctionbox", "A1B60201", "junction_box.cal"),
+                                       Advanced.Device("sheave", "A1B60301", "sheave.cal"), Advanced.Device("dcone", Cone, "digital_cone.cal")), "scan")
+        Assert.AreEqual("qc [MPa]", Advanced.Cell(ConeSerial, 3, 0).Text)
+        Assert.IsTrue(Ui.WaitFor(Function() Val(Advanced.Cell(ConeSerial, 3).Text) > 0, 3), "qc shows " & Advanced.Cell(ConeSerial, 3).Text)
+    End Sub
 End Class

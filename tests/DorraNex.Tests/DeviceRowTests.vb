@@ -206,7 +206,9 @@ Public Class DeviceRowTests
         Rows.Press(Rows.Find("SHV.4001", "Zero Distance"), Nothing, "Yes")
         Assert.IsTrue(Ui.WaitFor(Function() Val(Rows.Value("SHV.4001", 2)) < 60, 10), "pulses counted from zeroing")
         ' Zeroing makes the load read 0 N at that moment; the stand-in's load drifts by less than 500 N a second here.
+        Dim asked = Ui.Shown.Count
         Rows.Press(Rows.Find("SHV.4001", "Zero load"), Nothing, "Yes")
+        Assert.AreEqual(1, Ui.Shown.Skip(asked).Count(Function(m) m.StartsWith("Are you sure you want to zero the sheave pull")), "one question a click, after several scans")
         Dim pulses = Rows.Value("SHV.4001", 2)
         Assert.IsTrue(Ui.WaitFor(Function() Rows.Value("SHV.4001", 2) <> pulses, 10), "the next reading")
         Assert.Less(Math.Abs(Val(Rows.Value("SHV.4001", 5))), 500, "load")
@@ -217,6 +219,9 @@ Public Class DeviceRowTests
         Rows.Measure()
         Dim before = Run.Gateway.Commands.Count
         Dim log = Run.Log.Lines.Count
+        Dim table = Rows.Row(WirelessId)
+        Assert.AreEqual({"Tweeter", "Init. cycle", "Parrot status", "Stop cycle"}, {3, 4, 5, 6}.Select(Function(c) table.GetControlFromPosition(c, 0).Text))
+        Assert.AreEqual({"Start", "Get", "Stop"}, {4, 5, 6}.Select(Function(c) table.GetControlFromPosition(c, 1).Text), "each button under its heading")
         Rows.Press(Rows.Find(WirelessId, "Start"), Nothing)
         ' The latest node's details pop its charge up (green above 40 %) for two seconds.
         Assert.IsTrue(Ui.WaitFor(Function() Application.OpenForms.OfType(Of BatteryPopUp).Any(Function(p) p.LabelBatPercentage.Text = "75%" And CObj(p.LabelBatPercentage).ForeColor.Name = "Green"), 15), "popup")

@@ -106,6 +106,8 @@ Public Class MemoTests
                 Dim r = DirectCast(f, MemoDeviceRecordSelection)
                 Dim from = rangeAnswer(r.TxtBxLowerAddress.Text, r.TxtBxUpperAddress.Text)
                 If from Is Nothing Then
+                    ' The user empties the first box and leaves.
+                    r.TxtBxLowerAddress.Text = ""
                     r.BtnExit.PerformClick()
                 Else
                     r.TxtBxLowerAddress.Text = from

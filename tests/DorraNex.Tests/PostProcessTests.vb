@@ -101,6 +101,17 @@ Public Class PostProcessTests
     End Sub
 
     <Test>
+    Public Sub LogWithUpperCaseExtensionGetsItsWorkbook()
+        Dim log = ValidationLog("BRIRIRO-700_log upper")
+        Dim upper = Path.ChangeExtension(log, ".CSV")
+        File.Move(log, upper)
+        Ui.Answer("No")
+        Mainform.Post_cal(upper)
+        FileAssert.Exists(Path.Combine(Folder, "BRIRIRO-700_log upper_calc.xlsx"))
+        FileAssert.Exists(upper)
+    End Sub
+
+    <Test>
     Public Sub KillExcelEndsTheExcelProcesses()
         ' An "EXCEL" process of our own: a copy of sleep under that name.
         Dim dir = Path.Combine(Path.GetTempPath(), "excel-" & Process.GetCurrentProcess.Id)
