@@ -803,13 +803,13 @@ Partial Class Mainform
                                         cb_all_new(i).Tag = "turck"
                                         TurckPresent = True
                                     End If
-                                    For ghj As Integer = 0 To ADBoxChannelCount - 1
+                                    For channel As Integer = 0 To ADBoxChannelCount - 1
                                         ' Channel k is the 32-bit word at 16 + 8 × k, divided
                                         ' by 1677.7215 and shown with one decimal. The
                                         ' timestamp follows straight after the last channel,
                                         ' so with two channels the words sit at 16 and 24 and
                                         ' the timestamp at 32.
-                                        data_all_list(i)(ghj).Text = ((Convert.ToInt32((pidList_String(i).Substring(16 + ghj * 8, 8)), 16)) / 1677.7215).ToString("F1")
+                                        data_all_list(i)(channel).Text = ((Convert.ToInt32((pidList_String(i).Substring(16 + channel * 8, 8)), 16)) / 1677.7215).ToString("F1")
                                     Next
                                     tsp_adbox = Convert.ToDouble(Convert.ToUInt64((pidList_String(i).Substring(ADBoxChannelCount * 8 + 16, 16)), 16) * 10) / 1000000
                                 End If
@@ -825,9 +825,9 @@ Partial Class Mainform
                                 ' console.
                                 mAInputDevice.Output(pidList_String(i))
 
-                                For ghj As Int16 = 0 To mAInputDevice.NumberOfSensors
-                                    data_all_list(i)(ghj).Text = mAInputDevice.SensorValues(ghj).z.ToString("F1")
-                                    System.Console.WriteLine(mAInputDevice.SensorValues(ghj).DigitValue.ToString("F1"))
+                                For sensor As Int16 = 0 To mAInputDevice.NumberOfSensors
+                                    data_all_list(i)(sensor).Text = mAInputDevice.SensorValues(sensor).z.ToString("F1")
+                                    System.Console.WriteLine(mAInputDevice.SensorValues(sensor).DigitValue.ToString("F1"))
 
                                 Next
 
