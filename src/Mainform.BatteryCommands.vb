@@ -216,11 +216,11 @@ Partial Friend Class Mainform
         active_ec = id
 
         Dim starter As String = "set_sm|"
-        Dim powerwonk As String = "00"
+        Dim sm_mode As String = "00"
 
         If id <> "" Then
             ' Sends "set_sm|<id>|00".
-            Dim Message As Byte() = Encoding.Default.GetBytes(starter + id + "|" + powerwonk)
+            Dim Message As Byte() = Encoding.Default.GetBytes(starter + id + "|" + sm_mode)
             sck_bririro.Send(Message, 0, Message.Length, SocketFlags.None)
         Else
             MessageBox.Show("No orcatool id is found")
