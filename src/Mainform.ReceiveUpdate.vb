@@ -1220,25 +1220,25 @@ Partial Class Mainform
                                         If MemoDevices.GetDownloadStatus Then
                                             GetDataList.Item(cone_we_want_to_read).Enabled = True
 
-                                            Dim savedialogDializer As New SaveFileDialog()
+                                            Dim saveMemoDataDialog As New SaveFileDialog()
 
-                                            savedialogDializer.AddExtension = True
-                                            savedialogDializer.Filter = "(*.MemoData)|*.MemoData|All files (*.*)|*.*"
-                                            savedialogDializer.DefaultExt = "MemoData"
+                                            saveMemoDataDialog.AddExtension = True
+                                            saveMemoDataDialog.Filter = "(*.MemoData)|*.MemoData|All files (*.*)|*.*"
+                                            saveMemoDataDialog.DefaultExt = "MemoData"
 
                                             ' The default file name comes from the current time,
                                             ' with underscores in place of characters Windows
                                             ' does not allow in file names.
-                                            savedialogDializer.FileName = Date.Now.ToString("yyyy_MM_dd HH_mm_ss")
-                                            savedialogDializer.OverwritePrompt = True
-                                            savedialogDializer.RestoreDirectory = True
-                                            savedialogDializer.Title = "Save memo data"
+                                            saveMemoDataDialog.FileName = Date.Now.ToString("yyyy_MM_dd HH_mm_ss")
+                                            saveMemoDataDialog.OverwritePrompt = True
+                                            saveMemoDataDialog.RestoreDirectory = True
+                                            saveMemoDataDialog.Title = "Save memo data"
 
-                                            With savedialogDializer
+                                            With saveMemoDataDialog
                                                 ' The status flag is cleared before the dialog
                                                 ' opens, whether the user then saves or cancels.
                                                 MemoDevices.SetDownloadstatus(False)
-                                                If savedialogDializer.ShowDialog = DialogResult.OK Then
+                                                If saveMemoDataDialog.ShowDialog = DialogResult.OK Then
 
                                                     ' Calibration values from MemoDevices are loaded
                                                     ' into the storage just before serialising, so they
@@ -1248,7 +1248,7 @@ Partial Class Mainform
                                                     ' FileMode.Create replaces an existing file; the
                                                     ' dialog has already asked about overwriting.
                                                     Try
-                                                        Dim stream As New FileStream(savedialogDializer.FileName, FileMode.Create)
+                                                        Dim stream As New FileStream(saveMemoDataDialog.FileName, FileMode.Create)
                                                         Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                                                         Try
                                                             ' BinaryFormatter writes the whole MemoRecordStorage
@@ -1397,24 +1397,24 @@ Partial Class Mainform
                                     Console.WriteLine("DownloadTestList should be complete")
                                     DownloadTestList(DownloadTestListCounter).Enabled = True
 
-                                    Dim savedialogDializer As New SaveFileDialog()
+                                    Dim saveMemoDataDialog As New SaveFileDialog()
 
-                                    savedialogDializer.AddExtension = True
-                                    savedialogDializer.Filter = "(*.MemoData)|*.MemoData|All files (*.*)|*.*"
-                                    savedialogDializer.DefaultExt = "MemoData"
+                                    saveMemoDataDialog.AddExtension = True
+                                    saveMemoDataDialog.Filter = "(*.MemoData)|*.MemoData|All files (*.*)|*.*"
+                                    saveMemoDataDialog.DefaultExt = "MemoData"
 
                                     ' The default file name uses the start time stored with
                                     ' the records, with dots in place of colons.
-                                    savedialogDializer.FileName = MemoRecordStorage.StartDateTime.ToString("yyyy-MM-dd HH.mm.ss")
-                                    savedialogDializer.OverwritePrompt = True
-                                    savedialogDializer.RestoreDirectory = True
-                                    savedialogDializer.Title = "Save memo data"
+                                    saveMemoDataDialog.FileName = MemoRecordStorage.StartDateTime.ToString("yyyy-MM-dd HH.mm.ss")
+                                    saveMemoDataDialog.OverwritePrompt = True
+                                    saveMemoDataDialog.RestoreDirectory = True
+                                    saveMemoDataDialog.Title = "Save memo data"
 
-                                    If savedialogDializer.ShowDialog = DialogResult.OK Then
+                                    If saveMemoDataDialog.ShowDialog = DialogResult.OK Then
 
                                         MemoRecordStorage.LoadCalibrationValues(MemoDevices)
 
-                                        Dim stream As New FileStream(savedialogDializer.FileName, FileMode.Create)
+                                        Dim stream As New FileStream(saveMemoDataDialog.FileName, FileMode.Create)
                                         Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                                         Try
                                             formatter.Serialize(stream, MemoRecordStorage)
