@@ -50,16 +50,16 @@ Partial Class Mainform
             ' The check box Name is the sensor ID followed by " cone", for example "A12 cone". Its
             ' Tag is the row number passed in as num, converted to text, for example "3". Both
             ' travel to ToCPTestSelect as part of the sender when the box changes state.
-            Dim cb_dumy As New CheckBox With {.Name = sensor_id & " cone", .Tag = num.ToString}
+            Dim cb_device As New CheckBox With {.Name = sensor_id & " cone", .Tag = num.ToString}
             ' The check box is brand new, so this RemoveHandler has nothing to remove. The
             ' remove-then-add pairing only changes anything for controls that outlive a single
             ' call, such as the shared form-level buttons used further down.
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
             ' The box is appended here and read back below as cb_all_new(active_pl - 1). That
             ' works only while cb_all_new had exactly active_pl - 1 entries before this Add,
             ' keeping it in step with tbl_list.
-            cb_all_new.Add(cb_dumy)
+            cb_all_new.Add(cb_device)
 
             ' Clearing styles, rows and controls leaves the panel with nothing but what this
             ' branch adds. Column styles are then appended strictly in column order, so the Nth
@@ -332,10 +332,10 @@ Partial Class Mainform
 
             ' The magneto row has the same structure as a cone row but only two tilt readings. Its
             ' check box Name is the ID plus " Magneto", and its Tag holds the row number as text.
-            Dim cb_dumy As New CheckBox With {.Name = sensor_id & " Magneto", .Tag = num.ToString}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = sensor_id & " Magneto", .Tag = num.ToString}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -525,10 +525,10 @@ Partial Class Mainform
 
             ' The UXO check box Name is the ID with "UXO" appended and no separating space, for
             ' example "A12UXO". Tag is the row number as text.
-            Dim cb_dumy As New CheckBox With {.Name = sensor_id & "UXO", .Tag = num.ToString}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = sensor_id & "UXO", .Tag = num.ToString}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -712,10 +712,10 @@ Partial Class Mainform
 
             ' The PLcone check box has the constant Name "PLcone" and no Tag. So unlike the cone
             ' rows, it carries no row number or sensor ID to ToCPTestSelect.
-            Dim cb_dumy As New CheckBox With {.Name = "PLcone"}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = "PLcone"}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -922,14 +922,14 @@ Partial Class Mainform
 
             ' The temperature module check box Name is function_type itself, so every such row's
             ' box has the same Name.
-            Dim cb_dumy As New CheckBox With {.Name = function_type}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
+            Dim cb_device As New CheckBox With {.Name = function_type}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
             ' The form is widened to 1200 px whenever a temperature module row is built, whatever
             ' its current width.
             Me.Width = 1200
 
-            cb_all_new.Add(cb_dumy)
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -1080,12 +1080,12 @@ Partial Class Mainform
         ElseIf function_type = "adbox" Then
 
             ' The AD box check box has the constant Name "adbox" and no Tag.
-            Dim cb_dumy As New CheckBox With {.Name = "adbox"}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
+            Dim cb_device As New CheckBox With {.Name = "adbox"}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
             ' The form is widened to 1200 px, as for the temperature module.
             Me.Width = 1200
-            cb_all_new.Add(cb_dumy)
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -1310,10 +1310,10 @@ Partial Class Mainform
         ElseIf function_type = "sheave" Then
 
             ' The sheave check box has the constant Name "Sheave" and no Tag.
-            Dim cb_dumy As New CheckBox With {.Name = "Sheave"}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = "Sheave"}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -1496,10 +1496,10 @@ Partial Class Mainform
         ElseIf function_type = "junction" Then
 
             ' The junction box check box has the constant Name "Junction box".
-            Dim cb_dumy As New CheckBox With {.Name = "Junction box"}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = "Junction box"}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
@@ -1981,10 +1981,10 @@ Partial Class Mainform
         ElseIf function_type = "orcatool" Then
 
             ' The orcatool check box Name is function_type and it reports through ToCPTestSelect.
-            Dim cb_dumy As New CheckBox With {.Name = function_type}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = function_type}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
             tbl_list(active_pl - 1).Controls.Clear()
@@ -2136,10 +2136,10 @@ Partial Class Mainform
 
             End Try
             ' The BMS check box Name is function_type, with ToCPTestSelect attached.
-            Dim cb_dumy As New CheckBox With {.Name = function_type}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = function_type}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
             tbl_list(active_pl - 1).Controls.Clear()
@@ -2333,10 +2333,10 @@ Partial Class Mainform
 
             End Try
 
-            Dim cb_dumy As New CheckBox With {.Name = "BMS2"}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = "BMS2"}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
             tbl_list(active_pl - 1).Controls.Clear()
@@ -2916,10 +2916,10 @@ Partial Class Mainform
 
             ' The mA input device check box is named by function_type and reports through
             ' ToCPTestSelect.
-            Dim cb_dumy As New CheckBox With {.Name = function_type}
-            RemoveHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            AddHandler cb_dumy.CheckStateChanged, AddressOf ToCPTestSelect
-            cb_all_new.Add(cb_dumy)
+            Dim cb_device As New CheckBox With {.Name = function_type}
+            RemoveHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            AddHandler cb_device.CheckStateChanged, AddressOf ToCPTestSelect
+            cb_all_new.Add(cb_device)
 
             tbl_list(active_pl - 1).ColumnStyles.Clear()
             tbl_list(active_pl - 1).RowStyles.Clear()
