@@ -157,73 +157,73 @@ Class BMS2
     End Sub
 
     ''' <summary>
-    ''' unknow_str_bbb is a hex string with two characters per byte. The op code sits at offset 10,
+    ''' reply_hex is a hex string with two characters per byte. The op code sits at offset 10,
     ''' a status word at 12-15, and data starts at 16.
     ''' </summary>
-    Friend Shared Sub ProcessPrintInput(rec_message As String, unknow_str_bbb As String)
+    Friend Shared Sub ProcessPrintInput(rec_message As String, reply_hex As String)
         'Debug line
         Console.WriteLine(rec_message)
 
         ' This check covers only the two-character op code. Each case reads its own data fields
         ' after it.
-        If Linq.Enumerable.Count(unknow_str_bbb) >= 12 Then
-            Dim op_code As String = unknow_str_bbb.Substring(10, 2)
+        If Linq.Enumerable.Count(reply_hex) >= 12 Then
+            Dim op_code As String = reply_hex.Substring(10, 2)
             Select Case op_code
                 Case "10"   'read_remaining_capacity
                     ' "0FA0" -> 4000.
-                    Mainform.TxtRamainingCapacity.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16)
+                    Mainform.TxtRamainingCapacity.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16)
                 Case "14"   'get_absolute_state_of_charge
                     ' One byte, for example "64" -> 100%.
-                    Mainform.TxtGetAbsoluteSOC.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 2), 16).ToString + "%"
+                    Mainform.TxtGetAbsoluteSOC.Text = Convert.ToInt32(reply_hex.Substring(16, 2), 16).ToString + "%"
                 Case "20"   'get_load_current
                     ' ToInt16 reads the word as signed, for example "FF38" -> -200. Abs then shows
                     ' 200mA, so the direction is not shown.
-                    Mainform.TxtLoadCurrent.Text = Math.Abs(Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16)).ToString + "mA"
+                    Mainform.TxtLoadCurrent.Text = Math.Abs(Convert.ToInt16(reply_hex.Substring(16, 4), 16)).ToString + "mA"
                 Case "22"   'get_load_voltage
-                    Mainform.TxtLoadVoltage.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16).ToString + "mV"
+                    Mainform.TxtLoadVoltage.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16).ToString + "mV"
                 Case "23"   'read_cell_voltage_current
                     ' Signed here, so a negative current keeps its sign: "FF38" -> -200mA.
-                    Mainform.TxtCellCurrent.Text = Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString + "mA"
-                    Mainform.TxtCellVoltage.Text = Convert.ToInt32(unknow_str_bbb.Substring(20, 4), 16).ToString + "mV"
+                    Mainform.TxtCellCurrent.Text = Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString + "mA"
+                    Mainform.TxtCellVoltage.Text = Convert.ToInt32(reply_hex.Substring(20, 4), 16).ToString + "mV"
                 Case "26"   'time to empty
                     ' "FFFF" is a marker, checked before conversion so it never shows as 65535
                     ' minutes.
-                    If unknow_str_bbb.Substring(16, 4) = "FFFF" Then
+                    If reply_hex.Substring(16, 4) = "FFFF" Then
                         Mainform.TxtTimeToEmpty.Text = "Not loaded"
                     Else
                         ' "003C" -> 60 minutes.
-                        Mainform.TxtTimeToEmpty.Text = Convert.ToUInt32(unknow_str_bbb.Substring(16, 4), 16).ToString + " minutes"
+                        Mainform.TxtTimeToEmpty.Text = Convert.ToUInt32(reply_hex.Substring(16, 4), 16).ToString + " minutes"
                     End If
                 Case "30"   'get charge status
                     ' Any byte other than "00" shows as charging.
-                    If unknow_str_bbb.Substring(16, 2) = "00" Then
+                    If reply_hex.Substring(16, 2) = "00" Then
                         Mainform.TxtChargeState.Text = "Discharging"
                     Else
                         Mainform.TxtChargeState.Text = "Charging"
                     End If
                 Case "32"   'get cycle count
-                    Mainform.TxtCycleCount.Text = Convert.ToUInt32(unknow_str_bbb.Substring(16, 4), 16).ToString + " cycles"
+                    Mainform.TxtCycleCount.Text = Convert.ToUInt32(reply_hex.Substring(16, 4), 16).ToString + " cycles"
                 Case "37"   'get charge information
                     ' Six fields packed back to back: four 16-bit words, then two single bytes at
                     ' offsets 32 and 34.
-                    Mainform.TxtBxCellMinimumVoltage.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16).ToString
-                    Mainform.TxtBxCellMaximumVoltage.Text = Convert.ToInt32(unknow_str_bbb.Substring(20, 4), 16).ToString
-                    Mainform.TxtBxChargerMinimumCurrent.Text = Convert.ToInt32(unknow_str_bbb.Substring(24, 4), 16).ToString
-                    Mainform.TxtBxChargerMaximumCurrent.Text = Convert.ToInt32(unknow_str_bbb.Substring(28, 4), 16).ToString
-                    Mainform.TxtBxMinimumTemperature.Text = Convert.ToInt32(unknow_str_bbb.Substring(32, 2), 16).ToString
-                    Mainform.TxtBxMaximumTemperature.Text = Convert.ToInt32(unknow_str_bbb.Substring(34, 2), 16).ToString
+                    Mainform.TxtBxCellMinimumVoltage.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16).ToString
+                    Mainform.TxtBxCellMaximumVoltage.Text = Convert.ToInt32(reply_hex.Substring(20, 4), 16).ToString
+                    Mainform.TxtBxChargerMinimumCurrent.Text = Convert.ToInt32(reply_hex.Substring(24, 4), 16).ToString
+                    Mainform.TxtBxChargerMaximumCurrent.Text = Convert.ToInt32(reply_hex.Substring(28, 4), 16).ToString
+                    Mainform.TxtBxMinimumTemperature.Text = Convert.ToInt32(reply_hex.Substring(32, 2), 16).ToString
+                    Mainform.TxtBxMaximumTemperature.Text = Convert.ToInt32(reply_hex.Substring(34, 2), 16).ToString
                 Case "3A"   'enable_disable_battery_supply
                     ' "15" flips both UPSMode and the check box instead of setting them, so each
                     ' such reply reverses the current state.
-                    If unknow_str_bbb.Substring(16, 2) = "15" Then
+                    If reply_hex.Substring(16, 2) = "15" Then
                         UPSMode = Not UPSMode
                         Mainform.ChckBxBatterySupply.Checked = Not Mainform.ChckBxBatterySupply.Checked
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "06" Then
+                    ElseIf reply_hex.Substring(16, 2) = "06" Then
                         Mainform.BMS2UPSModeBtn.Text = "UPS off"
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "00" Then
+                    ElseIf reply_hex.Substring(16, 2) = "00" Then
                         Mainform.ChckBxBatterySupply.Checked = False
                         UPSMode = False
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "01" Then
+                    ElseIf reply_hex.Substring(16, 2) = "01" Then
                         UPSMode = True
                         Mainform.ChckBxBatterySupply.Checked = True
                     End If
@@ -239,58 +239,58 @@ Class BMS2
                         Console.WriteLine(ex.Message + "BMS2 battery supply")
                     End Try
                 Case "3B"   'get_geobus_supply_status
-                    If unknow_str_bbb.Substring(16, 2) = "15" Then
+                    If reply_hex.Substring(16, 2) = "15" Then
                         Mainform.ChckBxGeobusSupply.Checked = Not Mainform.ChckBxGeobusSupply.Checked
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "00" Then
+                    ElseIf reply_hex.Substring(16, 2) = "00" Then
                         Mainform.ChckBxGeobusSupply.Checked = False
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "01" Then
+                    ElseIf reply_hex.Substring(16, 2) = "01" Then
                         Mainform.ChckBxGeobusSupply.Checked = True
                     End If
                 Case "3C"   'board temperature
                     ' The value is in tenths of a degree: "00FA" = 250 -> 25°C.
-                    Mainform.TxtBMSTemperature.Text = (Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16) * 0.1).ToString + "°C"
+                    Mainform.TxtBMSTemperature.Text = (Convert.ToInt32(reply_hex.Substring(16, 4), 16) * 0.1).ToString + "°C"
                 Case "3D"   'bus voltage
-                    Mainform.TxtBusVoltage.Text = Convert.ToUInt32(unknow_str_bbb.Substring(16, 4), 16).ToString + "mV"
+                    Mainform.TxtBusVoltage.Text = Convert.ToUInt32(reply_hex.Substring(16, 4), 16).ToString + "mV"
                 Case "38"   'get_set_cell_resistance
                     ' The status word decides how the data is read. Status 2 carries the current
                     ' value in the data word.
-                    Dim cmd_status As Short = Convert.ToInt32(unknow_str_bbb.Substring(12, 4), 16)
+                    Dim cmd_status As Short = Convert.ToInt32(reply_hex.Substring(12, 4), 16)
                     If cmd_status = 2 Then
-                        Mainform.TxtCellResistance.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16)
+                        Mainform.TxtCellResistance.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16)
                     ElseIf cmd_status = 1 Then
-                        If Convert.ToInt32(unknow_str_bbb.Substring(16, 2), 16) = 15 Then
+                        If Convert.ToInt32(reply_hex.Substring(16, 2), 16) = 15 Then
                         End If
                     End If
                 Case "39"   'get_set_design_capacity
                     ' Same status layout as the 0x38 reply.
-                    Dim cmd_status As Short = Convert.ToInt32(unknow_str_bbb.Substring(12, 4), 16)
+                    Dim cmd_status As Short = Convert.ToInt32(reply_hex.Substring(12, 4), 16)
                     If cmd_status = 2 Then
-                        Mainform.TxtDesginCapacity.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16)
+                        Mainform.TxtDesginCapacity.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16)
                     ElseIf cmd_status = 1 Then
-                        If Convert.ToInt32(unknow_str_bbb.Substring(16, 2), 16) = 15 Then
+                        If Convert.ToInt32(reply_hex.Substring(16, 2), 16) = 15 Then
                         End If
                     End If
                 Case "40"   'get_set_charging_current
-                    Dim cmd_status As Short = Convert.ToInt32(unknow_str_bbb.Substring(12, 4), 16)
+                    Dim cmd_status As Short = Convert.ToInt32(reply_hex.Substring(12, 4), 16)
                     ' Keeps the 1A and 2A boxes mutually exclusive. Any other value leaves both
                     ' unchanged.
-                    If unknow_str_bbb.Substring(16, 2) = "01" Then
+                    If reply_hex.Substring(16, 2) = "01" Then
                         Mainform.ChckBx1A.Checked = True
                         Mainform.ChckBx2A.Checked = False
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "02" Then
+                    ElseIf reply_hex.Substring(16, 2) = "02" Then
                         Mainform.ChckBx1A.Checked = False
                         Mainform.ChckBx2A.Checked = True
                     End If
                 Case "42"   'enter_standby
                     ' "15" marks failure and "06" success; other values change nothing.
-                    If unknow_str_bbb.Substring(16, 2) = "15" Then
+                    If reply_hex.Substring(16, 2) = "15" Then
                         Mainform.BtnEnterStandby.Text = "Standby failed"
                         Try
                             Mainform.BMS2StandbyBtn.Text = "Standby failed"
                         Catch ex As Exception
                             Console.WriteLine(ex.Message + "BMS2 battery supply")
                         End Try
-                    ElseIf unknow_str_bbb.Substring(16, 2) = "06" Then
+                    ElseIf reply_hex.Substring(16, 2) = "06" Then
                         ' On success the BMS2 controls are disabled, and every label in ld_list
                         ' whose text contains "bms2" (any case) turns red.
                         Mainform.BtnEnterStandby.Text = "Standby activated"
@@ -308,7 +308,7 @@ Class BMS2
                         End Try
                     End If
                 Case "F6"   'hardware id
-                    Mainform.TxtHardwareID.Text = Convert.ToInt32(unknow_str_bbb.Substring(16, 4), 16).ToString
+                    Mainform.TxtHardwareID.Text = Convert.ToInt32(reply_hex.Substring(16, 4), 16).ToString
             End Select
         End If
     End Sub

@@ -201,7 +201,7 @@ Partial Class Mainform
         key.Close()
     End Sub
     Private Sub Get_bririro700_id()
-        unknow_str_bbb = ""
+        reply_hex = ""
         ' Both fields are reset before the send so a fast reply finds them already set.
         function_code = 601 'bijzondere gemeval
         Dim Str As String = "getid"

@@ -235,11 +235,11 @@ Partial Class Mainform
 
     ''' <summary>
     ''' Sends the request getid over the socket, encoded with Encoding.Default. Before the send,
-    ''' function_code is set to 601 and unknow_str_bbb is cleared. A disconnected socket marks
+    ''' function_code is set to 601 and reply_hex is cleared. A disconnected socket marks
     ''' lost_connection and reports the loss without sending.
     ''' </summary>
     Private Sub Get_bririro700_id()
-        unknow_str_bbb = ""
+        reply_hex = ""
         function_code = 601
         Dim Messagestatus As Byte() = Encoding.Default.GetBytes("getid")
 

@@ -150,7 +150,7 @@ Partial Class Mainform
         cal_read = ""
         unknow_str = ""
         unknow_str_dis = ""
-        unknow_str_bbb = ""
+        reply_hex = ""
         unknow_str_syn = ""
         write_ee_status = ""
         rec_id = ""

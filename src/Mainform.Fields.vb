@@ -205,7 +205,7 @@ Partial Class Mainform
     Dim cal_read As String = ""
     Dim unknow_str As String = ""
     Dim unknow_str_dis As String = ""
-    Dim unknow_str_bbb As String = ""
+    Dim reply_hex As String = ""
     Dim unknow_str_syn As String = ""
     Dim write_ee_status As String = ""
     Dim rec_id As String = ""

@@ -368,20 +368,20 @@ Partial Class Mainform
 
                 ElseIf function_code = 301 Then ' bbb sampling ok
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' Any completed line returns to sampling; its content is not checked.
                         function_code = 300
                         unknow_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 302 Then ' Referestimer restart
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         function_code = 300
                         unknow_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 202 Then ' Referestimer stop
                     If Hexbyte_str <> "0A" Then
@@ -442,33 +442,33 @@ Partial Class Mainform
 
                 ElseIf function_code = 601 Then 'Get serial no from connected GSN
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
 
-                        TxtBxGMEID.Text = unknow_str_bbb
+                        TxtBxGMEID.Text = reply_hex
                         ' Thread.Sleep blocks the UI thread for this second before the network
                         ' scan starts.
                         Thread.Sleep(1000)
                         Networkscan()
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 701 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb = "0200000000710001063E89" Then
+                        If reply_hex = "0200000000710001063E89" Then
                             TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "flash of " & active_ec & " is empty" + Chr(13) + Chr(10))
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             byte_str = ""
                         End If
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         byte_str = ""
                     End If
                 ElseIf function_code = 801 Then 'Check BMS relais 'power'
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb = "02000000003300010184DC" Then
+                        If reply_hex = "02000000003300010184DC" Then
                             Try
                                 TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "BMS load is enabled" + Chr(13) + Chr(10))
 
@@ -491,13 +491,13 @@ Partial Class Mainform
                                 bms_ctr(0).Enabled = False
                                 bms_ctr(1).Enabled = True
 
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 byte_str = ""
                             Catch ex As Exception
                                 Console.WriteLine("BMS load enable error")
                                 Console.WriteLine(ex.Message)
                             End Try
-                        ElseIf unknow_str_bbb = "020000000033000100441D" Then
+                        ElseIf reply_hex = "020000000033000100441D" Then
                             Try
 
                                 TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "BMS load is disabled" + Chr(13) + Chr(10))
@@ -505,7 +505,7 @@ Partial Class Mainform
                                 bms_off_status_last = True
                                 bms_ctr(0).Enabled = True
                                 bms_ctr(1).Enabled = False
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 byte_str = ""
                             Catch ex As Exception
                                 Console.WriteLine("BMS load disables error")
@@ -514,7 +514,7 @@ Partial Class Mainform
 
                         Else
                             ' Any other BMS reply is discarded without changing the stored state.
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             byte_str = ""
                         End If
                     End If
@@ -525,36 +525,36 @@ Partial Class Mainform
 
                 ElseIf function_code = 901 Then 'Get serial number in printable format
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' byte_str is the line feed at this point; the collected line is in
-                        ' unknow_str_bbb.
-                        BMS2.ProcessPrintInput(byte_str, unknow_str_bbb)
-                        unknow_str_bbb = ""
+                        ' reply_hex.
+                        BMS2.ProcessPrintInput(byte_str, reply_hex)
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 702 Then     '   get_record cmd send
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
 
                         'Fifte position is last record before disconnect                  
-                        TxtBxFlashRecordBefore.Text = unknow_str_bbb.Substring(24, 8)
+                        TxtBxFlashRecordBefore.Text = reply_hex.Substring(24, 8)
                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Last record before disconnection of " & active_cone & " is " & TxtBxFlashRecordBefore.Text & Chr(13) + Chr(10))
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         byte_str = ""
                     End If
 
                 ElseIf function_code = 703 Then 'Collect raw flash data send to orca
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' flash_nr_count is 1-based, so the first line is stored with index 1.
                         flash_nr_count += 1
                         ' The formula counts 4 bits per character, two characters per byte.
                         ' Example: 10 lines of 40 characters give 10 x 320 / 2 / 1000 = 1.6.
-                        ttl_bits = (flash_nr_count * (unknow_str_bbb.Length * 8) / 2) / 1000
-                        temp_flash_ls.Add(unknow_str_bbb & "|" & flash_nr_count.ToString)
+                        ttl_bits = (flash_nr_count * (reply_hex.Length * 8) / 2) / 1000
+                        temp_flash_ls.Add(reply_hex & "|" & flash_nr_count.ToString)
 
                         Try
                             ' Progress is truncated, never rounded: 37 of 120 lines gives 30.83
@@ -598,31 +598,31 @@ Partial Class Mainform
                         End If
 
 
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         byte_str = ""
                     End If
                 ElseIf function_code = 704 Then 'new? not complete (ticks 1000)
 
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' The request is resent when either test fails, that is, when the line
                         ' does not start with 02 or is not 36 characters long. It is then sent
                         ' again with stop_ss.
-                        If unknow_str_bbb.Length <> 36 OrElse unknow_str_bbb.Substring(0, 2) <> "02" Then
-                            unknow_str_bbb = ""
+                        If reply_hex.Length <> 36 OrElse reply_hex.Substring(0, 2) <> "02" Then
+                            reply_hex = ""
                             byte_str = ""
                             sck_bririro.Send(System.Text.Encoding.Default.GetBytes("get_record|" & print_list(0) & "|" & "stop_ss"))
                         Else
                             ' Offsets 16 and 24 each hold an 8-character address: lower first,
                             ' then upper.
-                            MemoDevices.AddLowerAddres(unknow_str_bbb.Substring(16, 8))
-                            MemoDevices.AddUpperAddres(unknow_str_bbb.Substring(24, 8))
+                            MemoDevices.AddLowerAddres(reply_hex.Substring(16, 8))
+                            MemoDevices.AddUpperAddres(reply_hex.Substring(24, 8))
                             'Fifte position is last record before disconnect  
-                            TxtBxFlashRecordAfter.Text = unknow_str_bbb.Substring(24, 8)
+                            TxtBxFlashRecordAfter.Text = reply_hex.Substring(24, 8)
                             TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Last record now of " & active_cone & " is " & TxtBxFlashRecordAfter.Text & Chr(13) + Chr(10))
 
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             byte_str = ""
                         End If
 
@@ -631,21 +631,21 @@ Partial Class Mainform
 
                 ElseIf function_code = 705 Then   'End flash reset
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Length >= 16 Then
+                        If reply_hex.Length >= 16 Then
 
                             ' Only replies with A4 at offset 10 are judged. 06 at offset 16
                             ' restarts sampling after a 100 ms wait, 15 is logged in red, and any
                             ' other value is ignored.
-                            If unknow_str_bbb.Substring(10, 2) = "A4" Then
+                            If reply_hex.Substring(10, 2) = "A4" Then
 
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Orca stroke reset completed" + Chr(13) + Chr(10))
                                     System.Threading.Thread.Sleep(100) 'even wachten tot poort vrij is
                                     BtnStart.PerformClick()
 
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     ' SelectionColor applies to the text appended next, so it is
                                     ' set to red before the line and back to black after it.
                                     TxtBoxStatusLog.SelectionColor = Color.Red
@@ -653,21 +653,21 @@ Partial Class Mainform
                                     TxtBoxStatusLog.SelectionColor = Color.Black
                                 End If
                             Else
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 byte_str = ""
                             End If
                         End If
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         byte_str = ""
                     End If
                 ElseIf function_code = 1000 Then 'start wireline recording "0200000000A7000115BBF0" cord cleaen
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
-                            If unknow_str_bbb.Count >= 11 Then
-                                If unknow_str_bbb.Substring(10, 2) = "A7" Then
-                                    If unknow_str_bbb = "0200000000A700010676B1" Then
+                            If reply_hex.Count >= 11 Then
+                                If reply_hex.Substring(10, 2) = "A7" Then
+                                    If reply_hex = "0200000000A700010676B1" Then
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Switching to wireline mode ")
                                         If active_cone <> "" Then
                                             'set next dfunction code
@@ -679,7 +679,7 @@ Partial Class Mainform
                                         Else
                                             TxtBoxStatusLog.AppendText(vbCrLf & Now.ToString("H:mm") & Space(5) & "No active cone present to put in sensorlist!" + Chr(13) + Chr(10))
                                         End If
-                                    ElseIf unknow_str_bbb = "0200000000A7000115BBF0" Then
+                                    ElseIf reply_hex = "0200000000A7000115BBF0" Then
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Cleaning sensor list for wireline mode  " & active_ec & " fails!!" + Chr(13) + Chr(10))
                                         Wireline.BtnStartWirelineRecording.Enabled = True
                                         Wireline.BtnStartWirelineRecording.Text = "Starting wireline failed"
@@ -700,15 +700,15 @@ Partial Class Mainform
                         End Try
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 1001 Then 'start wireline recording "0200000000A5000136009432" add cone to sensor list
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "A5" Then
-                            If unknow_str_bbb = "0200000000A500020600B43F" Then
+                        If reply_hex.Substring(10, 2) = "A5" Then
+                            If reply_hex = "0200000000A500020600B43F" Then
                                 TxtBoxStatusLog.AppendText("-")
                                 ' Without an active_ec the chain stops here, and function_code
                                 ' stays 1001.
@@ -716,7 +716,7 @@ Partial Class Mainform
                                     function_code = 1002
                                     sck_bririro.Send(System.Text.Encoding.Default.GetBytes("get_record|" & active_ec))
                                 End If
-                            ElseIf unknow_str_bbb = "0200000000A5000215008432" Then
+                            ElseIf reply_hex = "0200000000A5000215008432" Then
                                 TxtBoxStatusLog.SelectionColor = Color.Red
                                 TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Adding cone to sensor list for wireline mode  " & active_ec & " failed!!" + Chr(13) + Chr(10))
                                 TxtBoxStatusLog.SelectionColor = Color.Black
@@ -728,20 +728,20 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 1002 Then 'start wireline recording "get_record {cone_id}"
                     'dont se wireline switch without record_counter incremented!!
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Substring(10, 2) = "76" Then
                             ' The 8 characters at offset 24 are the record number before wireline
                             ' mode. Storing it as lastrecord under the HKCU key keeps it after the
                             ' program closes.
-                            TxtBxFlashRecordBefore.Text = unknow_str_bbb.Substring(24, 8)
+                            TxtBxFlashRecordBefore.Text = reply_hex.Substring(24, 8)
 
                             Dim regKey As Microsoft.Win32.RegistryKey
 
@@ -765,16 +765,16 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                 ElseIf function_code = 1003 Then 'start wireline recording "enable_cone|{cone_id}"
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "70" Then
-                            If unknow_str_bbb = "020000000070000106C288" Then
+                        If reply_hex.Substring(10, 2) = "70" Then
+                            If reply_hex = "020000000070000106C288" Then
                                 TxtBoxStatusLog.AppendText(" -")
                                 If (active_ec <> "") Then
                                     function_code = 1004
@@ -789,18 +789,18 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
 
                 ElseIf function_code = 1004 Then 'start wireline recording "set_ec_delay|{cone_id}
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
 
-                        If unknow_str_bbb.Substring(10, 2) = "AB" Then
-                            If unknow_str_bbb = "0200000000AB00010626B2" Then
+                        If reply_hex.Substring(10, 2) = "AB" Then
+                            If reply_hex = "0200000000AB00010626B2" Then
 
                                 function_code = 1005
                                 TxtBoxStatusLog.AppendText(" -")
@@ -809,16 +809,16 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
 
                 ElseIf function_code = 1005 Then 'start wireline 3 
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "81" Then
-                            If unknow_str_bbb = "0200000000810001063EBA" Then
+                        If reply_hex.Substring(10, 2) = "81" Then
+                            If reply_hex = "0200000000810001063EBA" Then
                                 TxtBoxStatusLog.AppendText(" -")
 
                                 If active_ec <> "" Then
@@ -842,18 +842,18 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1006 Then 'turn on bms
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "3A" Then  'should be 01 (bms on) off = 02
+                        If reply_hex.Substring(10, 2) = "3A" Then  'should be 01 (bms on) off = 02
                             ' Two different replies count as success. Any other reply with 3A at
                             ' offset 10 sends the enable request again and stays at 1006, with no
                             ' count limit, until one of the two arrives.
-                            If unknow_str_bbb = "02000000003A00010118DF" Or unknow_str_bbb = "02000000003A000106DA9E" Then
+                            If reply_hex = "02000000003A00010118DF" Or reply_hex = "02000000003A000106DA9E" Then
                                 TxtBoxStatusLog.AppendText(" -")
                                 If active_ec <> "" Then
                                     'start cycling ec again
@@ -875,14 +875,14 @@ Partial Class Mainform
                             End If
                         End If
 
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 1007 Then 'start wireline recording "set_sm|{cone_id}|03"
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "A0" Then
-                            If unknow_str_bbb = "0200000000A000010602B0" Then
+                        If reply_hex.Substring(10, 2) = "A0" Then
+                            If reply_hex = "0200000000A000010602B0" Then
                                 TxtBoxStatusLog.AppendText(" completed." & Chr(13) + Chr(10))
                                 ' The depth and encoder value at this moment are kept as the
                                 ' offline reference. Val returns 0 if lb_depth does not start with
@@ -911,24 +911,24 @@ Partial Class Mainform
                             End If
                         End If
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 1011 Then 'get memory adresses wireline orca
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
-                            If unknow_str_bbb.Length > 32 Then
-                                If unknow_str_bbb.Substring(10, 2) = "76" Then
+                            If reply_hex.Length > 32 Then
+                                If reply_hex.Substring(10, 2) = "76" Then
                                     ' Both addresses are parsed from 8 hex characters. Length > 32
                                     ' guarantees the field at offset 24 is complete (24 + 8 = 32).
-                                    MemoDevices.AddLowerAddres(Convert.ToUInt32((unknow_str_bbb.Substring(16, 8)), 16))
-                                    MemoDevices.AddUpperAddres(Convert.ToUInt32((unknow_str_bbb.Substring(24, 8)), 16))
+                                    MemoDevices.AddLowerAddres(Convert.ToUInt32((reply_hex.Substring(16, 8)), 16))
+                                    MemoDevices.AddUpperAddres(Convert.ToUInt32((reply_hex.Substring(24, 8)), 16))
 
                                     For i As Int16 = 0 To EraseFlashList.Count - 1
                                         ' Field 1 after "|" is compared with the button Tag. A
                                         ' reply without "|" throws, and the empty Catch drops it.
-                                        If DataSizeList.Item(i).Tag = unknow_str_bbb.Split(New Char() {"|"c})(1) Then
+                                        If DataSizeList.Item(i).Tag = reply_hex.Split(New Char() {"|"c})(1) Then
                                             DataSizeList.Item(i).Enabled = True
                                             function_code = 300
                                         End If
@@ -941,23 +941,23 @@ Partial Class Mainform
                         End Try
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 1012 Then 'get result of erase flash ops
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
-                            Console.WriteLine("Flash erase response " & unknow_str_bbb)
-                            If unknow_str_bbb.Substring(10, 2) = "71" Then
+                            Console.WriteLine("Flash erase response " & reply_hex)
+                            If reply_hex.Substring(10, 2) = "71" Then
                                 ' 06 at offset 16 marks the erase as done. The button whose Tag
                                 ' equals field 1 is re-enabled and labelled Erased.
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     Console.WriteLine("MemoDeviceAdrressFirst flash erased")
                                     Try
 
                                         For i As Int16 = 0 To EraseFlashList.Count - 1
-                                            If EraseFlashList.Item(i).Tag = unknow_str_bbb.Split(New Char() {"|"c})(1) Then
+                                            If EraseFlashList.Item(i).Tag = reply_hex.Split(New Char() {"|"c})(1) Then
                                                 EraseFlashList.Item(i).Enabled = True
                                                 EraseFlashList.Item(i).Text = "Erased"
                                             End If
@@ -965,7 +965,7 @@ Partial Class Mainform
                                     Catch ex As Exception
 
                                     End Try
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     Console.WriteLine("MemoDeviceAdrressFirst flash erease failed")
                                 End If
                             End If
@@ -975,18 +975,18 @@ Partial Class Mainform
                         End Try
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
 
                 ElseIf function_code = 1013 Then 'get raw data get_rd for loopee
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
 
 
-                            If unknow_str_bbb.Substring(10, 2) = "77" Then
+                            If reply_hex.Substring(10, 2) = "77" Then
 
                                 For i As Int16 = 0 To EraseFlashList.Count - 1
 
@@ -995,7 +995,7 @@ Partial Class Mainform
                                     ' count by one.
                                     If GetDataList.Item(i).Tag = MemoDevices.Device(MemoDevices.Current).HardwareID Then
 
-                                        MemoRecordStorage.RecordToRawData(unknow_str_bbb)
+                                        MemoRecordStorage.RecordToRawData(reply_hex)
 
                                         MemoDevices.AddNumberOfRecordsDownloaded(MemoDevices.GetNumberOfRecordssDownloaded + 1)
 
@@ -1053,25 +1053,25 @@ Partial Class Mainform
                             TxtBoxStatusLog.SelectionColor = Color.Black
                         End Try
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1014 Then 'Get FIRST flash address
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         'rd:76,
-                        If unknow_str_bbb.Count > 11 Then
-                            If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Count > 11 Then
+                            If reply_hex.Substring(10, 2) = "76" Then
 
                                 Try
 
                                     ' The 8 characters at offset 24 become the test start address;
                                     ' step 1015 takes the same field as the stop address.
-                                    MemoDevices.SetTestStartAdresses(Convert.ToUInt32((unknow_str_bbb.Substring(24, 8)), 16))
+                                    MemoDevices.SetTestStartAdresses(Convert.ToUInt32((reply_hex.Substring(24, 8)), 16))
 
-                                    MemoDevices.AddLowerAddres(Convert.ToUInt32((unknow_str_bbb.Substring(16, 8)), 16))
-                                    MemoDevices.AddUpperAddres(Convert.ToUInt32((unknow_str_bbb.Substring(24, 8)), 16))
+                                    MemoDevices.AddLowerAddres(Convert.ToUInt32((reply_hex.Substring(16, 8)), 16))
+                                    MemoDevices.AddUpperAddres(Convert.ToUInt32((reply_hex.Substring(24, 8)), 16))
 
                                     ' There are at most two replies per round. The first, for
                                     ' Current, sends a request for ActiveCone and sets Current to
@@ -1081,7 +1081,7 @@ Partial Class Mainform
                                     If MemoDevices.Current = MemoDevices.ActiveCone Then 'last cone to get info
 
                                         byte_str = ""
-                                        unknow_str_bbb = ""
+                                        reply_hex = ""
                                         ResumeGSN()
                                         Exit Sub
                                     End If
@@ -1101,32 +1101,32 @@ Partial Class Mainform
 
                         End If
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                 ElseIf function_code = 1015 Then 'Get LAST flash address
 
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
 
                         'rd:76,*
-                        If unknow_str_bbb.Count > 11 Then
-                            If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Count > 11 Then
+                            If reply_hex.Substring(10, 2) = "76" Then
 
                                 ' Unlike 1014, this step has no local Try, so a parse error ends
                                 ' in the outer Catch. It also calls StoreMemoDevices before
                                 ' resuming.
-                                MemoDevices.SetTestStopAdresses(Convert.ToUInt32((unknow_str_bbb.Substring(24, 8)), 16))
+                                MemoDevices.SetTestStopAdresses(Convert.ToUInt32((reply_hex.Substring(24, 8)), 16))
 
-                                MemoDevices.AddLowerAddres(Convert.ToUInt32((unknow_str_bbb.Substring(16, 8)), 16))
-                                MemoDevices.AddUpperAddres(Convert.ToUInt32((unknow_str_bbb.Substring(24, 8)), 16))
+                                MemoDevices.AddLowerAddres(Convert.ToUInt32((reply_hex.Substring(16, 8)), 16))
+                                MemoDevices.AddUpperAddres(Convert.ToUInt32((reply_hex.Substring(24, 8)), 16))
 
                                 If MemoDevices.Current = MemoDevices.ActiveCone Then 'last cone to get info
 
                                     byte_str = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
                                     StoreMemoDevices()
                                     ResumeGSN()
                                     Exit Sub
@@ -1136,16 +1136,16 @@ Partial Class Mainform
                             End If
                         End If
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 1016 Then 'get raw data get_rd for loopee
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
-                            If unknow_str_bbb.Substring(10, 2) = "77" Then
+                            If reply_hex.Substring(10, 2) = "77" Then
 
-                                MemoRecordStorage.RecordToRawData(unknow_str_bbb)
+                                MemoRecordStorage.RecordToRawData(reply_hex)
 
                                 MemoRecordStorage.AddNumberOfRecordsDownloaded(MemoRecordStorage.GetNumberOfRecordssDownloaded + 1)
 
@@ -1199,12 +1199,12 @@ Partial Class Mainform
                             TxtBoxStatusLog.SelectionColor = Color.Black
                         End Try
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1101 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
 
                     Else
 
@@ -1214,7 +1214,7 @@ Partial Class Mainform
                             ' unsigned, each 4 hex characters: "FF9C" is -100 mA and "0E74" is
                             ' 3700 mV. Each reply requests the next cell after 100 ms, and cell 3
                             ' ends the round by pressing Start.
-                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
                             ' bms_cell_pl is advanced before the next request, so that reply is
                             ' logged as the next cell.
                             bms_cell_pl = 2
@@ -1223,49 +1223,49 @@ Partial Class Mainform
 
                         ElseIf bms_cell_pl = 2 Then
 
-                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell2 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell2 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell2 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell2 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
                             bms_cell_pl = 3
                             System.Threading.Thread.Sleep(100) 'even wachten tot poort vrij is
                             sck_bririro.Send(System.Text.Encoding.Default.GetBytes("get_cvc|" & active_BMS & "|" & "03"))
 
                         ElseIf bms_cell_pl = 3 Then
 
-                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell3 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell3 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell3 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell3 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
                             Me.Refresh()
                             BtnStart.PerformClick()
 
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1102 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
 
                     Else
 
                         If bms_cell_pl = 1 Then
 
-                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
+                            TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & Chr(13) + Chr(10))
                             ' This mode reads only cell 1 before sampling restarts.
                             BtnStart.PerformClick()
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
 
                 ElseIf function_code = 1008 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' A reply shorter than 5 characters makes Substring throw into the outer
                         ' Catch. On "Fails", orca_status is still set to disable and the EC is
                         ' still disabled, the same as on success.
-                        If unknow_str_bbb.Substring(0, 5) = "Fails" Then
+                        If reply_hex.Substring(0, 5) = "Fails" Then
 
                             TxtBoxStatusLog.SelectionColor = Color.Red
                             TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Failed to switch to master mode disabled, check if cable is connect." + Chr(13) + Chr(10))
@@ -1291,10 +1291,10 @@ Partial Class Mainform
                             End If
 
 
-                        ElseIf unknow_str_bbb.Substring(10, 2) = "A0" Then
+                        ElseIf reply_hex.Substring(10, 2) = "A0" Then
                             ' Both of these A0 replies count as success. Any other reply with A0
                             ' at offset 10 ends with no log and no further step.
-                            If unknow_str_bbb = "0200000000A000010602B0" Or unknow_str_bbb = "0200000000A0000115CFF1" Then
+                            If reply_hex = "0200000000A000010602B0" Or reply_hex = "0200000000A0000115CFF1" Then
                                 TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Switching back to normal mode from wireline mode -")
 
                                 Dim regKey As Microsoft.Win32.RegistryKey
@@ -1318,7 +1318,7 @@ Partial Class Mainform
                             ' Replies that are neither "Fails" nor carry A0 at offset 10 leave the
                             ' stop buttons enabled and marked as failed.
                             TxtBoxStatusLog.SelectionColor = Color.Red
-                            TxtBoxStatusLog.AppendText(vbCrLf & "Error with disabling master mode got: " & unknow_str_bbb & vbCrLf)
+                            TxtBoxStatusLog.AppendText(vbCrLf & "Error with disabling master mode got: " & reply_hex & vbCrLf)
                             TxtBoxStatusLog.SelectionColor = Color.Black
 
                             Wireline.BtnStopWirelineRecording.Enabled = True
@@ -1331,15 +1331,15 @@ Partial Class Mainform
 
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 1009 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' Only 81 at offset 10 is checked here, not the full reply.
-                        If unknow_str_bbb.Substring(10, 2) = "81" Then 'EC disabled
+                        If reply_hex.Substring(10, 2) = "81" Then 'EC disabled
                             TxtBoxStatusLog.AppendText(" -")
                             If active_ec <> "" Then
                                 function_code = 1010
@@ -1349,20 +1349,20 @@ Partial Class Mainform
 
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                     'get_record
                 ElseIf function_code = 1010 Then
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str ' unknow_str_bbb = previous bytes + responce "0200000000760001F706CA71060000806F00008DAC"
+                        reply_hex = reply_hex & byte_str ' reply_hex = previous bytes + responce "0200000000760001F706CA71060000806F00008DAC"
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Substring(10, 2) = "76" Then
                             ' Offset 24 again holds the record number, now after wireline mode. It
                             ' pairs with TxtBxFlashRecordBefore from step 1002.
-                            TxtBxFlashRecordAfter.Text = unknow_str_bbb.Substring(24, 8)
+                            TxtBxFlashRecordAfter.Text = reply_hex.Substring(24, 8)
                             TxtBoxStatusLog.AppendText(" - completed." & Chr(13) + Chr(10))
                             Wireline.BtnStopWirelineRecording.Enabled = True
                             Wireline.BtnStopWirelineRecording.Text = "Stop wireline mode"
@@ -1376,20 +1376,20 @@ Partial Class Mainform
 
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 2000 Then ' get scan result
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         Try
                             ' Only a 02 reply with 05 at offset 10, and at least one entry in
                             ' cb_all_new, is used. The node count is the hex byte at offset 16.
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "05" AndAlso cb_all_new.Count > 0 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "05" AndAlso cb_all_new.Count > 0 Then
                                 For A As Int16 = 0 To cb_all_new.Count - 1
                                     If cb_all_new.Item(A).Text.ToLower.Contains("gateway") Then
-                                        data_all_list(A).Item(0).Text = Convert.ToInt16(unknow_str_bbb.Substring(16, 2), 16).ToString
+                                        data_all_list(A).Item(0).Text = Convert.ToInt16(reply_hex.Substring(16, 2), 16).ToString
                                         ' total_found_node only grows, so GetLatestWirelessDevice
                                         ' is called once per higher node count, not on every scan
                                         ' reply.
@@ -1399,31 +1399,31 @@ Partial Class Mainform
 
                                         End If
                                         byte_str = ""
-                                        unknow_str_bbb = ""
+                                        reply_hex = ""
                                     End If
                                 Next
                             End If
                         Catch ex As Exception
                             byte_str = ""
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                         End Try
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 2001 Then 'star wireless section
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Length >= 16 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "03" Then
+                        If reply_hex.Length >= 16 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "03" Then
                                 ' 06 and 15 at offset 16 both leave gateway_is_started True. Any
                                 ' other value is logged as invalid and leaves the flag unchanged.
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Wireless section is started" & Chr(13) + Chr(10))
                                     gateway_is_started = True
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Wireless section was allready started" & Chr(13) + Chr(10))
                                     gateway_is_started = True
                                 Else
@@ -1435,24 +1435,24 @@ Partial Class Mainform
 
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                 ElseIf function_code = 2002 Then 'get wireless section stopped response
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
-                        If unknow_str_bbb.Length >= 16 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "04" Then
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                        If reply_hex.Length >= 16 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "04" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Wireless section is stopped" & Chr(13) + Chr(10))
                                     ' tweeter_is_found is cleared only on a fresh stop (06), not
                                     ' when the section was already down.
                                     gateway_is_stopped = True
                                     tweeter_is_found = False
 
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Wireless section was allready down" & Chr(13) + Chr(10))
                                     gateway_is_stopped = True
                                 Else
@@ -1463,20 +1463,20 @@ Partial Class Mainform
 
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 2003 Then 'get wireless device
 
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         ' lastest_count counts every completed line in this state, whether or not
                         ' it parses.
                         lastest_count += 1
-                        Console.WriteLine("2003: " & unknow_str_bbb)
-                        If unknow_str_bbb.Length >= 12 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "06" Then
+                        Console.WriteLine("2003: " & reply_hex)
+                        If reply_hex.Length >= 12 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "06" Then
                                 ' Start is pressed as soon as a matching reply arrives, before its
                                 ' fields are parsed.
                                 BtnStart.PerformClick()
@@ -1492,26 +1492,26 @@ Partial Class Mainform
                                     ' "01" read the same either way. A value with a hex letter
                                     ' throws and ends in the Catch below, which still sets
                                     ' ready_for_next_node.
-                                    If Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 1 Then
+                                    If Convert.ToUInt16(reply_hex.Substring(16, 2)) = 1 Then
                                         node_position = "Parrot"
-                                        serial_nr1 = unknow_str_bbb.Substring(18, 8)
-                                        serial_nr2 = unknow_str_bbb.Substring(32, 8)
+                                        serial_nr1 = reply_hex.Substring(18, 8)
+                                        serial_nr2 = reply_hex.Substring(32, 8)
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & Chr(13) + Chr(10))
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Top Node serial number= " & serial_nr1 & Space(5))
                                         TxtBoxStatusLog.AppendText("Bottom Node serial number= " & serial_nr2 & Space(5))
                                         ' The battery level is the hex byte at offset 58, so the
                                         ' line needs at least 60 characters; "64" gives 100.
-                                        battery = Convert.ToUInt16((unknow_str_bbb.Substring(58, 2)), 16).ToString
+                                        battery = Convert.ToUInt16((reply_hex.Substring(58, 2)), 16).ToString
                                         TxtBoxStatusLog.AppendText("Battery level= " & battery & "%" & Chr(13) + Chr(10))
 
                                         Dim test_battery As New BatteryPopUp
 
                                         test_battery.LoadDataFromOwner(Val(battery))
 
-                                    ElseIf Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 0 Then
+                                    ElseIf Convert.ToUInt16(reply_hex.Substring(16, 2)) = 0 Then
                                         node_position = "Tweeter"
-                                        serial_nr1 = unknow_str_bbb.Substring(18, 8)
+                                        serial_nr1 = reply_hex.Substring(18, 8)
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & Chr(13) + Chr(10))
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Tweeter Node serial number= " & serial_nr1 & Chr(13) + Chr(10))
@@ -1532,7 +1532,7 @@ Partial Class Mainform
                                 Catch ex As Exception
                                     ready_for_next_node = True
                                     byte_str = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
 
                                 End Try
                             End If
@@ -1540,16 +1540,16 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 2004 Then 'get wireless device
                     If byte_str <> vbLf Then
-                        unknow_str_bbb = unknow_str_bbb & byte_str
+                        reply_hex = reply_hex & byte_str
                     Else
                         lastest_count += 1
-                        If unknow_str_bbb.Length >= 12 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "06" Then
+                        If reply_hex.Length >= 12 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "06" Then
                                 BtnStart.PerformClick()
 
                                 'convert and place in table
@@ -1559,24 +1559,24 @@ Partial Class Mainform
                                     Dim serial_nr2 As String
                                     Dim battery As String
 
-                                    If Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 1 Then
+                                    If Convert.ToUInt16(reply_hex.Substring(16, 2)) = 1 Then
                                         node_position = "Parrot"
-                                        serial_nr1 = unknow_str_bbb.Substring(18, 8)
-                                        serial_nr2 = unknow_str_bbb.Substring(32, 8)
+                                        serial_nr1 = reply_hex.Substring(18, 8)
+                                        serial_nr2 = reply_hex.Substring(32, 8)
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & Chr(13) + Chr(10))
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Top Node serial number= " & serial_nr1 & Space(5))
                                         TxtBoxStatusLog.AppendText("Bottom Node serial number= " & serial_nr2 & Space(5))
-                                        battery = Convert.ToUInt16((unknow_str_bbb.Substring(58, 2)), 16).ToString
+                                        battery = Convert.ToUInt16((reply_hex.Substring(58, 2)), 16).ToString
                                         TxtBoxStatusLog.AppendText("Battery level= " & battery & "%" & Chr(13) + Chr(10))
 
                                         Dim test_battery As New BatteryPopUp
 
                                         test_battery.LoadDataFromOwner(Val(battery))
 
-                                    ElseIf Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 0 Then
+                                    ElseIf Convert.ToUInt16(reply_hex.Substring(16, 2)) = 0 Then
                                         node_position = "Tweeter"
-                                        serial_nr1 = unknow_str_bbb.Substring(18, 8)
+                                        serial_nr1 = reply_hex.Substring(18, 8)
                                         TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & Chr(13) + Chr(10))
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Tweeter Node serial number= " & serial_nr1 & Chr(13) + Chr(10))
@@ -1590,14 +1590,14 @@ Partial Class Mainform
 
                                     'strip and convert to number
                                     'new byte string
-                                    Console.WriteLine(unknow_str_bbb)
+                                    Console.WriteLine(reply_hex)
                                     ' Unlike 2003, this branch leaves function_code unchanged, so
                                     ' further node replies are still read here.
                                     ready_for_next_node = True
                                 Catch ex As Exception
                                     ready_for_next_node = True
                                     byte_str = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
 
                                 End Try
                             End If
@@ -1605,7 +1605,7 @@ Partial Class Mainform
                         End If
 
                         byte_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
@@ -1619,7 +1619,7 @@ Partial Class Mainform
             cal_read = ""
             unknow_str = ""
             unknow_str_syn = ""
-            unknow_str_bbb = ""
+            reply_hex = ""
             Console.WriteLine(ex)
 
 

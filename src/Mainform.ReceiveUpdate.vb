@@ -396,19 +396,19 @@ Partial Class Mainform
                     ' Codes 301 and 302 take in one full reply and then return to streaming
                     ' state 300.
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         function_code = 300
                         unknow_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 302 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         function_code = 300
                         unknow_str = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 202 Then
                     ' The collected hex must equal this sequence exactly before the stop is
@@ -482,17 +482,17 @@ Partial Class Mainform
                     'This part handles the GPS data request that is send at start-up (Get gps request) for the BRIRIRO-700 master-tool
                 ElseIf function_code = 601 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else                     'here we get the txtbox, so we can use the bririro.scan function to zero the gps
                         ' The full reply is shown as received in TxtBxGMEID before the version
                         ' is parsed.
-                        TxtBxGMEID.Text = unknow_str_bbb
+                        TxtBxGMEID.Text = reply_hex
 
                         ' The version is whatever follows the first "v" (the comparison is not
                         ' case-sensitive), split on dots. A reply with no "v" fails on index 1
                         ' and goes to the outer catch. In that case neither Networkscan nor
-                        ' the clearing of unknow_str_bbb below takes place.
-                        Dim number_space = unknow_str_bbb.ToLower.Split("v")(1)
+                        ' the clearing of reply_hex below takes place.
+                        Dim number_space = reply_hex.ToLower.Split("v")(1)
                         Dim number_array = number_space.Split(".")
                         Select Case number_array.Count
                             Case 2
@@ -522,25 +522,25 @@ Partial Class Mainform
                         Thread.Sleep(1000)
                         Networkscan()
 
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                     'Orca erased flash
                 ElseIf function_code = 701 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' Only a reply containing this sequence updates the flash button,
                         ' which is re-enabled and relabelled.
-                        If unknow_str_bbb.Contains("0200000000710001063E89") Then
+                        If reply_hex.Contains("0200000000710001063E89") Then
                             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Flash of " & active_ec & " has been emptied" & vbCrLf)
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             data = ""
                             BtnEmptyOrcaFlash.Enabled = True
                             BtnEmptyOrcaFlash.Text = "Flash erased"
 
                         End If
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                     '##################### end of orca wireline #####################################
@@ -550,9 +550,9 @@ Partial Class Mainform
                     ' Code 801 expects one of two exact replies: the first is logged as load
                     ' enabled, the second as disabled, and anything else is dropped.
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
-                        If unknow_str_bbb = "02000000003300010184DC" Then
+                        If reply_hex = "02000000003300010184DC" Then
                             Try
                                 TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "BMS load is enabled" & vbCrLf)
 
@@ -580,7 +580,7 @@ Partial Class Mainform
                                 bms_ctr(1).Enabled = True
 
 
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 data = ""
 
                             Catch ex As Exception
@@ -589,7 +589,7 @@ Partial Class Mainform
                             End Try
 
 
-                        ElseIf unknow_str_bbb = "020000000033000100441D" Then
+                        ElseIf reply_hex = "020000000033000100441D" Then
                             Try
                                 TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "BMS load is disabled" & vbCrLf)
 
@@ -601,7 +601,7 @@ Partial Class Mainform
                                 bms_ctr(1).Enabled = False
 
 
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 data = ""
 
                             Catch ex As Exception
@@ -609,31 +609,31 @@ Partial Class Mainform
                                 Console.WriteLine(ex.Message)
                             End Try
                         Else
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             data = ""
                         End If
                     End If
                 ElseIf function_code = 901 Then         'BMS2 communication for only mantaray
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' At this point data holds only the line feed; the finished reply goes
                         ' in as the second argument.
-                        BMS2.ProcessPrintInput(data, unknow_str_bbb)
-                        unknow_str_bbb = ""
+                        BMS2.ProcessPrintInput(data, reply_hex)
+                        reply_hex = ""
                     End If
 
                     '########################## orca wireline if error #################################################
                 ElseIf function_code = 702 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' Characters 16-23 and 24-31 hold the first and last record in hex.
                         ' Convert.ToInt32 with base 16 reads eight digits as a signed 32-bit
                         ' value, one is added, and the result is printed back as 8 hex digits.
                         ' Example: "0000001F" gives 31 + 1 = 32, that is "00000020".
-                        Dim first_record = (Convert.ToInt32(unknow_str_bbb.Substring(16, 8), 16) + 1).ToString("X8")
-                        Dim second_record = (Convert.ToInt32(unknow_str_bbb.Substring(24, 8), 16) + 1).ToString("X8")
+                        Dim first_record = (Convert.ToInt32(reply_hex.Substring(16, 8), 16) + 1).ToString("X8")
+                        Dim second_record = (Convert.ToInt32(reply_hex.Substring(24, 8), 16) + 1).ToString("X8")
 
                         ' "FFFFFFFF" is reached only when the last-record field reads
                         ' "FFFFFFFE", which parses to -2; adding 1 gives -1, printed as
@@ -650,7 +650,7 @@ Partial Class Mainform
                         AddwirelineToDatabase(first_record, second_record, True)
 
                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Last record before disconnection of " & active_cone & " is " & second_record & vbCrLf)
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         data = ""
 
                     End If
@@ -658,7 +658,7 @@ Partial Class Mainform
                     'Tankbag auto recovery of orca tool
                 ElseIf function_code = 703 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' Each finished line is one downloaded flash record, and this counter
                         ' drives both the progress text and the completion check.
@@ -666,10 +666,10 @@ Partial Class Mainform
 
                         ' Worked value: after 10 lines of 40 characters, 10 * 40 * 8 / 2 /
                         ' 1000 = 1.6. Only the length of the current line enters the formula.
-                        ttl_bits = flash_nr_count * unknow_str_bbb.Length * 8 / 2 / 1000
+                        ttl_bits = flash_nr_count * reply_hex.Length * 8 / 2 / 1000
 
                         ' Every line is kept in temp_flash_ls in arrival order.
-                        temp_flash_ls.Add(unknow_str_bbb)
+                        temp_flash_ls.Add(reply_hex)
 
                         Try
                             ' Progress is truncated, not rounded: 37 of 200 is 18.5, shown as
@@ -701,22 +701,22 @@ Partial Class Mainform
                         End If
 
 
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         data = ""
                     End If
 
                     'Tankbag reading of orca tool eeprom
                 ElseIf function_code = 704 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' Both tests must fail before the request is repeated, so a reply is
                         ' parsed if it starts with "02" or is exactly 36 characters long. The
                         ' retry sends get_record for the first entry of print_list, with a
                         ' stop_ss field added.
-                        If unknow_str_bbb.Substring(0, 2) <> "02" And unknow_str_bbb.Length <> 36 Then
+                        If reply_hex.Substring(0, 2) <> "02" And reply_hex.Length <> 36 Then
 
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             data = ""
                             Dim datesend() As Byte = System.Text.Encoding.Default.GetBytes("get_record|" & print_list(0) & "|stop_ss")
                             sck_bririro.Send(datesend, 0, datesend.Length, SocketFlags.None)
@@ -724,8 +724,8 @@ Partial Class Mainform
 
                             ' Same +1 hex conversion as in 702; for example, "00000010"
                             ' becomes "00000011".
-                            Dim first_record = (Convert.ToInt32(unknow_str_bbb.Substring(16, 8), 16) + 1).ToString("X8")
-                            Dim second_record = (Convert.ToInt32(unknow_str_bbb.Substring(24, 8), 16) + 1).ToString("X8")
+                            Dim first_record = (Convert.ToInt32(reply_hex.Substring(16, 8), 16) + 1).ToString("X8")
+                            Dim second_record = (Convert.ToInt32(reply_hex.Substring(24, 8), 16) + 1).ToString("X8")
 
                             ' The addresses are stored here as the +1 hex text; 1011 stores
                             ' raw values as decimal text instead.
@@ -741,7 +741,7 @@ Partial Class Mainform
                             AddwirelineToDatabase(first_record, second_record, False)
                             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Last record now of " & active_cone & " is " & second_record & vbCrLf)
 
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                             data = ""
                         End If
 
@@ -750,24 +750,24 @@ Partial Class Mainform
                     'Orca reset stroke
                 ElseIf function_code = 705 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
 
                         ' Replies of 16 or 17 characters pass this test, then make
                         ' Substring(16, 2) throw into the outer catch.
-                        If unknow_str_bbb.Length >= 16 Then
+                        If reply_hex.Length >= 16 Then
                             ' Characters 10-11 name the command a reply answers, and only "A4"
                             ' is evaluated here. The status at 16-17 is "06" for completion
                             ' and "15" for failure, as the log texts show.
-                            If unknow_str_bbb.Substring(10, 2) = "A4" Then
+                            If reply_hex.Substring(10, 2) = "A4" Then
 
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Orca stroke reset completed" & vbCrLf)
                                     Thread.Sleep(100)
                                     ' After a short pause, Start is clicked so measuring
                                     ' resumes once the stroke is reset.
                                     BtnStart.PerformClick()
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
 
                                     ' The colour is set before appending and restored after,
                                     ' so only this line appears in red.
@@ -776,28 +776,28 @@ Partial Class Mainform
                                     TxtBoxStatusLog.SelectionColor = Color.Black
                                 End If
                             Else
-                                unknow_str_bbb = ""
+                                reply_hex = ""
                                 data = ""
                             End If
 
                         End If
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         data = ""
 
                     End If
                     'Switch mode to wireline mode
                 ElseIf function_code = 1000 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         Try
                             ' Count here is the number of characters in the string.
-                            If unknow_str_bbb.Count >= 11 Then
-                                If unknow_str_bbb.Substring(10, 2) = "A7" Then
+                            If reply_hex.Count >= 11 Then
+                                If reply_hex.Substring(10, 2) = "A7" Then
                                     ' Two exact replies are recognised: the first continues
                                     ' the switch and the second reports failure. Any other
                                     ' "A7" reply is dropped without a message.
-                                    If unknow_str_bbb = "0200000000A700010676B1" Then
+                                    If reply_hex = "0200000000A700010676B1" Then
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Switching to wireline mode ")
                                         'Disconnect from active cone
                                         If active_cone <> "" Then
@@ -811,7 +811,7 @@ Partial Class Mainform
                                             ' the state stays at 1000.
                                             TxtBoxStatusLog.AppendText(vbCrLf & Date.Now.ToString("H:mm") & Space(5) & "No active cone present to put in sensorlist!" & vbCrLf)
                                         End If
-                                    ElseIf unknow_str_bbb = "0200000000A7000115BBF0" Then
+                                    ElseIf reply_hex = "0200000000A7000115BBF0" Then
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Cleaning sensor list for wireline mode  " & active_ec & " fails!!" & vbCrLf)
                                         Wireline.BtnStartWirelineRecording.Enabled = True
                                         Wireline.BtnStartWirelineRecording.Text = "Starting wireline failed"
@@ -835,21 +835,21 @@ Partial Class Mainform
                             Console.WriteLine(ex.Message & ", in Function_code = 1000")
                         End Try
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1001 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
 
                         ' From here on, each step sends the next command only after an exact
                         ' success reply. The status line grows by " -" per step until 1007
                         ' writes "completed.".
-                        If unknow_str_bbb.Substring(10, 2) = "A5" Then
-                            If unknow_str_bbb = "0200000000A500020600B43F" Then
+                        If reply_hex.Substring(10, 2) = "A5" Then
+                            If reply_hex = "0200000000A500020600B43F" Then
                                 TxtBoxStatusLog.AppendText("-")
                                 ' With an empty active_ec nothing is sent and the state stays
                                 ' at 1001, so the chain halts.
@@ -860,7 +860,7 @@ Partial Class Mainform
                                     sck_bririro.Send(datesend, 0, datesend.Length, SocketFlags.None)
 
                                 End If
-                            ElseIf unknow_str_bbb = "0200000000A5000215008432" Then
+                            ElseIf reply_hex = "0200000000A5000215008432" Then
                                 ' The failure is logged in red and both start buttons are
                                 ' re-enabled with failure text; the state stays at 1001.
                                 TxtBoxStatusLog.SelectionColor = Color.Red
@@ -876,23 +876,23 @@ Partial Class Mainform
 
                         ' Cleared after every reply in this state, matched or not.
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1002 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
 
                         ' Replies to other commands are dropped, and the state stays at 1002.
-                        If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Substring(10, 2) = "76" Then
 
                             ' Same +1 hex conversion as 702. The second value becomes the
                             ' record from before wireline and also the manual begin record.
-                            Dim first_record = (Convert.ToInt32(unknow_str_bbb.Substring(16, 8), 16) + 1).ToString("X8")
-                            Dim second_record = (Convert.ToInt32(unknow_str_bbb.Substring(24, 8), 16) + 1).ToString("X8")
+                            Dim first_record = (Convert.ToInt32(reply_hex.Substring(16, 8), 16) + 1).ToString("X8")
+                            Dim second_record = (Convert.ToInt32(reply_hex.Substring(24, 8), 16) + 1).ToString("X8")
 
                             AddwirelineToDatabase(first_record, second_record, True)
 
@@ -926,20 +926,20 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1003 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         ' Only this exact "70" reply continues; the state then moves to 1004
                         ' and set_ec_delay is sent.
-                        If unknow_str_bbb.Substring(10, 2) = "70" Then
+                        If reply_hex.Substring(10, 2) = "70" Then
 
-                            If unknow_str_bbb = "020000000070000106C288" Then
+                            If reply_hex = "020000000070000106C288" Then
 
                                 TxtBoxStatusLog.AppendText(" -")
 
@@ -957,17 +957,17 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1004 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "AB" Then
-                            If unknow_str_bbb = "0200000000AB00010626B2" Then
+                        If reply_hex.Substring(10, 2) = "AB" Then
+                            If reply_hex = "0200000000AB00010626B2" Then
                                 ' The state moves to 1005 before enable_ec is sent, so its
                                 ' reply lands in the next branch.
                                 function_code = 1005
@@ -981,19 +981,19 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1005 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "81" Then
+                        If reply_hex.Substring(10, 2) = "81" Then
                             ' Only this exact reply continues the chain; any other "81" reply
                             ' is dropped and the state stays at 1005.
-                            If unknow_str_bbb = "0200000000810001063EBA" Then
+                            If reply_hex = "0200000000810001063EBA" Then
                                 TxtBoxStatusLog.AppendText(" -")
 
                                 If active_ec <> "" Then 'active_ec for EC
@@ -1020,22 +1020,22 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
 
                 ElseIf function_code = 1006 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "3A" Then
+                        If reply_hex.Substring(10, 2) = "3A" Then
 
                             ' Either of two replies lets the chain continue. Any other "3A"
                             ' reply, while active_ec is set, repeats the battery-supply
                             ' request, so the chain keeps asking until one of the two arrives.
-                            If unknow_str_bbb = "02000000003A00010118DF" Or unknow_str_bbb = "02000000003A000106DA9E" Then
+                            If reply_hex = "02000000003A00010118DF" Or reply_hex = "02000000003A000106DA9E" Then
                                 TxtBoxStatusLog.AppendText(" -")
                                 If active_ec <> "" Then 'active_ec for EC
                                     function_code = 1007
@@ -1047,7 +1047,7 @@ Partial Class Mainform
                                 BMS2.EnableDisableBatterySupply(active_BMS2, True)
                             End If
                         End If
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
 
                     End If
@@ -1055,11 +1055,11 @@ Partial Class Mainform
                 ElseIf function_code = 1007 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Substring(10, 2) = "A0" Then
-                            If unknow_str_bbb = "0200000000A000010602B0" Then
+                        If reply_hex.Substring(10, 2) = "A0" Then
+                            If reply_hex = "0200000000A000010602B0" Then
                                 TxtBoxStatusLog.AppendText(" completed." & vbCrLf)
                                 ' Val takes the leading number of the depth label and CInt
                                 ' rounds it to the nearest even value on a tie. "12.6 m" gives
@@ -1099,7 +1099,7 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
 
@@ -1108,19 +1108,19 @@ Partial Class Mainform
                 ElseIf function_code = 1011 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else            'Get data from response
 
                         Try
                             ' Replies of 32 characters or fewer are dropped; longer "76"
                             ' replies carry both addresses.
-                            If unknow_str_bbb.Length > 32 Then
-                                If unknow_str_bbb.Substring(10, 2) = "76" Then
+                            If reply_hex.Length > 32 Then
+                                If reply_hex.Substring(10, 2) = "76" Then
                                     ' Addresses are stored here as unsigned decimal text with
                                     ' no +1; for example, "000000FF" becomes "255".
-                                    MemoDevices.AddLowerAddres(CStr(Convert.ToUInt32(unknow_str_bbb.Substring(16, 8), 16)))
-                                    MemoDevices.AddUpperAddres(CStr(Convert.ToUInt32(unknow_str_bbb.Substring(24, 8), 16)))
+                                    MemoDevices.AddLowerAddres(CStr(Convert.ToUInt32(reply_hex.Substring(16, 8), 16)))
+                                    MemoDevices.AddUpperAddres(CStr(Convert.ToUInt32(reply_hex.Substring(24, 8), 16)))
 
                                     Dim cone_we_want_to_erase As Short
 
@@ -1131,7 +1131,7 @@ Partial Class Mainform
                                     ' item and returns to state 300. Any exception in this
                                     ' branch is ignored without a message.
                                     For cone_we_want_to_erase = 0 To EraseFlashList.Count - 1 Step 1
-                                        If DataSizeList.Item(cone_we_want_to_erase).Tag = (unknow_str_bbb.Split("|")(1)) Then
+                                        If DataSizeList.Item(cone_we_want_to_erase).Tag = (reply_hex.Split("|")(1)) Then
                                             DataSizeList.Item(cone_we_want_to_erase).Enabled = True
                                             function_code = 300
                                         End If
@@ -1144,7 +1144,7 @@ Partial Class Mainform
                         End Try
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
@@ -1152,18 +1152,18 @@ Partial Class Mainform
                 ElseIf function_code = 1012 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         Try
-                            Console.WriteLine("Flash erase response " & unknow_str_bbb)
+                            Console.WriteLine("Flash erase response " & reply_hex)
 
                             ' "71" replies carry the erase result at 16-17: "06" marks the
                             ' matching erase button as done, and "15" is only printed to the
                             ' console.
-                            If unknow_str_bbb.Substring(10, 2) = "71" Then
+                            If reply_hex.Substring(10, 2) = "71" Then
 
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     Console.WriteLine("MemoDeviceAdrressFirst flash erased")
                                     Try
                                         Dim cone_we_want_to_erase As Short
@@ -1171,7 +1171,7 @@ Partial Class Mainform
                                         For cone_we_want_to_erase = 0 To EraseFlashList.Count - 1 Step 1
                                             ' The device is picked out by the text after the
                                             ' first "|", compared with each button's Tag.
-                                            If EraseFlashList.Item(cone_we_want_to_erase).Tag = (unknow_str_bbb.Split("|")(1)) Then
+                                            If EraseFlashList.Item(cone_we_want_to_erase).Tag = (reply_hex.Split("|")(1)) Then
 
                                                 EraseFlashList.Item(cone_we_want_to_erase).Enabled = True
                                                 EraseFlashList.Item(cone_we_want_to_erase).Text = "Erased"
@@ -1180,7 +1180,7 @@ Partial Class Mainform
 
                                     Catch ex As Exception
                                     End Try
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     Console.WriteLine("MemoDeviceAdrressFirst flash erease failed")
                                 End If
                             End If
@@ -1188,20 +1188,20 @@ Partial Class Mainform
                             Console.WriteLine(ex.Message & ", in function_code = 1012")
                         End Try
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                 ElseIf function_code = 1013 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         Try
                             ' Each "77" reply carries one memo record for the device at
                             ' MemoDevices.Current.
-                            If (unknow_str_bbb.Substring(10, 2) = "77") Then
+                            If (reply_hex.Substring(10, 2) = "77") Then
                                 Dim cone_we_want_to_read As Int16
 
                                 ' The index runs over EraseFlashList's count and selects
@@ -1211,7 +1211,7 @@ Partial Class Mainform
                                 For cone_we_want_to_read = 0 To EraseFlashList.Count - 1 Step 1
 
                                     If GetDataList.Item(cone_we_want_to_read).Tag = MemoDevices.Device(MemoDevices.Current).HardwareID Then
-                                        MemoRecordStorage.RecordToRawData(unknow_str_bbb)
+                                        MemoRecordStorage.RecordToRawData(reply_hex)
                                         MemoDevices.AddNumberOfRecordsDownloaded(MemoDevices.GetNumberOfRecordssDownloaded + 1)
 
                                         ' Once the device reports its download as complete,
@@ -1276,26 +1276,26 @@ Partial Class Mainform
 
                         Catch ex As Exception
                         End Try
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                         data = ""
 
                     End If
 
                 ElseIf function_code = 1014 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
 
-                        If unknow_str_bbb.Count > 11 Then
+                        If reply_hex.Count > 11 Then
 
-                            If unknow_str_bbb.Substring(10, 2) = "76" Then
+                            If reply_hex.Substring(10, 2) = "76" Then
 
                                 Try
                                     ' The address at 24-31 is taken as the test start, and
                                     ' both addresses are also stored as unsigned values.
-                                    MemoDevices.SetTestStartAdresses(Convert.ToUInt32(unknow_str_bbb.Substring(24, 8), 16))
-                                    MemoDevices.AddLowerAddres(Convert.ToUInt32(unknow_str_bbb.Substring(16, 8), 16))
-                                    MemoDevices.AddUpperAddres(Convert.ToUInt32(unknow_str_bbb.Substring(24, 8), 16))
+                                    MemoDevices.SetTestStartAdresses(Convert.ToUInt32(reply_hex.Substring(24, 8), 16))
+                                    MemoDevices.AddLowerAddres(Convert.ToUInt32(reply_hex.Substring(16, 8), 16))
+                                    MemoDevices.AddUpperAddres(Convert.ToUInt32(reply_hex.Substring(24, 8), 16))
                                     ' This state handles two replies. The first is for
                                     ' MemoDevices.Current; if that is not the active cone,
                                     ' get_memo_address is sent for the active cone and Current
@@ -1306,7 +1306,7 @@ Partial Class Mainform
                                         ' The buffers are cleared here because Exit Sub skips
                                         ' the clearing at the end of the branch.
                                         data = ""
-                                        unknow_str_bbb = ""
+                                        reply_hex = ""
 
                                         ResumeGSN()
 
@@ -1336,27 +1336,27 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
                 ElseIf function_code = 1015 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
 
-                        If unknow_str_bbb.Count > 11 Then
-                            If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Count > 11 Then
+                            If reply_hex.Substring(10, 2) = "76" Then
                                 ' Same two-reply pattern as 1014, except the address at 24-31
                                 ' is the test stop and StoreMemoDevices runs before resuming.
-                                MemoDevices.SetTestStopAdresses(Convert.ToUInt32(unknow_str_bbb.Substring(24, 8), 16))
-                                MemoDevices.AddLowerAddres(Convert.ToUInt32(unknow_str_bbb.Substring(16, 8), 16))
-                                MemoDevices.AddUpperAddres(Convert.ToUInt32(unknow_str_bbb.Substring(24, 8), 16))
+                                MemoDevices.SetTestStopAdresses(Convert.ToUInt32(reply_hex.Substring(24, 8), 16))
+                                MemoDevices.AddLowerAddres(Convert.ToUInt32(reply_hex.Substring(16, 8), 16))
+                                MemoDevices.AddUpperAddres(Convert.ToUInt32(reply_hex.Substring(24, 8), 16))
 
                                 If MemoDevices.Current = MemoDevices.ActiveCone Then
 
                                     data = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
                                     StoreMemoDevices()
 
                                     ResumeGSN()
@@ -1373,21 +1373,21 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
                 ElseIf function_code = 1016 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         Try
-                            If (unknow_str_bbb.Substring(10, 2) = "77") Then
+                            If (reply_hex.Substring(10, 2) = "77") Then
 
                                 ' Unlike 1013, no check is made on which device sent the
                                 ' record; every "77" reply goes into MemoRecordStorage and its
                                 ' own counter.
-                                MemoRecordStorage.RecordToRawData(unknow_str_bbb)
+                                MemoRecordStorage.RecordToRawData(reply_hex)
                                 MemoRecordStorage.AddNumberOfRecordsDownloaded(MemoRecordStorage.GetNumberOfRecordssDownloaded + 1)
                                 ' The button at DownloadTestListCounter shows the storage's
                                 ' percentage, updated on every record.
@@ -1438,13 +1438,13 @@ Partial Class Mainform
                             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Test data download error: " & ex.Message & vbCrLf)
                         End Try
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
 
                     End If
 
                 ElseIf function_code = 1101 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' bms_cell_pl steps through the cells one reply at a time: cell 1 is
                         ' logged and cell 2 requested, then cell 3, and after cell 3 Start is
@@ -1455,7 +1455,7 @@ Partial Class Mainform
                             ' Characters 16-19 are read as a signed 16-bit current and 20-23
                             ' as an unsigned voltage, both in hex; "FF9C" gives -100 mA and
                             ' "0E10" gives 3600 mV.
-                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & vbCrLf)
+                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & vbCrLf)
                             bms_cell_pl = 2
 
                             ' A 100 ms pause on the UI thread before asking for the next cell.
@@ -1465,7 +1465,7 @@ Partial Class Mainform
                             sck_bririro.Send(datesend, 0, datesend.Length, SocketFlags.None)
 
                         ElseIf bms_cell_pl = 2 Then
-                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell2 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell2 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & vbCrLf)
+                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell2 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell2 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & vbCrLf)
                             bms_cell_pl = 3
 
                             Thread.Sleep(100)
@@ -1473,7 +1473,7 @@ Partial Class Mainform
                             sck_bririro.Send(datesend, 0, datesend.Length, SocketFlags.None)
 
                         ElseIf bms_cell_pl = 3 Then
-                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell3 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell3 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & vbCrLf)
+                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell3 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell3 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & vbCrLf)
 
                             Me.Refresh()
 
@@ -1482,33 +1482,33 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1102 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
                         ' Code 1102 reads a single cell and then clicks Start.
                         If bms_cell_pl = 1 Then
 
-                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(unknow_str_bbb.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(unknow_str_bbb.Substring(20, 4), 16).ToString & vbCrLf)
+                            TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "cell1 current mA :" & Convert.ToInt16(reply_hex.Substring(16, 4), 16).ToString & "   cell1 voltage mV :" & Convert.ToUInt16(reply_hex.Substring(20, 4), 16).ToString & vbCrLf)
                             BtnStart.PerformClick()
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1008 Then
                     If data <> vbLf Then
-                        unknow_str_bbb += data
+                        reply_hex += data
                     Else
 
                         ' A reply starting with "Fails" is logged in red, but the status is
                         ' still stored as "disable" and disable_ec is still sent. A reply
                         ' under five characters makes Substring throw into the outer catch.
-                        If unknow_str_bbb.Substring(0, 5) = "Fails" Then
+                        If reply_hex.Substring(0, 5) = "Fails" Then
 
                             TxtBoxStatusLog.SelectionColor = Color.Red
                             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Failed to switch to master mode disabled, check if cable is connect." & vbCrLf)
@@ -1533,10 +1533,10 @@ Partial Class Mainform
                                 sck_bririro.Send(datesend, 0, datesend.Length, SocketFlags.None)
                             End If
 
-                        ElseIf unknow_str_bbb.Substring(10, 2) = "A0" Then
+                        ElseIf reply_hex.Substring(10, 2) = "A0" Then
                             ' Either of these two "A0" replies is accepted as a successful
                             ' switch back.
-                            If unknow_str_bbb = "0200000000A000010602B0" Or unknow_str_bbb = "0200000000A0000115CFF1" Then
+                            If reply_hex = "0200000000A000010602B0" Or reply_hex = "0200000000A0000115CFF1" Then
 
                                 ' 1009 continues this status line with " -", and 1010 finishes
                                 ' it with " - completed.".
@@ -1563,7 +1563,7 @@ Partial Class Mainform
                             ' Any other reply is shown in full in red, and the stop buttons
                             ' are re-enabled with failure text; the state stays at 1008.
                             TxtBoxStatusLog.SelectionColor = Color.Red
-                            TxtBoxStatusLog.AppendText(vbCrLf & "Error with disabling master mode got: " & unknow_str_bbb & vbCrLf)
+                            TxtBoxStatusLog.AppendText(vbCrLf & "Error with disabling master mode got: " & reply_hex & vbCrLf)
                             TxtBoxStatusLog.SelectionColor = Color.Black
                             Wireline.BtnStopWirelineRecording.Enabled = True
                             Wireline.BtnStopWirelineRecording.Text = "Stopping wireline failed"
@@ -1574,18 +1574,18 @@ Partial Class Mainform
 
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1009 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         ' Any "81" reply moves the chain on; nothing else in the reply is
                         ' checked.
-                        If unknow_str_bbb.Substring(10, 2) = "81" Then
+                        If reply_hex.Substring(10, 2) = "81" Then
                             TxtBoxStatusLog.AppendText(" -")
                             If active_ec <> "" Then
                                 function_code = 1010
@@ -1598,22 +1598,22 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 1010 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
 
-                        If unknow_str_bbb.Substring(10, 2) = "76" Then
+                        If reply_hex.Substring(10, 2) = "76" Then
 
                             ' Same +1 hex conversion as 702; here the second value is the
                             ' record after wireline mode.
-                            Dim first_record = (Convert.ToInt32(unknow_str_bbb.Substring(16, 8), 16) + 1).ToString("X8")
-                            Dim second_record = (Convert.ToInt32(unknow_str_bbb.Substring(24, 8), 16) + 1).ToString("X8")
+                            Dim first_record = (Convert.ToInt32(reply_hex.Substring(16, 8), 16) + 1).ToString("X8")
+                            Dim second_record = (Convert.ToInt32(reply_hex.Substring(24, 8), 16) + 1).ToString("X8")
 
                             AddwirelineToDatabase(first_record, second_record, False)
                             TxtBxFlashRecordAfter.Text = second_record
@@ -1631,7 +1631,7 @@ Partial Class Mainform
                         End If
 
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                     'Funcion code for wireless module requests, wil be used to read all battery levels from the different wireless modules [should work with both Orca and Scorpion wireless modules, withour public   option]
@@ -1639,13 +1639,13 @@ Partial Class Mainform
                 ElseIf function_code = 2000 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         Try
                             ' Node-count replies start with "02" and have "05" at 10-11; the
                             ' count is the hex pair at 16-17.
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "05" Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "05" Then
 
                                 ' Every checkbox whose text contains "gateway" (in any case)
                                 ' gets the count written into the first control of its row in
@@ -1655,7 +1655,7 @@ Partial Class Mainform
                                         If cb_all_new(i).Text.ToLower.Contains("gateway") Then
 
 
-                                            data_all_list(i)(0).Text = Convert.ToInt16(unknow_str_bbb.Substring(16, 2), 16).ToString
+                                            data_all_list(i)(0).Text = Convert.ToInt16(reply_hex.Substring(16, 2), 16).ToString
                                             ' total_found_node only grows here. A higher count
                                             ' updates it and fetches the newest device; a lower
                                             ' count leaves it unchanged.
@@ -1665,7 +1665,7 @@ Partial Class Mainform
                                             End If
 
                                             data = ""
-                                            unknow_str_bbb = ""
+                                            reply_hex = ""
                                         End If
                                     Next
 
@@ -1674,27 +1674,27 @@ Partial Class Mainform
                             End If
                         Catch ex As Exception
                             data = ""
-                            unknow_str_bbb = ""
+                            reply_hex = ""
                         End Try
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                     '=============================================start wireless section==================================
                 ElseIf function_code = 2001 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Length >= 16 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "03" Then     'Start wireless => response = 02|05|03|USI|LQI|Seq.nr.|randomac|timestamp|CRC|0Amsgnr
+                        If reply_hex.Length >= 16 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "03" Then     'Start wireless => response = 02|05|03|USI|LQI|Seq.nr.|randomac|timestamp|CRC|0Amsgnr
                                 ' "06" and "15" both leave gateway_is_started True, since
                                 ' either way the wireless section is running.
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Wireless section is started" & vbCrLf)
                                     gateway_is_started = True
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Wireless section was allready started" & vbCrLf)
                                     gateway_is_started = True
                                 Else
@@ -1703,18 +1703,18 @@ Partial Class Mainform
                             End If
                         End If
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 2002 Then ''stop wireless section
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
-                        If unknow_str_bbb.Length >= 16 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "04" Then     'Stop wireless => response = 02|05|04|USI|LQI|Seq.nr.|randomac|timestamp|CRC|0Amsgnr
-                                If unknow_str_bbb.Substring(16, 2) = "06" Then
+                        If reply_hex.Length >= 16 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "04" Then     'Stop wireless => response = 02|05|04|USI|LQI|Seq.nr.|randomac|timestamp|CRC|0Amsgnr
+                                If reply_hex.Substring(16, 2) = "06" Then
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Wireless section is stopped" & vbCrLf)
                                     ' tweeter_is_found is cleared only when the stop actually
                                     ' happened ("06"), not when the section was already down.
@@ -1722,7 +1722,7 @@ Partial Class Mainform
                                     tweeter_is_found = False
 
 
-                                ElseIf unknow_str_bbb.Substring(16, 2) = "15" Then
+                                ElseIf reply_hex.Substring(16, 2) = "15" Then
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Wireless section was allready down" & vbCrLf)
                                     gateway_is_stopped = True
                                 Else
@@ -1734,22 +1734,22 @@ Partial Class Mainform
                             End If
                         End If
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 ElseIf function_code = 2003 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         ' lastest_count rises for every finished line, valid or not.
                         lastest_count += 1
 
-                        Console.WriteLine("2003: " & unknow_str_bbb)
+                        Console.WriteLine("2003: " & reply_hex)
 
-                        If unknow_str_bbb.Length >= 12 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "06" Then     '02|05|04|USI|LQI|Seq.nr.|randomac|type|firmware|BRIRIROMode|ModeSwitch|IsPresent|batterylvl|clos|disc|0Amsgnr
+                        If reply_hex.Length >= 12 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "06" Then     '02|05|04|USI|LQI|Seq.nr.|randomac|type|firmware|BRIRIROMode|ModeSwitch|IsPresent|batterylvl|clos|disc|0Amsgnr
                                 ' Start is clicked as soon as a detail reply is recognised,
                                 ' before its fields are parsed.
                                 BtnStart.PerformClick()
@@ -1759,12 +1759,12 @@ Partial Class Mainform
                                     ' since no base is given, unlike the hex fields around it.
                                     ' Type 1 is shown as Parrot, 0 as Tweeter, and anything
                                     ' else as Unknown.
-                                    If Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 1 Then      'Orca  [Type response]
+                                    If Convert.ToUInt16(reply_hex.Substring(16, 2)) = 1 Then      'Orca  [Type response]
                                         node_position = "Parrot"
                                         ' The serials are taken as raw text: the top one at
                                         ' 18-25, the bottom one at 32-39.
-                                        Dim top_serial = unknow_str_bbb.Substring(18, 8)
-                                        Dim bottom_serial = unknow_str_bbb.Substring(32, 8)
+                                        Dim top_serial = reply_hex.Substring(18, 8)
+                                        Dim bottom_serial = reply_hex.Substring(32, 8)
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & vbCrLf)
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Top Node serial number= " & top_serial & Space(5))
@@ -1773,15 +1773,15 @@ Partial Class Mainform
                                         ' example, "4B" gives 75. A reply shorter than 60
                                         ' characters throws, and the catch below still sets
                                         ' ready_for_next_node.
-                                        Dim battery_percentage = Convert.ToUInt16(unknow_str_bbb.Substring(58, 2), 16).ToString
+                                        Dim battery_percentage = Convert.ToUInt16(reply_hex.Substring(58, 2), 16).ToString
                                         TxtBoxStatusLog.AppendText("Battery level= " & battery_percentage & "%" & vbCrLf)
 
                                         Dim popwindow As New BatteryPopUp
                                         popwindow.LoadDataFromOwner(Val(battery_percentage))
-                                    ElseIf Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 0 Then       'Send back type
+                                    ElseIf Convert.ToUInt16(reply_hex.Substring(16, 2)) = 0 Then       'Send back type
                                         node_position = "Tweeter"
 
-                                        Dim top_serial = unknow_str_bbb.Substring(18, 8)    'get serial
+                                        Dim top_serial = reply_hex.Substring(18, 8)    'get serial
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & vbCrLf)
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Tweeter Node serial number= " & top_serial & vbCrLf)
@@ -1802,7 +1802,7 @@ Partial Class Mainform
                                 Catch ex As Exception
                                     ready_for_next_node = True
                                     data = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
 
                                 End Try
 
@@ -1810,46 +1810,46 @@ Partial Class Mainform
                             End If
                         End If
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                     'Function_code 2004 may be outdated, not sure it gets used anymore
                 ElseIf function_code = 2004 Then
                     If data <> vbLf Then
 
-                        unknow_str_bbb += data
+                        reply_hex += data
 
                     Else
                         ' Code 2004 parses exactly like 2003 but does not switch function_code
                         ' back to 300.
                         lastest_count += 1
 
-                        If unknow_str_bbb.Length >= 12 Then
-                            If unknow_str_bbb.Substring(0, 2) = "02" And unknow_str_bbb.Substring(10, 2) = "06" Then
+                        If reply_hex.Length >= 12 Then
+                            If reply_hex.Substring(0, 2) = "02" And reply_hex.Substring(10, 2) = "06" Then
                                 BtnStart.PerformClick()
 
                                 Try
                                     Dim node_position As String
-                                    If Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 1 Then
+                                    If Convert.ToUInt16(reply_hex.Substring(16, 2)) = 1 Then
 
                                         node_position = "Parrot"
-                                        Dim top_serial = unknow_str_bbb.Substring(18, 8)
-                                        Dim bottom_serial = unknow_str_bbb.Substring(32, 8)
+                                        Dim top_serial = reply_hex.Substring(18, 8)
+                                        Dim bottom_serial = reply_hex.Substring(32, 8)
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & vbCrLf)
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Top Node serial number= " & top_serial & Space(5))
                                         TxtBoxStatusLog.AppendText("Bottom Node serial number= " & bottom_serial & Space(5))
-                                        Dim battery_percentage = Convert.ToUInt16(unknow_str_bbb.Substring(58, 2), 16).ToString
+                                        Dim battery_percentage = Convert.ToUInt16(reply_hex.Substring(58, 2), 16).ToString
                                         TxtBoxStatusLog.AppendText("Battery level= " & battery_percentage & "%" & vbCrLf)
 
                                         Dim popwindow As New BatteryPopUp
                                         popwindow.LoadDataFromOwner(Val(battery_percentage))
-                                    ElseIf Convert.ToUInt16(unknow_str_bbb.Substring(16, 2)) = 0 Then       'send back type
+                                    ElseIf Convert.ToUInt16(reply_hex.Substring(16, 2)) = 0 Then       'send back type
 
 
                                         node_position = "Tweeter"
 
-                                        Dim top_serial = unknow_str_bbb.Substring(18, 8)    'get serial
+                                        Dim top_serial = reply_hex.Substring(18, 8)    'get serial
                                         TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Get details for node: " & total_found_node.ToString & vbCrLf)
                                         TxtBoxStatusLog.AppendText(Space(20) & "Node position= " & node_position & Space(5))
                                         TxtBoxStatusLog.AppendText("Tweeter Node serial number= " & top_serial & vbCrLf)
@@ -1862,17 +1862,17 @@ Partial Class Mainform
                                     End If
 
                                     'If get detailed node list does not return, getdetailednode list can never be called, and so will ready_for_next_node not get here to restart a new get_detailed_nodelist
-                                    Console.WriteLine(unknow_str_bbb)
+                                    Console.WriteLine(reply_hex)
                                     ready_for_next_node = True
                                 Catch ex As Exception
                                     ready_for_next_node = True
                                     data = ""
-                                    unknow_str_bbb = ""
+                                    reply_hex = ""
                                 End Try
                             End If
                         End If
                         data = ""
-                        unknow_str_bbb = ""
+                        reply_hex = ""
                     End If
 
                 End If              'Endfunction codes
@@ -1880,9 +1880,9 @@ Partial Class Mainform
             End If                      'Else of invoke required
 
         Catch ex As Exception
-            ' unknow_str_bbb is cleared here with the other buffers, so text gathered in it
+            ' reply_hex is cleared here with the other buffers, so text gathered in it
             ' before the exception does not run into the next reply.
-            unknow_str_bbb = ""
+            reply_hex = ""
             cal_read = ""
             unknow_str = ""
             unknow_str_syn = ""
