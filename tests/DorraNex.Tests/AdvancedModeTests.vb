@@ -1,4 +1,4 @@
-' Job 8: the Advanced tab (behind the USB-key check) and its password dialog, write cal-file mode, 200 bar/kN
+' The Advanced tab (behind the USB-key check) and its password dialog, write cal-file mode, 200 bar/kN
 ' calibration mode, engineering values, pulse simulation, "Erase Flash" and "Update Parrots".
 Imports System.IO
 Imports System.Reflection

@@ -1,4 +1,4 @@
-' Job 7: a device whose calibration lacks its end marker brings the Abort/Retry/Ignore question during the scan: Abort loads
+' A device whose calibration lacks its end marker brings the Abort/Retry/Ignore question during the scan: Abort loads
 ' a calibration file the user picks, Retry scans again, Ignore keeps the device with the calibration it has.
 Imports System.IO
 

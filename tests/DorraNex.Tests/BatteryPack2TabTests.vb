@@ -1,4 +1,4 @@
-' Job 13: the Battery Pack 2 tab (get/set cell resistance and design capacity, get all data, charging current,
+' The Battery Pack 2 tab (get/set cell resistance and design capacity, get all data, charging current,
 ' battery and Geobus supply, standby, clear eFuse).
 
 <TestFixture>

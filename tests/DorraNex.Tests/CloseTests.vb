@@ -1,4 +1,4 @@
-' Job 21: closing the window asks first, then saves the sheave factors, stops the devices and closes the ports.
+' Closing the window asks first, then saves the sheave factors, stops the devices and closes the ports.
 Imports System.IO
 Imports Microsoft.Win32
 

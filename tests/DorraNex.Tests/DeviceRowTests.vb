@@ -1,4 +1,4 @@
-' Job 12: the controls in the device table's rows (BMS load and cells, BMS2 UPS mode and standby, junction box
+' The controls in the device table's rows (BMS load and cells, BMS2 UPS mode and standby, junction box
 ' output, buzzer mute, Orca stroke reset, sheave zeroing and settings window, wireless gateway and battery popup).
 Imports System.IO
 Imports System.Reflection

@@ -1,4 +1,4 @@
-' Job 3: the GEF tab's "Save settings" keeps the file header fields, and the next start shows them again.
+' The GEF tab's "Save settings" keeps the file header fields, and the next start shows them again.
 Imports System.Reflection
 
 <TestFixture>

@@ -1,4 +1,4 @@
-' Job 20: the Help tab writes each guide as a PDF under Manuals, beside the program, and opens it.
+' The Help tab writes each guide as a PDF under Manuals, beside the program, and opens it.
 Imports System.ComponentModel
 Imports System.IO
 

@@ -1,4 +1,4 @@
-' Job 6: a device, or the whole gateway, stops answering while measuring: the warning window (or the status-bar warning)
+' A device, or the whole gateway, stops answering while measuring: the warning window (or the status-bar warning)
 ' names it, and Reconnect connects again.
 Imports System.IO
 

@@ -1,4 +1,4 @@
-' Job 5: measuring: Start shows live values, GPS, depth pulses and link quality and writes the raw log; Stop ends it;
+' Measuring: Start shows live values, GPS, depth pulses and link quality and writes the raw log; Stop ends it;
 ' records for CPTest go to the serial port chosen in the settings, and measuring goes on when it cannot be opened.
 Imports System.IO
 Imports System.IO.Ports

@@ -1,4 +1,4 @@
-' Job 17: memo devices on the Memo data tab: data size, get data with the record range dialog, erase flash, a
+' Memo devices on the Memo data tab: data size, get data with the record range dialog, erase flash, a
 ' test's download, .MemoData files, and the test addresses the CPTest markers ask for, kept in MemoDataFile.dat.
 Imports System.IO
 Imports System.Reflection

@@ -1,4 +1,4 @@
-' Job 11: "Process" turns a validation log into &lt;name&gt;_calc.xlsx through Post_cal and the Excel stand-in; "Kill excel"
+' "Process" turns a validation log into <name>_calc.xlsx through Post_cal and the Excel stand-in; "Kill excel"
 ' ends the Excel processes.
 Imports System.Globalization
 Imports System.IO

@@ -1,4 +1,4 @@
-' Job 4: Scan connects, identifies the gateway, reads each device's calibration, builds the device table, saves the cones'
+' Scan connects, identifies the gateway, reads each device's calibration, builds the device table, saves the cones'
 ' calibration files, validates and synchronises.
 Imports System.IO
 

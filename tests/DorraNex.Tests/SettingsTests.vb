@@ -1,4 +1,4 @@
-' Job 2: the Settings tab stores what the user changes (registry, My.Settings) and a restart shows it again.
+' The Settings tab stores what the user changes (registry, My.Settings) and a restart shows it again.
 Imports System.IO
 Imports System.IO.Ports
 Imports Microsoft.Win32

@@ -1,4 +1,4 @@
-' Job 1: the program starts as it does for a user: main window, data folders, tabs and registry values as stored, autoscan.
+' The program starts as it does for a user: main window, data folders, tabs and registry values as stored, autoscan.
 Imports System.IO
 Imports Microsoft.Win32
 
@@ -92,7 +92,7 @@ Public Class StartTests
     End Function
 End Class
 
-''' <summary>Steps the tests of issue 7 take as a user: watch the status log, restart, scan from any state, read the device
+''' <summary>Steps the tests take as a user: watch the status log, restart, scan from any state, read the device
 ''' table, answer file and folder dialogs.</summary>
 Friend Module Steps
     ''' <summary>Registry values the start and settings tests change; saved before and put back after.</summary>

@@ -1,4 +1,4 @@
-' Job 18: the UXO inclination test on the UXO tab, which a scan shows when it finds a UXO inclinometer.
+' The UXO inclination test on the UXO tab, which a scan shows when it finds a UXO inclinometer.
 Imports System.IO
 
 <TestFixture>

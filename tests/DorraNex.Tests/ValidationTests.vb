@@ -1,4 +1,4 @@
-' Job 10: a device row's "Validate" and "Calibrate" start the validation or calibration log and open the Validate
+' A device row's "Validate" and "Calibrate" start the validation or calibration log and open the Validate
 ' window; "Calibrate" on a pressure sensor also opens CalP with the live pressure.
 Imports System.IO
 

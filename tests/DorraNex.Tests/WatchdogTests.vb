@@ -1,4 +1,4 @@
-' Job 19: the Settings tab's advanced group restarts the gateway's firmware or reboots its computer through the
+' The Settings tab's advanced group restarts the gateway's firmware or reboots its computer through the
 ' watchdog on port 6001.
 
 <TestFixture>

@@ -1,4 +1,4 @@
-' Jobs 14-16: the Orca dashboard, wireline recording and wireline data, with an Orca tool and a cone on the bus.
+' The Orca dashboard, wireline recording and wireline data, with an Orca tool and a cone on the bus.
 Imports System.Drawing
 Imports System.IO
 Imports Microsoft.Win32

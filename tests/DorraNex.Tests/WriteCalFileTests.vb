@@ -1,4 +1,4 @@
-' Job 9: in write cal-file mode a device row's "Get file" writes a calibration file into the device.
+' In write cal-file mode a device row's "Get file" writes a calibration file into the device.
 Imports System.IO
 
 <TestFixture>
