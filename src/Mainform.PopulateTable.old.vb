@@ -22,6 +22,8 @@ Partial Friend Class Mainform
                          .CellBorderStyle = TableLayoutPanelCellBorderStyle.Single,
                          .AutoSize = False
                          })
+        ' Each panel gets its list of display labels with it; only engineering mode fills it.
+        display_all_list.Add(New List(Of Label))
         ' Width of one value column. It is used for the table width estimates and matches the 95
         ' px column styles added for value columns.
         Dim data_length As Integer = 95
@@ -195,13 +197,8 @@ Partial Friend Class Mainform
                 Next
 
                 If EngineeringRequired Then
-                    ' display_all_list grows only in engineering mode and only for rows with a
-                    ' calibration grid. It is indexed with active_pl - 1, so that index matches
-                    ' this row only if every earlier row also added an entry here.
-                    Do While display_all_list.Count < active_pl - 1
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-                    display_all_list.Add(New List(Of Label))
+                    ' This row's display_all_list entry, added with its panel, is indexed with
+                    ' active_pl - 1.
                     For i = 0 To ch_st Step 1
                         display_all_list(active_pl - 1).Add(New Label)
                         With display_all_list(active_pl - 1)(i)
@@ -415,10 +412,6 @@ Partial Friend Class Mainform
                 Next
 
                 If EngineeringRequired Then
-                    Do While display_all_list.Count < active_pl - 1
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-                    display_all_list.Add(New List(Of Label))
                     ' Converted values take the same cells as the raw labels, columns 3..9.
                     For i = 0 To 6 Step 1
                         display_all_list(active_pl - 1).Add(New Label)
@@ -639,10 +632,6 @@ Partial Friend Class Mainform
                 ' Converted-value labels take the same cells as the raw labels would have,
                 ' starting at column 3.
                 If EngineeringRequired Then
-                    Do While display_all_list.Count < active_pl - 1
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-                    display_all_list.Add(New List(Of Label))
                     For i = 0 To 7 Step 1
                         display_all_list(active_pl - 1).Add(New Label)
                         With display_all_list(active_pl - 1)(i)
@@ -2772,10 +2761,6 @@ Partial Friend Class Mainform
                     End If
                 Next
                 If EngineeringRequired Then
-                    Do While display_all_list.Count < active_pl - 1
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-                    display_all_list.Add(New List(Of Label))
                     For i = 0 To mAInputDevice.NumberOfSensors - 1 Step 1
                         display_all_list(active_pl - 1).Add(New Label)
                         With display_all_list(active_pl - 1)(i)

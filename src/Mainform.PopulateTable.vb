@@ -25,6 +25,9 @@ Partial Class Mainform
         'ADD TABLE LIST for the last test table
 
         tbl_list.Add(New System.Windows.Forms.TableLayoutPanel() With {.Location = New System.Drawing.Point(5, (num - 1) * 80 + 221), .CellBorderStyle = TableLayoutPanelCellBorderStyle.Single, .AutoSize = False})
+        ' Each panel gets its list of display labels with it, so display_all_list(active_pl - 1)
+        ' belongs to this row; only engineering mode fills it.
+        display_all_list.Add(New List(Of Label))
 
         ' default_w is the width of one reading column. Most reading layouts size the panel as a
         ' fixed part plus default_w per reading column, for example 335 + 5 * 95 = 810 px for a
@@ -249,10 +252,6 @@ Partial Class Mainform
                 ' as the raw labels, placed in the same cells i + 3. The raw values are then held
                 ' off-screen while these labels show converted units.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
 
@@ -447,10 +446,6 @@ Partial Class Mainform
                 ' In engineering mode, two display labels take cells (3,1) and (4,1) in place of
                 ' the raw ones.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
 
@@ -637,10 +632,6 @@ Partial Class Mainform
 
                 ' Engineering mode puts two display labels into the same cells instead.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     For i As Int16 = 0 To type_loop_d
                         display_all_list(active_pl - 1).Add(New Label())
 
@@ -847,10 +838,6 @@ Partial Class Mainform
 
                 ' Engineering mode places seven display labels into the same cells.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     For i As Int16 = 0 To 6
                         display_all_list(active_pl - 1).Add(New Label())
 
@@ -1010,7 +997,7 @@ Partial Class Mainform
                 data_all_list.Add(New List(Of Label))
 
                 ' The four value labels start at "0" rather than "-". They are placed in every
-                ' mode, so there is no display_all_list entry for this device type.
+                ' mode, so this row's display_all_list entry stays empty.
                 For i As Int16 = 0 To 3
                     data_all_list(active_pl - 1).Add(New Label())
 
@@ -1232,13 +1219,8 @@ Partial Class Mainform
                 Next
 
 
-                ' In engineering mode display_all_list is padded up to this row, which is
-                ' addressed at active_pl - 1.
+                ' In engineering mode this row's display list is addressed at active_pl - 1.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     ' The engineering set is fixed at eight labels, 0..7, in columns 3..10,
                     ' regardless of ADBoxChannelCount.
                     For i As Int16 = 0 To 7
@@ -3033,10 +3015,6 @@ Partial Class Mainform
 
                 ' Engineering mode adds as many display labels as sensors, in the same cells.
                 If EngineeringRequired = True Then
-                    Do While display_all_list.Count < active_pl
-                        display_all_list.Add(New List(Of Label))
-                    Loop
-
                     For i As Int16 = 0 To mAInputDevice.NumberOfSensors - 1
                         display_all_list(active_pl - 1).Add(New Label())
 
