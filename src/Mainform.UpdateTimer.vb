@@ -35,13 +35,14 @@ Partial Class Mainform
                 ' The newest entry is read up to its first "|" and then split on commas, with
                 ' field 0 as the latitude text and field 1 as the longitude text. An entry
                 ' with no comma leaves the longitude empty.
-                gps_lat = gps_rec.Last.Split("|")(0).Split(",")(0)
+                Dim gps_fields As String() = gps_rec.Last.Split("|")(0).Split(",")
+                gps_lat = gps_fields(0)
 
                 If gps_lat <> "" Then
                     lb_lat.Text = Gpgga_to_lat(gps_lat)
                 End If
 
-                If gps_rec.Last.Split("|")(0).Split(",").Length > 1 Then gps_lng = gps_rec.Last.Split("|")(0).Split(",")(1)
+                If gps_fields.Length > 1 Then gps_lng = gps_fields(1)
 
                 If gps_lng <> "" Then
                     lb_lng.Text = Gpgga_to_long(gps_lng)
