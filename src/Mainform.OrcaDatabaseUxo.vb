@@ -653,13 +653,8 @@ Partial Class Mainform
         ' CancelAsync only requests a stop; the test ends when the worker sees the cancellation
         ' request.
         BckgrndWorkerUXO.CancelAsync()
-        ' The buttons are switched back only after the worker has finished.
+        ' Start is enabled again in RunWorkerCompleted, once the worker has finished.
         BtnStopUXOTest.Enabled = False
-        While BckgrndWorkerUXO.IsBusy
-            Application.DoEvents()
-            System.Threading.Thread.Sleep(10)
-        End While
-        BtnStartUXOTest.Enabled = True
     End Sub
 
     Private Sub BtnRestartBRIRIRO_Click(sender As Object, e As EventArgs) Handles BtnRestartBRIRIRO.Click

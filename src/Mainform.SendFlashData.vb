@@ -356,6 +356,7 @@ Partial Class Mainform
     ''' TxtBxRawDataLocation\UXO, and an existing file with that name is overwritten.
     ''' </summary>
     Private Sub BckgrndWorkerUXO_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BckgrndWorkerUXO.RunWorkerCompleted
+        BtnStartUXOTest.Enabled = True
         ChangeUxoSTatusLabel("Writing output file")
         Dim outputList As UXOClass = e.Result
         Using sw As New StreamWriter(TxtBxRawDataLocation.Text & "\UXO\" & TxtBxUxoTestName.Text & ".csv")
