@@ -389,7 +389,6 @@ Partial Friend Class Mainform
         Catch ex As Exception
             ' Any exception from parsing, conversion or GEF writing ends processing here.
             Console.WriteLine("ProcessDownloadedWirelineData exception: " + ex.Message)
-        Finally
             sw_before.Close()
         End Try
     End Sub
