@@ -458,8 +458,6 @@ Partial Class Mainform
                     Else
                         If reply_hex = "0200000000710001063E89" Then
                             TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "flash of " & active_ec & " is empty" + Chr(13) + Chr(10))
-                            reply_hex = ""
-                            byte_str = ""
                         End If
                         reply_hex = ""
                         byte_str = ""
@@ -652,9 +650,6 @@ Partial Class Mainform
                                     TxtBoxStatusLog.AppendText(Now.ToString("H:mm") & Space(5) & "Orca stroke reset failed" + Chr(13) + Chr(10))
                                     TxtBoxStatusLog.SelectionColor = Color.Black
                                 End If
-                            Else
-                                reply_hex = ""
-                                byte_str = ""
                             End If
                         End If
                         reply_hex = ""

@@ -534,7 +534,6 @@ Partial Class Mainform
                         ' which is re-enabled and relabelled.
                         If reply_hex.Contains("0200000000710001063E89") Then
                             TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Flash of " & active_ec & " has been emptied" & vbCrLf)
-                            reply_hex = ""
                             data = ""
                             BtnEmptyOrcaFlash.Enabled = True
                             BtnEmptyOrcaFlash.Text = "Flash erased"
@@ -775,9 +774,6 @@ Partial Class Mainform
                                     TxtBoxStatusLog.AppendText(Date.Now.ToString("H:mm") & Space(5) & "Orca stroke reset failed" & vbCrLf)
                                     TxtBoxStatusLog.SelectionColor = Color.Black
                                 End If
-                            Else
-                                reply_hex = ""
-                                data = ""
                             End If
 
                         End If
