@@ -82,31 +82,29 @@ Partial Class Mainform
 
     Private Sub Passwordcontrol()
         ' The login prompt only appears when the stopwatch is not running or more than five
-        ' minutes are shown as elapsed. Otherwise the prompt is skipped.
-        If Not PasswordTimer.IsRunning Or (PasswordTimer.Elapsed.Minutes > 5) Then
-            If LoginForm.ShowDialog = DialogResult.OK Then
+        ' minutes have elapsed. Otherwise the prompt is skipped and the chosen mode turned on.
+        If (PasswordTimer.IsRunning And PasswordTimer.Elapsed.TotalMinutes <= 5) OrElse LoginForm.ShowDialog = DialogResult.OK Then
 
 
-                ' cal_pp_pw_control picks which mode a successful login turns on. Enable_cal sets
-                ' it for the pressure sensor calibration, and the EEPROM button leaves it False
-                ' for write cal-file mode.
-                If cal_pp_pw_control Then
-                    cal_psensor = True
-                    Enable_cal.Enabled = False
-                    MessageBox.Show("Successfully enabled now click scan button")
-                    TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Calibration for 200 bar/kN pressure sensor is enabled" & vbNewLine)
-                Else
-                    enable_write_cal = True
-                    BtnEnableEEPROM.Enabled = False
-                    MessageBox.Show("Successfully enabled, now click scan button")
-                    TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Write cal-file mode is enabled" & vbNewLine)
-                End If
+            ' cal_pp_pw_control picks which mode a successful login turns on. Enable_cal sets
+            ' it for the pressure sensor calibration, and the EEPROM button leaves it False
+            ' for write cal-file mode.
+            If cal_pp_pw_control Then
+                cal_psensor = True
+                Enable_cal.Enabled = False
+                MessageBox.Show("Successfully enabled now click scan button")
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Calibration for 200 bar/kN pressure sensor is enabled" & vbNewLine)
             Else
-                ' A cancelled login always leaves write cal-file mode off.
-                enable_write_cal = False
-                cal_pp_pw_control = False
-                Exit Sub
+                enable_write_cal = True
+                BtnEnableEEPROM.Enabled = False
+                MessageBox.Show("Successfully enabled, now click scan button")
+                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Write cal-file mode is enabled" & vbNewLine)
             End If
+        Else
+            ' A cancelled login always leaves write cal-file mode off.
+            enable_write_cal = False
+            cal_pp_pw_control = False
+            Exit Sub
         End If
         ' The flag is cleared after every pass, so the next prompt defaults
         ' to write cal-file mode.

@@ -113,29 +113,27 @@ Partial Class Mainform
     ''' Asks for a login unless the stopwatch shows a recent one. A rejected login clears
     ''' enable_write_cal and cal_pp_pw_control and returns. An accepted login turns on
     ''' one mode and disables only that mode's Enable button, so the other mode can still be
-    ''' enabled. When the dialog is skipped, neither mode flag changes and only cal_pp_pw_control is
-    ''' cleared.
+    ''' enabled. When the dialog is skipped, the chosen mode is turned on as after a login.
     ''' </summary>
     Private Sub Passwordcontrol()
-        If Not PasswordTimer.IsRunning Or PasswordTimer.Elapsed.Minutes > 5 Then
+        If Not PasswordTimer.IsRunning Or PasswordTimer.Elapsed.TotalMinutes > 5 Then
 
             If LoginForm.ShowDialog <> DialogResult.OK Then
                 enable_write_cal = False
                 cal_pp_pw_control = False
                 Exit Sub
             End If
-            If cal_pp_pw_control Then
-                cal_psensor = True
-                Enable_cal.Enabled = False
-                MessageBox.Show("Successfully enabled now click scan button")
-                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Calibration for 200 bar/kN pressure sensor is enabled" & vbCrLf)
-            Else
-                enable_write_cal = True
-                BtnEnableEEPROM.Enabled = False
-                MessageBox.Show("Successfully enabled, now click scan button")
-                TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Write cal-file mode is enabled" & vbCrLf)
-
-            End If
+        End If
+        If cal_pp_pw_control Then
+            cal_psensor = True
+            Enable_cal.Enabled = False
+            MessageBox.Show("Successfully enabled now click scan button")
+            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Calibration for 200 bar/kN pressure sensor is enabled" & vbCrLf)
+        Else
+            enable_write_cal = True
+            BtnEnableEEPROM.Enabled = False
+            MessageBox.Show("Successfully enabled, now click scan button")
+            TxtBoxStatusLog.AppendText(DateTime.Now.ToString("H:mm") & Space(5) & "Write cal-file mode is enabled" & vbCrLf)
 
         End If
         ' Cleared here so that a later BtnEnableEEPROM click, which does not set the flag, is

@@ -367,7 +367,8 @@ Partial Class Mainform
     ''' Loads a calibration CSV chosen by the user and converts it into the same hex string that
     ''' Process_calibration_new decodes. The file is wrapped with a leading "0|n/a|n/a" line and a
     ''' trailing "endcal" line. Its lines are joined with "_", every character is written as hex,
-    ''' and a 16-character header is prepended. DeviceNumber is not read.
+    ''' and a 16-character header is prepended. DeviceNumber is not read. Cancelling the dialog
+    ''' processes nothing.
     ''' </summary>
     Private Sub ManuallyInsertCalFile(ByVal DeviceNumber As Int16, ByVal print_id As String)
         Dim inputData As String = "0|n/a|n/a" & vbCrLf
@@ -415,8 +416,8 @@ Partial Class Mainform
             ' These 16 characters are exactly what Process_calibration_new removes before
             ' decoding.
             processed = "0200000000790400" + processed
+            Process_calibration_new(processed, print_id)
         End If
-        Process_calibration_new(processed, print_id)
 
     End Sub
     ''' <summary>
@@ -603,7 +604,7 @@ Partial Class Mainform
                 sck_bririro.Send(cone_check_device, 0, cone_check_device.Length, SocketFlags.None)
 
 
-            ElseIf cb_all_new(counter).Name.ToLower.Contains("Temperature module") Then
+            ElseIf cb_all_new(counter).Name.ToLower.Contains("temperature module") Then
                 Dim cone_check_device As Byte()
 
                 active_cone = pidList(counter)

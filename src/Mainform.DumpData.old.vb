@@ -98,7 +98,7 @@ Partial Friend Class Mainform
                 raw_data_txt.Close()
 
                 Dim count1 As Integer = 0
-                str_data_txt = New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" + time.ToString("yyyy_MM_dd HH_mm_ss") + ".log")
+                str_data_txt = New IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\WireLine\Pre-Processed_" + time.ToString("yyyy_MM_dd HH_mm_ss") + ".log")
                 Try
                     excelsheet.Range("B1").Value = cone_id
                     excelsheet.Range("B2").Value = ch1_zero

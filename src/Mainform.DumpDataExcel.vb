@@ -70,7 +70,7 @@ Partial Friend Class Mainform
             ' The CSV filter is set on the shared dialog before OrcaWirelineCalFileDecomposition
             ' runs, and the cone id, zero, gain and tilt fields for wireline use are handed to it.
             OpenFileDialog1.Filter = "Digital cal-files (*.csv)|*.csv|All files (*.*)|*.*"
-            OrcaWirelineCalFileDecomposition(current_cone_typen, Wireline_qc_zero, Wireline_fs_zero, Wireline_u2_zero, WirelineQcGainn, WirelineFsGainn, WirelineU2Gainn, Wireline_zero_ixiy0, Wireline_zero_ixiy1, Wireline_k_ixiy0, Wireline_k_ixiy1)
+            OrcaWirelineCalFileDecomposition(current_cone_typen, Wireline_qc_zero, Wireline_fs_zero, Wireline_u2_zero, gain_ch1, gain_ch2, gain_ch3, Wireline_zero_ixiy0, Wireline_zero_ixiy1, Wireline_k_ixiy0, Wireline_k_ixiy1)
         ElseIf _wireline_cal = DialogResult.Yes Then
             ' Reuse the active cone: zeros come from the form's text boxes as text, gains from
             ' gain_ch, and tilt zero and scale factors from zero_ixiy and k_ixiy, with index 0 for
@@ -133,7 +133,7 @@ Partial Friend Class Mainform
             Dim ctr As Integer = 0
             ' WriteLine already ends each line, and every text passed to it also ends in
             ' vbNewLine, so each log entry is followed by a blank line.
-            PreProcessSW = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & ts.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
+            PreProcessSW = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\WireLine\Pre-Processed_" & ts.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
             Try
                 ' B2 to B7 are the zero and gain cells that the J, K and L formulas read; B8 to
                 ' B11 hold the x and y tilt zero and scale factors.

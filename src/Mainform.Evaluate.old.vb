@@ -129,11 +129,12 @@ Partial Friend Class Mainform
             ' of the all_rec_raw list.
             Try
                 If all_rec_raw.Count() <> 0 Then
-                    For i = 0 To all_rec_raw.Count - 1
+                    Dim written As Integer = all_rec_raw.Count
+                    For i = 0 To written - 1
                         WriteLog(all_rec_raw(i))
                     Next i
                     'clear the list so that no duplicate data would be written to the file. 
-                    all_rec_raw.RemoveRange(0, all_rec_raw.Count())
+                    all_rec_raw.RemoveRange(0, written)
                 End If
             Catch ex As Exception
                 Console.WriteLine(ex.Message & ", in Dump_file()")

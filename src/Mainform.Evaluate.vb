@@ -285,12 +285,12 @@ Partial Class Mainform
         string_array = mystring.Split("_")
 
 
-        If string_array.Length >= 6 Then
+        If string_array.Length >= 7 Then
             Dim tmppath As String = TxtBxRawCalibrationLocation.Text + "\"
 
-            ' When field 22 is CalType=0, exactly fields 0 to 71 are copied, so the record needs
-            ' at least 72 fields; otherwise every field is copied.
-            If string_array(22) = "CalType=0" Then
+            ' When field 22 is CalType=0, fields 0 to 71 are copied, or fewer when the record is
+            ' shorter; otherwise every field is copied.
+            If string_array.Length > 22 AndAlso string_array(22) = "CalType=0" Then
                 text_index = 0
                 Do
 
@@ -300,7 +300,7 @@ Partial Class Mainform
                     ReDim Preserve aryText(text_index)
                     aryText(text_index) = string_array(text_index)
                     text_index += 1
-                Loop While text_index <= 71
+                Loop While text_index <= 71 AndAlso text_index < string_array.Length
 
             Else
                 file_length = string_array.Length - 1

@@ -418,7 +418,7 @@ Partial Friend Class Mainform
         oSheet.Range("k3:k22").Formula = "=ROUND((G3-$B$18),0)"
 
         ' MAX skips the text headings in I1 and J1.
-        oSheet.Range("b21").Formula = "=MAX(I1:I21)"
+        oSheet.Range("b21").Formula = "=MAX(I1:I22)"
         oSheet.Range("b22").Formula = "=MAX(j1:j21)"
         ' Zero error is the drift between zero before and after loading, as a percent of the same
         ' linear span.

@@ -568,9 +568,9 @@ Partial Friend Class Mainform
         xlWorkSheet5.Range("k2").Formula = "0"
         xlWorkSheet5.Range("k3:k22").Formula = "=ROUND((G3-$B$18),0)"
 
-        ' MAX skips the header text in I1 and J1. The ranges stop at row 21, so the final 0-bar
-        ' down step (row 22) does not count toward the maximum non-linearity.
-        xlWorkSheet5.Range("b21").Formula = "=MAX(I1:I21)"
+        ' MAX skips the header text in I1 and J1. Non-linearity covers all steps to the final 0-bar
+        ' down step in row 22; hysteresis has values in rows 2 to 11 only.
+        xlWorkSheet5.Range("b21").Formula = "=MAX(I1:I22)"
         xlWorkSheet5.Range("b22").Formula = "=MAX(j1:j21)"
         ' Zero error is the drift between the after-load and pre-load zeros over the same linear
         ' span.

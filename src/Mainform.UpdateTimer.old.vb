@@ -985,8 +985,7 @@ Partial Friend Class Mainform
 
 
                 ' Each line has 12 pipe-terminated fields: channel1 to channel8, depth minus
-                ' offset_ec, cycle count, seconds and hundredths. DiscardOutBuffer then drops any
-                ' bytes the driver has not yet sent.
+                ' offset_ec, cycle count, seconds and hundredths.
                 If Bririro500.IsOpen Then
                     lb_depth.Text = (current_depth_new - offset_ec).ToString
                     ' Depth equal to either of these counts is logged but still written.
@@ -1003,7 +1002,6 @@ Partial Friend Class Mainform
                     'BRIRIRO502 -> GSC202
                     'tsp_orca is updated from the last orcatool in the original for-loop measuring orca speed
                     Bririro500.Write(channel1 + "|" + channel2 + "|" + channel3 + "|" + channel4 + "|" + channel5 + "|" + channel6 + "|" + channel7 + "|" + channel8 + "|" & (current_depth_new - offset_ec).ToString + "|" + CycleCounter.ToString + "|" + SecondsCounter + "|" + HundredsSeconds + "|" + vbCrLf)
-                    Bririro500.DiscardOutBuffer()
 
                 End If
             Catch ex As Exception

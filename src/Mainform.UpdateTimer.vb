@@ -305,7 +305,7 @@ Partial Class Mainform
                                 Console.WriteLine(msg.Message + " " + "cone 1 temperature prob")
                             End Try
 
-                        ElseIf cb_all_new.Item(i).Name.ToLower.Contains("Temperature module") Then
+                        ElseIf cb_all_new.Item(i).Name.ToLower.Contains("temperature module") Then
                             Try
                                 ' Four single-byte values go into slots 0–3, and the timestamp
                                 ' at characters 20–35 goes into tsp_orca.
@@ -1246,7 +1246,6 @@ Partial Class Mainform
                         ' timestamp is tried again on the next tick, while CycleCounter has
                         ' already advanced.
                         LastTime = TimeSource
-                        Bririro500.DiscardOutBuffer()
                     Else
                         Console.WriteLine("Duplicate timestamp!" + TimeSource.ToString + ", " + LastTime.ToString)
                     End If

@@ -240,10 +240,10 @@ Partial Friend Class Mainform
                 ' Reaching "p8x=20" ends the first tilt block and switches the parser to the
                 ' second.
                 If calmode = 3 Then
-                    Wireline_k_ixiy0 = 20 / (Val(readText(i).Split("=")(1)) - ixiy0)
+                    Wireline_k_ixiy0 = 20 / (Val(readText(i + 1).Split("=")(1)) - ixiy0)
                     calmode = 4
                 ElseIf calmode = 4 Then
-                    Wireline_k_ixiy1 = 20 / (Val(readText(i).Split("=")(1)) - ixiy1)
+                    Wireline_k_ixiy1 = 20 / (Val(readText(i + 1).Split("=")(1)) - ixiy1)
                     calmode = 5
                 End If
             End If

@@ -68,7 +68,7 @@ Partial Friend Class Mainform
                 Dim cone_p As Integer = 0
 
                 'Pre processed data dump to file
-                writer2 = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\Pre-Processed_" & nowtime_excel.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
+                writer2 = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\WireLine\Pre-Processed_" & nowtime_excel.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
                 Try
                     document.SetCellValue("B1", _Active_cone)
                     ' An empty or non-numeric zero value throws here. The Catch below then ends

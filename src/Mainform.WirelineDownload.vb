@@ -85,7 +85,7 @@ Partial Class Mainform
                 Dim i As Integer
                 i = 0
                 Dim cone_w As System.IO.StreamWriter
-                cone_w = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\Wireline\" & "Pre-Processed_" & curr_time.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
+                cone_w = New System.IO.StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop & "\BRIRIRO-700\Processed data\WireLine\" & "Pre-Processed_" & curr_time.ToString("yyyy_MM_dd HH_mm_ss") & ".log")
                 Try
                     ' Column B holds the cone ID in B1, then the zero/gain pairs B2/B3, B4/B5 and
                     ' B6/B7 that the J, K and L formulas reference. B8 to B11 hold the inclination

@@ -79,7 +79,7 @@ Partial Friend Class Mainform
         ' The CSV path is built from the hole ID, the sequence number and today's date, so a
         ' second run on the same day overwrites the earlier file. This line sits outside the Try,
         ' so a missing folder raises out of the method.
-        sw_before = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Engineering_values_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + Date.Now.ToString("yyyy_MM_dd") + ".csv")
+        sw_before = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\WireLine\Engineering_values_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + Date.Now.ToString("yyyy_MM_dd") + ".csv")
 
         ' The outer Try logs any failure to the console and skips the rest, including the GEF
         ' output and the final status message.
@@ -408,7 +408,7 @@ Partial Friend Class Mainform
 
         ' Same naming as the CSV but with the .3EF extension, so a same-day rerun overwrites it;
         ' this line is outside the Try.
-        sw = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + Date.Now.ToString("yyyy_MM_dd") + ".3EF")
+        sw = New StreamWriter(My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\WireLine\" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + Date.Now.ToString("yyyy_MM_dd") + ".3EF")
 
         ' Loops by the qc count and indexes every other list with it, so a shorter list ends the
         ' file early through the Catch.
@@ -614,7 +614,7 @@ Partial Friend Class Mainform
         ' *********************************************************************************************************************
         Dim ending_date As DateTime = DateTime.Now
         ' ending_date is taken once, so both GEF names share the same date stamp.
-        Dim filename As String = My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\After_zeroing_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + ending_date.ToString("yyyy_MM_dd") + ".gef"
+        Dim filename As String = My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\WireLine\After_zeroing_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + ending_date.ToString("yyyy_MM_dd") + ".gef"
 
         ' Create GEF base
         ' *********************************************************************************************************************
@@ -712,7 +712,7 @@ Partial Friend Class Mainform
 
         ' Write GEF file
         ' ************************************************************
-        filename = My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\Wireline\Filtered_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + ending_date.ToString("yyyy_MM_dd") + ".gef"
+        filename = My.Computer.FileSystem.SpecialDirectories.Desktop + "\BRIRIRO-700\Processed data\WireLine\Filtered_" + BoreHoleID + "." + BoreHoleSequenceNumber.ToString + "_" + ending_date.ToString("yyyy_MM_dd") + ".gef"
 
         ' Uses the same date stamp as the after-zeroing file, so a same-day rerun overwrites both
         ' files.

@@ -206,11 +206,11 @@ Partial Class Mainform
                     End If
                 ElseIf tempCalibrationfile(index).ToLower.Contains("p1x=0") Then
                     If gain_counter = 3 Then
-                        ' Taken from the marker line itself. The Double from Val is narrowed to
+                        ' Taken from the line after the marker. The Double from Val is narrowed to
                         ' Integer with rounding.
-                        _zero_ixiy0 = Val(tempCalibrationfile(index).Split("=")(1))
+                        _zero_ixiy0 = Val(tempCalibrationfile(index + 1).Split("=")(1))
                     ElseIf gain_counter = 4 Then
-                        _zero_ixiy1 = Val(tempCalibrationfile(index).Split("=")(1))
+                        _zero_ixiy1 = Val(tempCalibrationfile(index + 1).Split("=")(1))
                     End If
                 ElseIf tempCalibrationfile(index).ToLower.Contains("p2x=20") Then
                     If gain_counter = 3 Then
@@ -218,10 +218,10 @@ Partial Class Mainform
                         ' -20). For example, readings 800 and 1200 give 20 / 400 = 0.05, stored in
                         ' the String output as "0.05". Equal readings give Infinity, not an error.
                         ' Reaching this line moves the state on.
-                        _k_ixiy0 = 20 / (Val(tempCalibrationfile(index).Split("=")(1)) - _ixiy0)
+                        _k_ixiy0 = 20 / (Val(tempCalibrationfile(index + 1).Split("=")(1)) - _ixiy0)
                         gain_counter = 4
                     ElseIf gain_counter = 4 Then
-                        _k_ixiy1 = 20 / (Val(tempCalibrationfile(index).Split("=")(1)) - _ixiy1)
+                        _k_ixiy1 = 20 / (Val(tempCalibrationfile(index + 1).Split("=")(1)) - _ixiy1)
                         gain_counter = 5
                     End If
                 End If

@@ -1,5 +1,6 @@
 ' A device whose calibration lacks its end marker brings the Abort/Retry/Ignore question during the scan: Abort loads
-' a calibration file the user picks, Retry scans again, Ignore keeps the device with the calibration it has.
+' a calibration file the user picks (when the pick is cancelled, the question comes again), Retry scans again, Ignore
+' keeps the device with the calibration it has.
 Imports System.IO
 
 <TestFixture, Order(6)>
@@ -32,6 +33,24 @@ Public Class BadCalibrationTests
     End Sub
 
     <Test, Order(2)>
+    Public Sub AbortThenCancelInTheFileDialogLoadsNothingAndAsksAgain()
+        Dim shown = Ui.Shown.Count
+        Ui.Answer("Abort", "Abort", "Ignore")
+        Steps.AnswerFileDialog(Nothing)
+        Steps.AnswerFileDialog(Nothing)
+        Steps.StopMeasuring()
+        Dim said = CloseTests.GatewayLog(Sub()
+                                             Run.Main.BtnScan.PerformClick()
+                                             Assert.IsTrue(Ui.WaitFor(Function() Questions(shown).Count >= 3, 60), "the question is not asked again")
+                                             Ui.WaitFor(Function() False, 3)
+                                         End Sub)
+        StringAssert.DoesNotContain("NullReferenceException", said)
+        CollectionAssert.AreEqual({Question & "|Abort", Question & "|Abort", Question & "|Ignore"}, Questions(shown))
+        Assert.IsFalse(Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible), "the file dialog is open")
+        Assert.IsFalse(Run.Main.IsDisposed)
+    End Sub
+
+    <Test, Order(3)>
     Public Sub RetryScansAgainAndIgnoreKeepsTheDevice()
         Dim shown = Ui.Shown.Count
         Dim mark = Run.Log.Lines.Count

@@ -98,7 +98,8 @@ Friend Module Steps
     ''' <summary>Registry values the start and settings tests change; saved before and put back after.</summary>
     Private ReadOnly Names As String() = {"GMEIP", "default_raw", "default_cal", "default_com", "default_com_baudrate", "refreshrate",
         "autoscan", "invertion", "GSNTimeout", "orcagui", "MemoMode", "CPTestAlarm", "SheaveConversionFactorDistance"}
-    Private pick As String
+    Private ReadOnly picks As New Queue(Of String)
+    Private answered As Form
     Private WithEvents Picker As New Timer With {.Interval = 100}
 
     Friend Function SaveRegistry() As Dictionary(Of String, Object)
@@ -206,22 +207,28 @@ Friend Module Steps
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
     End Function
 
-    ''' <summary>Answers the next file or folder dialog: a file dialog gets the path typed into its name box and Open pressed;
-    ''' a folder dialog (opened at the folder the caller set as its SelectedPath) gets OK.</summary>
+    ''' <summary>Answers the next file or folder dialog (called again, the one after it): a file dialog gets the path typed
+    ''' into its name box and Open pressed; a folder dialog (opened at the folder the caller set as its SelectedPath) gets
+    ''' OK; Nothing presses Cancel.</summary>
     Friend Sub AnswerFileDialog(Optional path As String = "")
-        pick = path
+        picks.Enqueue(path)
+        answered = Nothing
         Picker.Start()
     End Sub
 
     Private Sub Picker_Tick(sender As Object, e As EventArgs) Handles Picker.Tick
         For Each f In Application.OpenForms.Cast(Of Form).ToList
-            If f.GetType.Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+            If f.GetType.Name <> "DialogForm" OrElse Not f.Visible OrElse f Is answered Then Continue For
+            Dim pick = picks.Peek
             Dim name = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
             If name IsNot Nothing Then name.Text = pick
-            Dim accept = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Open" OrElse b.Text = "OK")
+            Dim accept = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) If(pick Is Nothing, b.Text = "Cancel", b.Text = "Open" OrElse b.Text = "OK"))
             If accept Is Nothing Then Continue For
-            Picker.Stop()
+            picks.Dequeue()
+            answered = f
+            If picks.Count = 0 Then Picker.Stop()
             accept.PerformClick()
+            Return
         Next
     End Sub
 End Module

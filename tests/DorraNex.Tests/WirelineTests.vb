@@ -250,6 +250,37 @@ Public Class WirelineTests
         Assert.AreEqual(0, Run.Gateway.Find(Orca).Records.Count)
     End Sub
 
+    ''' <summary>"Process from .data file" with the downloaded records, the test information of a wireline test and the cone's
+    ''' digit cal-file, whose tilt blocks read -2000 at -20°, 0 at 0° and 2000 at 20°: the engineering values' Ix is the raw
+    ''' tilt x 20 / 4000.</summary>
+    <Test, Order(9)>
+    Public Sub DataFileIsProcessedWithTheTiltScaleOfTheDigitCalFile()
+        Dim records = File.ReadAllLines(Newest(Path.Combine("Raw data", "WireLine"), "*.data")).Where(Function(l) l.StartsWith("0200000000770"))
+        Dim data = Path.Combine(Run.Desktop, "Raw data", "WireLine", "Raw_Data_BH1.1.data")
+        File.WriteAllLines(data, {"Bore hole ID: BH1", "Test sequence number: 1", "Test depth [m]: 0", "Pulses per centimeter setting: 10", ""}.Concat(records))
+        Dim cal = File.ReadAllLines(Path.Combine(Run.Root, "stubs", "Gateway", "cal", "cone.cal")).TakeWhile(Function(l) l <> "[Signal4]").ToList
+        For Each block In {"[Signal4]", "[Signal5]"}
+            cal.Add(block)
+            For p = 0 To 8
+                cal.Add("p" & p & "x=" & (5 * p - 20))
+                cal.Add("p" & p & "y=" & (500 * p - 2000))
+            Next
+        Next
+        Dim calFile = Path.Combine(Run.Desktop, "Calibration files", "GS15P.1001_digit.csv")
+        File.WriteAllLines(calFile, cal)
+        Dim started = DateTime.Now.AddSeconds(-1)
+        Steps.AnswerFileDialog(data)
+        Steps.AnswerFileDialog(calFile)
+        Run.Main.TabControl1.SelectedTab = Run.Main.TabOrca
+        Run.Main.BtnProcessWirelineFromFile.PerformClick()
+        Dim values = New DirectoryInfo(Path.Combine(Run.Desktop, "Processed data", "WireLine")).GetFiles("Engineering_values_*.csv").
+            Single(Function(f) f.LastWriteTime >= started)
+        Dim rows = File.ReadAllLines(values.FullName).SkipWhile(Function(l) Not l.StartsWith("Cone qc")).Skip(1).ToList
+        Dim cone = File.ReadAllLines(data).First(Function(l) l.Contains("34A1B60102"))
+        Dim rawIx = Convert.ToInt16(cone.Substring(cone.IndexOf("34A1B60102") + 48, 4), 16)
+        Assert.AreEqual(rawIx * 20 / 4000, CDbl(rows.First.Split("|"c)(3)), 0.000001, rows.First)
+    End Sub
+
     ''' <summary>Raises a control's Click as a mouse click on it does.</summary>
     Private Class Clicking
         Inherits Control
